@@ -1,0 +1,39 @@
+Imports System.Resources
+Imports System.ComponentModel
+Public Class AboutForm
+    Dim Language As ResourceManager
+
+    Private Sub FormAbout_Load(ByVal sender As Object, ByVal e As System.EventArgs) _
+        Handles MyBase.Load
+
+        Call ApplyLanguage()
+
+        ' Ecriture Credit(s)
+        RTB_Credits.Rtf = My.Resources.about
+    End Sub
+
+
+    Public Sub ApplyLanguage()
+        Language = MainForm.Language
+
+        ' Nom des controles:
+        Me.Text = Language.GetString("FormAbout_Title")
+        B_Close.Text = Language.GetString("FormOption_B_Close")
+    End Sub
+
+
+    Private Sub FormAbout_Closing(ByVal sender As Object, ByVal e As _
+        CancelEventArgs) Handles MyBase.Closing
+        MainForm.FormList.Remove(Me)
+        Select Case MainForm.FormList.Count
+            Case 0
+                MainForm.TI_FadeIn.Enabled = True
+            Case Else
+                MainForm.FormList(0).WindowState = FormWindowState.Normal
+        End Select
+    End Sub
+
+    Private Sub B_Close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_Close.Click
+        Me.Close()
+    End Sub
+End Class

@@ -1,0 +1,57 @@
+Public Class ImageComboBox
+    Inherits ComboBox
+    Private ListaImg1 As New ImageList
+
+    Public Property ImageList() As ImageList
+        Get
+            Return ListaImg1
+        End Get
+        Set(ByVal Value As ImageList)
+            ListaImg1 = Value
+        End Set
+    End Property
+
+    ' Init
+    Public Sub New()
+        MyBase.New()
+        MyBase.DrawMode = DrawMode.OwnerDrawFixed
+    End Sub
+
+    ' OnDrawItem
+    Protected Overrides Sub OnDrawItem(ByVal e As DrawItemEventArgs)
+
+        e.DrawBackground()                ' dessine le Backgrouds ComboBox
+        e.DrawFocusRectangle()
+
+        Dim ComboItm As New ImageItem
+        Dim ImageSize As New Size
+        Dim ItemRect As New Rectangle
+
+        ImageSize = ListaImg1.ImageSize
+        ItemRect = e.Bounds
+
+        Try
+            ComboItm = CType(Items(e.Index), ImageItem)
+
+            Select Case ComboItm.ImageIndex
+                Case -1
+                    e.Graphics.DrawString(ComboItm.Text, e.Font, New SolidBrush(e.ForeColor), ItemRect.Left, ItemRect.Top)
+                Case Else
+                    ImageList.Draw(e.Graphics, ItemRect.Left, ItemRect.Top + 1, ComboItm.ImageIndex)
+                    e.Graphics.DrawString(ComboItm.Text, e.Font, New SolidBrush(e.ForeColor), ItemRect.Left + ImageSize.Width + 2, ItemRect.Top)
+            End Select
+
+        Catch ex As Exception
+            Select Case e.Index
+                Case -1
+                    e.Graphics.DrawString(Text, e.Font, New SolidBrush(e.ForeColor), ItemRect.Left, ItemRect.Top)
+                Case Else
+                    e.Graphics.DrawString(Items(e.Index).ToString(), e.Font, New SolidBrush(e.ForeColor), ItemRect.Left, ItemRect.Top)
+            End Select
+        End Try
+
+        MyBase.OnDrawItem(e)
+
+    End Sub
+
+End Class

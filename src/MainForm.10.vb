@@ -1,0 +1,396 @@
+Imports System.IO
+Imports App.Configuration
+Imports App.Imaging.Cache
+
+Partial Public Class MainForm
+    Inherits Form
+
+    Private Sub LoadChannelDetails(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LV_Channel.SelectedIndexChanged
+        'Detailansicht
+        For index As Integer = 0 To LV_Channel.SelectedIndices.Count - 1
+            LoadChannel(LV_Channel.SelectedItems.Item(0).Text, LV_Channel.SelectedItems.Item(0).Tag)
+
+            TB_Name.Text = S_Name
+            TB_Provider.Text = S_Provider
+            TB_ServiceType.Text = S_ServiceType
+            TB_ServiceID.Text = S_ServiceID
+            TB_ServiceIndex.Text = S_ServiceIndex
+            TB_Reference.Text = S_Reference
+
+            Select Case F_Keep
+                Case "0"
+                    CB_Keep.Checked = True
+                Case Else
+                    CB_Keep.Checked = False
+            End Select
+
+            Select Case F_Hide
+                Case "0"
+                    CB_Hide.Checked = True
+                Case Else
+                    CB_Hide.Checked = False
+            End Select
+
+            Select Case F_PMT
+                Case "0"
+                    PmtCheckBox.Checked = True
+                Case Else
+                    PmtCheckBox.Checked = False
+            End Select
+
+            TB_TransponderID.Text = T_TransponderID
+            TB_NetworkID.Text = T_NetworkID
+            TB_Namespace.Text = LongToHex(T_Namespace)
+            TB_Frequency.Text = T_Frequency
+            TB_Other.Text = T_Other
+
+            TB_VideoPid.Text = P_Video
+            TB_AudioPid.Text = P_Audio
+            TB_TeletextPid.Text = P_Teletext
+            TB_PCRPid.Text = P_PCR
+            TB_AC3Pid.Text = P_AC3
+            TB_BitstreamDelay.Text = P_Bitstream
+            TB_PCMDelay.Text = P_PCMDelay
+
+            RefreshPiconSizes()
+        Next
+    End Sub
+
+    Private Sub OnProviderSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CB_Provider.SelectedIndexChanged
+        If WorkingUpdate = True Then
+            CB_Provider.SelectedIndex = ComboSelect
+        Else
+            ComboSelect = CB_Provider.SelectedIndex
+            RefreshChannels(CB_Provider.SelectedItem)
+        End If
+    End Sub
+
+    Private Sub TogglePidsTab(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PmtCheckBox.CheckedChanged
+        If PmtCheckBox.Checked = True Then
+            If TP_Details.TabPages.Contains(PidsTab) = False Then TP_Details.TabPages.Add(PidsTab)
+        Else
+            TP_Details.TabPages.Remove(PidsTab)
+        End If
+    End Sub
+
+    Private Sub PiconReferenceClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P_ToName.Click
+        ProcessPiconFile(P_PiconReference.Tag, "")
+    End Sub
+
+    Private Sub PiconNameClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P_ToReference.Click
+        ProcessPiconFile(P_PiconName.Tag, AppResources.NAMETYPE)
+    End Sub
+
+    Private Sub NameMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        HandlePiconMouseUp(e, AppResources.NAMETYPE, AppResources.TRANSPARENT, S_Name)
+    End Sub
+
+    Private Sub NameMouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        HandlePiconMouseUp(e, AppResources.NAMETYPE, AppResources.BLACK, S_Name)
+    End Sub
+
+    Private Sub NameMouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        HandlePiconMouseUp(e, AppResources.NAMETYPE, AppResources.WHITEALPHA, S_Name)
+    End Sub
+
+    Private Sub ReferenceMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        HandlePiconMouseUp(e, "", AppResources.TRANSPARENT, S_Reference)
+    End Sub
+
+    Private Sub ReferenceMouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        HandlePiconMouseUp(e, "", AppResources.BLACK, S_Reference)
+    End Sub
+
+    Private Sub ReferenceMouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        HandlePiconMouseUp(e, "", AppResources.WHITEALPHA, S_Reference)
+    End Sub
+
+    Private Sub ChannelSelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_Save.Click
+        Dim Selected As Integer = -1
+        For index As Integer = 0 To LV_Channel.SelectedIndices.Count - 1
+            Selected = LV_Channel.SelectedIndices(0)
+        Next
+        If Not Selected = -1 Then
+            ApplyChannelEdit(LV_Channel.SelectedItems.Item(0).Text, LV_Channel.SelectedItems.Item(0).Tag)
+        End If
+    End Sub
+
+    Private Sub OpenSourceFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_OpenLocal.Click
+        With F_Open
+            .Title = Language.GetString("title.open")
+            .InitialDirectory = Application.StartupPath
+            .Filter = "Bouquets TV|*.tv|Bouquets Radio|*.radio"
+            .FileName = ""
+            Select Case SettingsAccess.Settings.mainservice
+                Case "TV" : .FilterIndex = 1
+                Case "Radio" : .FilterIndex = 2
+            End Select
+            Select Case .ShowDialog()
+                Case Windows.Forms.DialogResult.OK
+                    Select Case .FilterIndex
+                        Case 1 : BoxType = "TV"
+                        Case 2 : BoxType = "Radio"
+                    End Select
+                    SettingsAccess.Settings.lastsourcefile = .FileName
+                    SettingsAccess.Settings.lastprofil = "local"
+                    OpenProfile(SettingsAccess.Settings.lastsourcefile, False)
+                    Me.Text = "PiconManager " + Language.GetString("local")
+            End Select
+        End With
+    End Sub
+
+    Public Sub OnProfileItemClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        ImportFromFtp(DirectCast(sender, ToolStripMenuItem).Text)
+    End Sub
+
+    Private Sub RunProgressForLastProfile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_Save.Click
+        If SettingsAccess.Settings.lastprofil = "local" Then
+            AppServices.Forms.FormProgress.SelectType = ""
+            AppServices.Forms.FormProgress.ShowDialog()
+        Else
+            AppServices.Forms.FormProgress.SelectType = ""
+            AppServices.Forms.FormProgress.ShowDialog()
+        End If
+    End Sub
+
+    Private Sub SaveSourceFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_SaveAsLocal.Click
+        With F_Save
+            .Title = Language.GetString("title.save")
+            .InitialDirectory = Application.StartupPath
+            .Filter = "Bouquets TV|*.tv|Bouquets Radio|*.radio"
+            Select Case SettingsAccess.Settings.mainservice
+                Case "TV" : .FilterIndex = 1
+                Case "Radio" : .FilterIndex = 2
+            End Select
+            Select Case .FilterIndex
+                Case 1 : .FileName = ""
+                Case Else : .FileName = ""
+            End Select
+            Select Case .ShowDialog()
+                Case Windows.Forms.DialogResult.OK
+                    Profile = SettingsAccess.Settings.profile
+                    AppServices.Forms.FormProgress.SelectType = ""
+                    AppServices.Forms.FormProgress.ShowDialog()
+            End Select
+        End With
+    End Sub
+
+    Public Sub SelectProfileFromMenu(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        AppServices.Forms.FormProgress.SelectType = ""
+        Profile = DirectCast(sender, ToolStripMenuItem).Text
+        AppServices.Forms.FormProgress.ShowDialog()
+    End Sub
+
+    Private Sub ShowSelectForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_ExportLocal.Click
+        AppServices.Forms.FormSelect.SelectType = ""
+        AppServices.Forms.FormSelect.ShowDialog()
+    End Sub
+
+    Public Sub SelectMenuItemAndShowForm(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        LoadNetworkProfile(DirectCast(sender, ToolStripMenuItem).Text)
+        AppServices.Forms.FormSelect.SelectType = ""
+        AppServices.Forms.FormSelect.ShowDialog()
+    End Sub
+
+    Private Sub ImportAndSelect(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_ImportLocal.Click
+        Select Case F_Import.ShowDialog()
+            Case Windows.Forms.DialogResult.OK
+                AppServices.Forms.FormSelect.SelectType = ""
+                Select Case AppServices.Forms.FormSelect.ShowDialog
+                End Select
+        End Select
+    End Sub
+
+    Public Sub OpenSelectFromMenu(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        LoadNetworkProfile(DirectCast(sender, ToolStripMenuItem).Text)
+        AppServices.Forms.FormSelect.SelectType = ""
+        AppServices.Forms.FormSelect.ShowDialog()
+    End Sub
+
+    Private Sub ShowSelectFormSatellite(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_CheckPicons.Click
+        AppServices.Forms.FormSelect.SelectType = ""
+        AppServices.Forms.FormSelect.ShowDialog()
+    End Sub
+
+    Private Sub ShowSelectFormCable(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_CheckUnusedPicons.Click
+        AppServices.Forms.FormSelect.SelectType = ""
+        AppServices.Forms.FormSelect.ShowDialog()
+    End Sub
+
+    Private Sub ShowSelectFormTerrestrial(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_RestoreUnusedPicons.Click
+        AppServices.Forms.FormSelect.SelectType = ""
+        AppServices.Forms.FormSelect.ShowDialog()
+    End Sub
+
+    Private Sub ShowSelectFormRadio(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_DeleteUnusedPicons.Click
+        AppServices.Forms.FormSelect.SelectType = ""
+        AppServices.Forms.FormSelect.ShowDialog()
+    End Sub
+
+    Private Sub ShowSelectFormData(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_CheckSymlinks.Click
+        AppServices.Forms.FormSelect.SelectType = ""
+        AppServices.Forms.FormSelect.ShowDialog()
+    End Sub
+
+    Private Sub ShowSelectFormOther(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_CreatePicons.Click
+        AppServices.Forms.FormSelect.SelectType = ""
+        AppServices.Forms.FormSelect.ShowDialog()
+    End Sub
+
+    Private Sub ShowConvertForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_ConvertPicons.Click
+        AppServices.Forms.FormConvert.ShowDialog()
+    End Sub
+
+    Private Sub ShowBouquetForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_BouquetSort.Click
+        AppServices.Forms.FormBouquet.ShowDialog()
+    End Sub
+
+    Private Sub ShowFormatForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_FormatChange.Click
+        AppServices.Forms.FormFormat.ShowDialog()
+    End Sub
+
+    Private Sub HideWindowFadeOut(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_SettingEdit.Click
+        ShowForm = "Settings"
+        TI_FadeOut.Enabled = True
+    End Sub
+
+    Private Sub ResetSettingsAndRestart(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_SettingDelete.Click
+        SettingsAccess.Settings.Reset()
+        SettingsAccess.Settings.settingreset = True
+        SettingsAccess.Settings.Save()
+        MsgBox(Language.GetString("mi.settingdelete.message").Replace(vbNewLine, ""), MsgBoxStyle.Information, Language.GetString("mi.settingdelete.title"))
+        Application.Restart()
+    End Sub
+
+    Private Sub ImportSettingsFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_SettingImport.Click
+        With S_Open
+            .Title = Language.GetString("mi.settingimport.title")
+            .InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) + "\"
+            .Filter = Language.GetString("backup") + "|*.config"
+            .FileName = Language.GetString("backup") + ".config"
+            Select Case .ShowDialog()
+                Case Windows.Forms.DialogResult.OK
+                    Dim config As System.Configuration.Configuration = System.Configuration.ConfigurationManager.OpenExeConfiguration(System.Configuration.ConfigurationUserLevel.PerUserRoamingAndLocal)
+                    Dim dates As String = config.FilePath
+                    Dim Protect As String = DecryptFileToXml(.FileName, "SETTINGS_BACKUP_KEY", 16)
+                    File.Copy(Protect, dates, True)
+                    If File.Exists(Protect) = True Then File.Delete(Protect)
+                    MsgBox(Language.GetString("").Replace(vbNewLine, ""), MsgBoxStyle.Information, Language.GetString("mi.settingimport.title"))
+                    Application.Restart()
+            End Select
+        End With
+    End Sub
+
+    Private Sub ExportSettingsFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_SettingExport.Click
+        With S_Save
+            .Title = Language.GetString("mi.settingexport.title")
+            .InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) + "\"
+            .Filter = Language.GetString("backup") + "|*.config"
+            .FileName = Language.GetString("backup") + ".config"
+            Select Case .ShowDialog()
+                Case Windows.Forms.DialogResult.OK
+                    Dim config As System.Configuration.Configuration = System.Configuration.ConfigurationManager.OpenExeConfiguration(System.Configuration.ConfigurationUserLevel.PerUserRoamingAndLocal)
+                    Dim dates As String = EncryptFile(config.FilePath, "SETTINGS_BACKUP_KEY", 16)
+                    File.Copy(dates, .FileName, True)
+                    If File.Exists(dates) = True Then File.Delete(dates)
+                    MsgBox(Language.GetString("").Replace(vbNewLine, ""), MsgBoxStyle.Information, Language.GetString("mi.settingexport.title"))
+            End Select
+        End With
+    End Sub
+
+    Private Sub CloseClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_Close.Click
+        Me.Close()
+    End Sub
+
+    Private Sub HideWindowFadeOutOnClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_About.Click
+        ShowForm = "About"
+        TI_FadeOut.Enabled = True
+    End Sub
+
+    Private Sub SelectPiconFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_Add.Click
+        With F_Open
+            .Title = Language.GetString("add.title")
+            .InitialDirectory = SettingsAccess.Settings.piconpath
+            .Filter = "PNG-Bild|*.png"
+            .FileName = ""
+            Select Case .ShowDialog()
+                Case Windows.Forms.DialogResult.OK
+                    ImportPicture(.FileName, PiconStyle, PiconType, False)
+            End Select
+        End With
+    End Sub
+
+    Private Sub SelectPiconFileAndStore(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_AddLink.Click
+        With F_Open
+            .Title = Language.GetString("add.title")
+            .InitialDirectory = SettingsAccess.Settings.piconpath
+            .Filter = "PNG-Bild|*.png"
+            .FileName = ""
+            Select Case .ShowDialog()
+                Case Windows.Forms.DialogResult.OK
+                    ImportPicture(.FileName, PiconStyle, PiconType, True)
+            End Select
+        End With
+    End Sub
+
+    Private Sub ApplyPicon(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_Delete.Click
+        Dim DeleteToRestore As String = String.Empty
+        Select Case PiconType
+            Case AppResources.NAMETYPE
+                DeleteToRestore = S_Name
+            Case ""
+                DeleteToRestore = S_Reference
+        End Select
+        RemovePicture(DeleteToRestore, PiconStyle, PiconType)
+    End Sub
+
+    Private Sub CompleteFadeIn(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CM_Show.Click
+        Select Case Me.Opacity
+            Case 1
+                ShowForm = ""
+                TI_FadeOut.Enabled = True
+            Case Else
+                ShowForm = "Main"
+                TI_FadeIn.Enabled = True
+        End Select
+    End Sub
+
+    Private Sub StartFadeOutOnDeactivate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CM_Options.Click
+        ShowForm = "Main"
+        TI_FadeOut.Enabled = True
+    End Sub
+
+    Private Sub ExitClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CM_Close.Click
+        Me.Close()
+    End Sub
+
+    Private Sub ExpandHeightStep(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TI_Open.Tick
+        Me.Height = Me.Height + 20
+        Select Case Me.Height
+            Case Is >= 7340 : Me.Height = 7340 : TI_Open.Enabled = False
+        End Select
+    End Sub
+
+    Private Sub RestoreWindowHeight(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TI_Close.Tick
+        If SettingsAccess.Settings.formeffect = True Then
+            Me.Height = Me.Height - 20
+        Else : Me.Height = 51 + SystemInformation.CaptionHeight
+        End If
+        Select Case Me.Height
+            Case Is <= 51 + SystemInformation.CaptionHeight : Me.Height = 51 + SystemInformation.CaptionHeight : TI_Close.Enabled = False : LoadServiceData(SettingsAccess.Settings.lastsourcefile, True)
+        End Select
+    End Sub
+
+    Private Sub FadeInWindow(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TI_FadeIn.Tick
+        CM_Show.Text = Language.GetString("cm.hide")
+        CM_Show.Image = AppResources.Hide
+        Me.Activate()
+        If SettingsAccess.Settings.formeffect = True Then
+            Me.Opacity += 0.05
+        Else : Me.Opacity = 1
+        End If
+        Select Case Me.Opacity
+            Case 1 : TI_FadeIn.Enabled = False
+        End Select
+    End Sub
+End Class

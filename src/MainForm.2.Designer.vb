@@ -1,0 +1,54 @@
+Partial Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents IL_MiniPicons As System.Windows.Forms.ImageList
+    Friend WithEvents LV_Channel As System.Windows.Forms.ListView
+    Friend WithEvents P_PiconName As System.Windows.Forms.PictureBox
+    Friend WithEvents P_PiconReference As System.Windows.Forms.PictureBox
+    Friend WithEvents LB_PiconName As System.Windows.Forms.Label
+    Friend WithEvents LB_PiconReference As System.Windows.Forms.Label
+    Friend WithEvents CB_Provider As System.Windows.Forms.ComboBox
+    Friend WithEvents P_HDNameCheck As System.Windows.Forms.PictureBox
+    Friend WithEvents P_SDNameCheck As System.Windows.Forms.PictureBox
+    Friend WithEvents P_3DNameCheck As System.Windows.Forms.PictureBox
+    Friend WithEvents P_3DReferenceCheck As System.Windows.Forms.PictureBox
+    Friend WithEvents P_SDReferenceCheck As System.Windows.Forms.PictureBox
+    Friend WithEvents P_HDReferenceCheck As System.Windows.Forms.PictureBox
+    Friend WithEvents TT_Details As System.Windows.Forms.ToolTip
+    Friend WithEvents P_ToReference As System.Windows.Forms.PictureBox
+    Friend WithEvents GB_BlackLine As System.Windows.Forms.GroupBox
+    Friend WithEvents B_Save As System.Windows.Forms.Button
+    Friend WithEvents CM_Tray As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents NI_Tray As System.Windows.Forms.NotifyIcon
+    Friend WithEvents CM_Close As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TP_Transponder As System.Windows.Forms.TabPage
+    Friend WithEvents TP_Service As System.Windows.Forms.TabPage
+    Friend WithEvents LB_Name As System.Windows.Forms.Label
+    Friend WithEvents TB_ServiceIndex As System.Windows.Forms.TextBox
+    Friend WithEvents TB_ServiceID As System.Windows.Forms.TextBox
+    Friend WithEvents TB_ServiceType As System.Windows.Forms.TextBox
+    Friend WithEvents TB_Provider As System.Windows.Forms.TextBox
+    Friend WithEvents TB_Name As System.Windows.Forms.TextBox
+    Friend WithEvents LB_Provider As System.Windows.Forms.Label
+    Friend WithEvents LB_ServiceType As System.Windows.Forms.Label
+    Friend WithEvents LB_ServiceID As System.Windows.Forms.Label
+    Friend WithEvents LB_ServiceIndex As System.Windows.Forms.Label
+    Friend WithEvents CB_Keep As System.Windows.Forms.CheckBox
+    Friend WithEvents CB_Hide As System.Windows.Forms.CheckBox
+    Friend WithEvents PmtCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents TP_Details As System.Windows.Forms.TabControl
+    Friend WithEvents LB_TransponderID As System.Windows.Forms.Label
+    Friend WithEvents TB_Other As System.Windows.Forms.TextBox
+    Friend WithEvents TB_Frequency As System.Windows.Forms.TextBox
+    Friend WithEvents TB_Namespace As System.Windows.Forms.TextBox
+    Friend WithEvents TB_NetworkID As System.Windows.Forms.TextBox
+    Friend WithEvents TB_TransponderID As System.Windows.Forms.TextBox
+    Friend WithEvents LB_NetworkID As System.Windows.Forms.Label
+    Friend WithEvents LB_Namespace As System.Windows.Forms.Label
+    Friend WithEvents LB_Frequency As System.Windows.Forms.Label
+    Friend WithEvents LB_Other As System.Windows.Forms.Label
+    Friend WithEvents PidsTab As System.Windows.Forms.TabPage
+    Friend WithEvents LB_Teletext As System.Windows.Forms.Label
+    Friend WithEvents Ac3Label As System.Windows.Forms.Label
+    Friend WithEvents LB_Video As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,376 @@
+Imports System.IO
+Imports System.Text
+Imports System.Xml
+Imports System.Resources
+Imports System.Security.Cryptography
+Imports System.Reflection
+Imports App.Configuration
+Imports App.Imaging.Cache
+
+Partial Public Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    Dim T_TransponderType As String
+    Dim T_Namespace As String
+    Dim T_TransponderID As String
+    Dim T_NetworkID As String
+    Dim T_Frequency As String
+    Dim T_Modulation As String
+    Dim T_Symbolrate As String
+    Dim T_Inversion As String
+    Dim T_Fec As String
+    Dim T_Flags As String
+    Dim T_Polarisation As String
+    Dim T_OrbitalPosition As String
+    Dim T_System As String
+    Dim T_Rolloff As String
+    Dim T_Pilot As String
+    Dim T_DVBS2 As Boolean
+    Dim T_Bandwidth As String
+    Dim T_CodeRateHP As String
+    Dim T_CodeRateLP As String
+    Dim T_TransmissionMode As String
+    Dim T_GuardInterval As String
+    Dim T_Hierarchy As String
+    Dim S_ServiceID As String
+    Dim S_Namespace As String
+    Dim S_TransponderID As String
+    Dim S_NetworkID As String
+    Dim S_ServiceType As String
+    Dim S_ServiceIndex As String
+    Dim S_Provider As String
+    Public P_Video As Integer
+    Public P_Audio As Integer
+    Public P_Teletext As Integer
+    Public P_PCR As Integer
+    Public P_AC3 As Integer
+    Public P_Bitstream As Integer
+    Public P_PCMDelay As Integer
+    Public F_Keep As Integer
+    Public F_Hide As Integer
+    Public F_PMT As Integer
+    Public F_Other As String
+    Dim tmpBonquetList As List(Of String)
+    Dim tmpBonquetIndexList As List(Of String)
+    Dim B_Name As String
+    Dim B_ServiceIndex As String
+    Dim B_Flags As String
+    Dim B_ServiceType As String
+    Dim B_ServiceID As String
+    Dim B_TransponderID As String
+    Dim B_NetworkID As String
+    Dim B_Namespace As String
+    Dim B_ChannelName As String
+    Dim B_FileName As String
+    Dim BI_FileName As String
+    Dim BI_Path As String
+    Public ChannelData As DataSet
+    Public ServiceData As DataSet
+    Public BouquetData As DataSet
+    Public ServiceInfo As DataSet
+    Dim LineNumber As Integer
+    Dim Save As String
+    Dim TVIndex As Integer
+    Dim RadioIndex As Integer
+
+    Public Sub WriteChannelFile(ByVal myfile As String)
+        Try
+            Dim S_XMLWriter As New XmlTextWriter(myfile, System.Text.Encoding.UTF8)
+            S_XMLWriter.WriteStartDocument()
+            S_XMLWriter.WriteStartElement("push")
+            S_XMLWriter.WriteStartElement("pop")
+            S_XMLWriter.WriteAttributeString("filename", myfile)
+            S_XMLWriter.WriteAttributeString("oldsource", ComputeFileMd5(SettingsAccess.Settings.lastsourcefile))
+            S_XMLWriter.WriteAttributeString("sourcetype", tmpType)
+            S_XMLWriter.WriteAttributeString("createtime", Date.Now)
+            S_XMLWriter.WriteEndElement()
+            For i = 0 To tmpTransponderList.Count - 1
+                If i Mod 2 = 0 AndAlso i < tmpTransponderList.Count - 1 Then
+                    Dim tmp As String = tmpTransponderList(i) & ";" & tmpTransponderList(i + 1)
+                    ImportTransponder(tmp.Split(":"))
+                    Select Case T_TransponderType
+                        Case "s"
+                            S_XMLWriter.WriteStartElement("sat")
+                            S_XMLWriter.WriteAttributeString("sourcetype", T_TransponderType)
+                            S_XMLWriter.WriteAttributeString("namespace", T_Namespace.ToUpper)
+                            S_XMLWriter.WriteAttributeString("transponder_id", T_TransponderID.ToUpper)
+                            S_XMLWriter.WriteAttributeString("network_id", T_NetworkID.ToUpper)
+                            S_XMLWriter.WriteAttributeString("frequency", T_Frequency)
+                            S_XMLWriter.WriteAttributeString("symbols_rate", T_Symbolrate)
+                            S_XMLWriter.WriteAttributeString("polarisation", T_Polarisation)
+                            S_XMLWriter.WriteAttributeString("fec", T_Fec)
+                            S_XMLWriter.WriteAttributeString("orbital_position", T_OrbitalPosition)
+                            S_XMLWriter.WriteAttributeString("inversion", T_Inversion)
+                            S_XMLWriter.WriteAttributeString("flags", T_Flags)
+                            If T_DVBS2 = True Then
+                                S_XMLWriter.WriteAttributeString("dvbs2", "0")
+                                S_XMLWriter.WriteAttributeString("system", T_System)
+                                S_XMLWriter.WriteAttributeString("modulation", T_Modulation)
+                                S_XMLWriter.WriteAttributeString("rolloff", T_Rolloff)
+                                S_XMLWriter.WriteAttributeString("pilot", T_Pilot)
+                            Else
+                                S_XMLWriter.WriteAttributeString("dvbs2", "1")
+                            End If
+                            S_XMLWriter.WriteEndElement()
+                        Case "c"
+                            S_XMLWriter.WriteStartElement("cab")
+                            S_XMLWriter.WriteAttributeString("sourcetype", T_TransponderType)
+                            S_XMLWriter.WriteAttributeString("namespace", T_Namespace.ToUpper)
+                            S_XMLWriter.WriteAttributeString("transponder_id", T_TransponderID.ToUpper)
+                            S_XMLWriter.WriteAttributeString("network_id", T_NetworkID.ToUpper)
+                            S_XMLWriter.WriteAttributeString("frequency", T_Frequency)
+                            S_XMLWriter.WriteAttributeString("symbols_rate", T_Symbolrate)
+                            S_XMLWriter.WriteAttributeString("inversion", T_Inversion)
+                            S_XMLWriter.WriteAttributeString("modulation", T_Modulation)
+                            S_XMLWriter.WriteAttributeString("fec", T_Fec)
+                            S_XMLWriter.WriteAttributeString("flags", T_Flags)
+                            S_XMLWriter.WriteEndElement()
+                        Case "t"
+                            S_XMLWriter.WriteStartElement("ter")
+                            S_XMLWriter.WriteAttributeString("sourcetype", T_TransponderType)
+                            S_XMLWriter.WriteAttributeString("namespace", T_Namespace.ToUpper)
+                            S_XMLWriter.WriteAttributeString("transponder_id", T_TransponderID.ToUpper)
+                            S_XMLWriter.WriteAttributeString("network_id", T_NetworkID.ToUpper)
+                            S_XMLWriter.WriteAttributeString("frequency", T_Frequency)
+                            S_XMLWriter.WriteAttributeString("bandwidth", T_Bandwidth)
+                            S_XMLWriter.WriteAttributeString("code_rate_hp", T_CodeRateHP)
+                            S_XMLWriter.WriteAttributeString("code_rate_lp", T_CodeRateLP)
+                            S_XMLWriter.WriteAttributeString("modulation", T_Modulation)
+                            S_XMLWriter.WriteAttributeString("transmission_mode", T_TransmissionMode)
+                            S_XMLWriter.WriteAttributeString("guard_interval", T_GuardInterval)
+                            S_XMLWriter.WriteAttributeString("hierarchy", T_Hierarchy)
+                            S_XMLWriter.WriteAttributeString("inversion", T_Inversion)
+                            S_XMLWriter.WriteAttributeString("flags", T_Flags)
+                            S_XMLWriter.WriteEndElement()
+                    End Select
+                End If
+            Next
+            For i = 0 To tmpServiceList.Count - 1
+                If i Mod 3 = 0 Then
+                    If tmpServiceList(i + 1).Contains("&") Then
+                        tmpServiceList(i + 1) = tmpServiceList(i + 1)
+                    End If
+                    S_XMLWriter.WriteStartElement("service")
+                    S_XMLWriter.WriteAttributeString("key", tmpServiceList(i + 1))
+                    ImportService(tmpServiceList(i).Split(":"))
+                    S_XMLWriter.WriteAttributeString("service_id", S_ServiceID.ToUpper)
+                    S_XMLWriter.WriteAttributeString("namespace", S_Namespace.ToUpper)
+                    S_XMLWriter.WriteAttributeString("transponder_id", S_TransponderID.ToUpper)
+                    S_XMLWriter.WriteAttributeString("network_id", S_NetworkID.ToUpper)
+                    S_XMLWriter.WriteAttributeString("service_type", S_ServiceType)
+                    S_XMLWriter.WriteAttributeString("service_index", S_ServiceIndex)
+                    ImportServiceFlags(tmpServiceList(i + 2).Split(","))
+                    S_XMLWriter.WriteAttributeString("provider", S_Provider)
+                    S_XMLWriter.WriteAttributeString("keep", F_Keep)
+                    S_XMLWriter.WriteAttributeString("hide", F_Hide)
+                    S_XMLWriter.WriteAttributeString("pmt", F_PMT)
+                    S_XMLWriter.WriteAttributeString("video", P_Video)
+                    S_XMLWriter.WriteAttributeString("audio", P_Audio)
+                    S_XMLWriter.WriteAttributeString("teletext", P_Teletext)
+                    S_XMLWriter.WriteAttributeString("pcr", P_PCR)
+                    S_XMLWriter.WriteAttributeString("ac3", P_AC3)
+                    S_XMLWriter.WriteAttributeString("bitstream", P_Bitstream)
+                    S_XMLWriter.WriteAttributeString("pcmdelay", P_PCMDelay)
+                    S_XMLWriter.WriteAttributeString("otherflags", F_Other)
+                    S_XMLWriter.WriteAttributeString("provider", "1")
+                    S_XMLWriter.WriteEndElement()
+                End If
+            Next
+            S_XMLWriter.WriteEndElement()
+            S_XMLWriter.Close()
+        Catch ex As Exception
+            WriteErrorLog("Error: ", ex.ToString)
+            MsgBox(Language.GetString("channelerror"), MsgBoxStyle.Critical, Language.GetString("error"))
+            File.Delete(myfile)
+            Environment.Exit(0)
+        End Try
+    End Sub
+
+    Public Sub WriteBouquetFile(ByVal myfile As String)
+        Try
+            TVIndex = 0
+            RadioIndex = 0
+            Dim B_XMLWriter As New XmlTextWriter(myfile, System.Text.Encoding.UTF8)
+            B_XMLWriter.WriteStartDocument()
+            B_XMLWriter.WriteStartElement("push")
+            If tmpBonquetIndexList.Count <= 0 Then
+            ElseIf tmpBonquetIndexList(0).Contains(";") Then
+                ImportBouquetIndex(tmpBonquetIndexList(0).Split(":"))
+                B_XMLWriter.WriteStartElement("bouquet")
+                B_XMLWriter.WriteAttributeString("path", BI_Path)
+                B_XMLWriter.WriteEndElement()
+            End If
+            For i = 0 To tmpBonquetIndexList.Count - 1
+                If tmpBonquetIndexList(i).Contains(";") Then
+                    ImportBouquetIndex(tmpBonquetIndexList(i).Split(":"))
+                Else
+                    BI_FileName = tmpBonquetIndexList(i)
+                End If
+                B_XMLWriter.WriteStartElement("index")
+                B_XMLWriter.WriteAttributeString("key", BI_FileName)
+                If tmpBonquetIndexList(i).Contains("userbouquet") = True Then
+                    B_XMLWriter.WriteAttributeString("index", TVIndex)
+                    B_XMLWriter.WriteAttributeString("sourcetype", "tv")
+                    TVIndex = TVIndex + 1
+                ElseIf tmpBonquetIndexList(i).Contains("radiobouquet") = True Then
+                    B_XMLWriter.WriteAttributeString("index", RadioIndex)
+                    B_XMLWriter.WriteAttributeString("sourcetype", "radio")
+                    RadioIndex = RadioIndex + 1
+                End If
+                B_XMLWriter.WriteEndElement()
+            Next
+            For i = 0 To tmpBonquetList.Count - 1
+                ImportBouquetChannel(tmpBonquetList(i).Split(":"))
+                B_XMLWriter.WriteStartElement("newchannel")
+                B_XMLWriter.WriteAttributeString("key", B_Name)
+                B_XMLWriter.WriteAttributeString("path", B_ServiceIndex)
+                B_XMLWriter.WriteAttributeString("flags", B_Flags)
+                B_XMLWriter.WriteAttributeString("type", B_ServiceType)
+                B_XMLWriter.WriteAttributeString("sid", B_ServiceID.ToUpper)
+                B_XMLWriter.WriteAttributeString("tsid", B_TransponderID.ToUpper)
+                B_XMLWriter.WriteAttributeString("onid", B_NetworkID.ToUpper)
+                B_XMLWriter.WriteAttributeString("namespace", B_Namespace.ToUpper)
+                B_XMLWriter.WriteAttributeString("name", B_ChannelName)
+                B_XMLWriter.WriteAttributeString("filename", B_FileName)
+                B_XMLWriter.WriteEndElement()
+            Next
+            B_XMLWriter.WriteEndElement()
+            B_XMLWriter.Close()
+        Catch ex As Exception
+            WriteErrorLog("Error: ", ex.ToString)
+            MsgBox(Language.GetString("bouquetserror"), MsgBoxStyle.Critical, Language.GetString("error"))
+            File.Delete(myfile)
+            Environment.Exit(0)
+        End Try
+    End Sub
+
+    Public Sub LoadServiceData(ByVal myfile As String, ByVal showcall As Boolean)
+        Try
+            Me.ST_Status.Text = Language.GetString("StartUpXMLLoad")
+            Application.DoEvents()
+            If showcall = True Then
+                Me.ST_ProgressBar.Value = 0
+                ST_Menu.Refresh()
+                Me.ServiceData.Reset()
+                Me.ServiceInfo.Reset()
+                Me.BouquetData.Reset()
+                Me.ChannelData.Reset()
+            End If
+            Dim servicepath As String = SettingsAccess.Settings.servicepath & "\" & ComputeFileMd5(myfile) & "\"
+            Me.ServiceData.ReadXml(servicepath & "lamedb.xml")
+            SettingsAccess.Settings.lastservicefile = servicepath & "lamedb.xml"
+            IO.File.SetLastAccessTime(servicepath & "lamedb.xml", Date.Now)
+            Me.BouquetData.ReadXmlSchema(New StringReader(AppResources.bouquetschema))
+            Me.BouquetData.ReadXml(servicepath & "bougetsdata.xml")
+            SettingsAccess.Settings.lastbonquetfile = servicepath & "bougetsdata.xml"
+            IO.File.SetLastAccessTime(servicepath & "bougetsdata.xml", Date.Now)
+            SettingsAccess.Settings.Save()
+            Me.ChannelData = Me.ServiceData.Copy
+            Me.ServiceInfo = Me.ServiceData.Copy
+            Me.ChannelData.CaseSensitive = True
+            Me.ServiceData.CaseSensitive = True
+            Me.BouquetData.CaseSensitive = True
+            Me.ServiceInfo.CaseSensitive = True
+            LoadServices()
+            If SettingsAccess.Settings.formeffect = True Then
+                Me.TI_Open.Enabled = True
+            Else
+                Me.Height = 475
+            End If
+            If Me.CB_Provider.Items.Count > 0 Then
+                Me.CB_Provider.SelectedIndex = 0
+            Else
+                Me.TI_Open.Enabled = False
+                Me.Height = 75
+                If SettingsAccess.Settings.showtype = "TV" Then
+                    Me.ST_Status.Text = Language.GetString("notvchannels")
+                ElseIf SettingsAccess.Settings.showtype = "Radio" Then
+                    Me.ST_Status.Text = Language.GetString("noradiochannels")
+                End If
+            End If
+            If Me.LV_Channel.Items.Count > 1 Then
+                Me.LV_Channel.Items(0).Selected = True
+            End If
+            Me.MI_Save.Enabled = True
+            Me.MI_SaveAs.Enabled = True
+            Me.MI_Functions.Enabled = True
+        Catch ex As Exception
+            WriteErrorLog("Error: ", ex.ToString)
+            MsgBox(Language.GetString("XMLerror"), MsgBoxStyle.Critical, Language.GetString("error"))
+            Directory.Delete(SettingsAccess.Settings.servicepath & "\" & ComputeFileMd5(myfile) & "\", True)
+            Environment.Exit(0)
+        End Try
+    End Sub
+
+    Public Sub OpenProfile(ByVal myfile As String, Optional ByVal showcall As Boolean = False)
+        Me.tmpBonquetList.Clear()
+        Me.LineNumber = 0
+
+        Me.ST_Status.Text = Language.GetString("StartConfig")
+        Application.DoEvents()
+
+        Dim savepath As String = SettingsAccess.Settings.servicepath & "\" & ComputeFileMd5(myfile) & "\"
+
+        Dim dir0 As Boolean = Directory.Exists(savepath)
+        If dir0 = False Then Directory.CreateDirectory(savepath)
+        If SettingsAccess.Settings.lastprofil = "doNothing" Then
+            File.Copy(myfile, savepath & Path.GetFileName(myfile), True)
+        End If
+        Dim file0 As Boolean = File.Exists(savepath & "lastchannel")
+        If file0 = False Then
+            ParseServiceFile(myfile)
+            WriteChannelFile(savepath & "lastchannel")
+        End If
+        Dim front As Boolean = File.Exists(savepath & "lamedb.xml")
+        If front = False Then
+            For Each bouquetFile As String In Directory.GetFiles(Path.GetDirectoryName(myfile))
+                If bouquetFile.EndsWith("userbouquet") Or bouquetFile.EndsWith("radiobouquet.") And Not bouquetFile.EndsWith("readme.txt") Then
+                    If (Path.GetDirectoryName(bouquetFile) & "\") = savepath Then
+                    Else
+                        File.Copy(bouquetFile, savepath & Path.GetFileName(bouquetFile), True)
+                    End If
+                    ImportBouquetFile(bouquetFile)
+                End If
+            Next
+            WriteBouquetFile(savepath & "bougetsdata.xml")
+        End If
+        If Me.ServiceData.Tables.Count > 0 Then
+            Dim result As Microsoft.VisualBasic.MsgBoxResult = MsgBox(Language.GetString("messagenot"), MsgBoxStyle.OkCancel, Language.GetString("sourcenot"))
+            If result = MsgBoxResult.Ok Then
+                TI_Close.Enabled = True
+            End If
+        Else
+            LoadServiceData(myfile, showcall)
+        End If
+    End Sub
+
+    Public Sub LoadLanguage(ByVal FileName As String, ByVal myPassword As String, ByVal Size As Integer)
+        Try
+            Dim RijndaelAlg As New RijndaelManaged
+            Dim HashProvider As New MD5CryptoServiceProvider
+            Dim holHash As Byte() = HashProvider.ComputeHash(Encoding.UTF8.GetBytes(myPassword))
+            Dim holInput As New FileStream(FileName, FileMode.Open, FileAccess.Read, FileShare.Read)
+            Dim holTempFile As String = Path.GetTempFileName
+            Dim holOutput As New FileStream(holTempFile, FileMode.Create, FileAccess.Write, FileShare.None)
+            Dim holIV(Size - 1) As Byte
+            HashProvider.Clear()
+            holInput.Read(holIV, 0, Size)
+            RijndaelAlg.IV = holIV
+            RijndaelAlg.Key = holHash
+            Dim holDecryptor As CryptoStream = New CryptoStream(holInput, RijndaelAlg.CreateDecryptor, CryptoStreamMode.Read)
+            Dim holBuffer(holInput.Length - Size) As Byte
+            holDecryptor.Read(holBuffer, 0, holBuffer.Length)
+            holOutput.Write(holBuffer, 0, holBuffer.Length)
+            holOutput.Close()
+            holInput.Close()
+            holDecryptor.Close()
+            RijndaelAlg.Clear()
+            Language = New ResourceManager("PiconManager.R3", Assembly.LoadFile(holTempFile))
+        Catch ex As Exception
+            WriteErrorLog("Error: ", ex.ToString)
+            MsgBox("Error while decrypting database", MsgBoxStyle.Critical, "error")
+            Environment.Exit(0)
+        End Try
+    End Sub
+
+End Class

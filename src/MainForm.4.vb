@@ -1,0 +1,288 @@
+Imports System.Text.RegularExpressions
+Imports App.Configuration
+Imports App.Imaging.Cache
+
+Partial Public Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    Public Sub RefreshChannels(ByVal SelectedData As String)
+        Try
+            IL_MiniPicons.Images.Clear()
+            LV_Channel.Clear()
+            ChannelCount = 0
+            MaxChannels = 0
+
+            ServiceTypes.Clear()
+
+            ' Set the Image list sizes
+            If SettingsAccess.Settings.thumbnailsize.Width <> 0 Or SettingsAccess.Settings.thumbnailsize.Width = 0 Then
+                IL_MiniPicons.ImageSize = SettingsAccess.Settings.thumbnailsize
+            End If
+
+            ' Set Bindingsource to correct data
+            For i As Integer = 0 To ServiceData.Tables.Count - 1
+                If ServiceData.Tables(i).TableName = "" Then
+                    SortSource.DataSource = ServiceData.Tables(i)
+                End If
+            Next
+
+            ' Enable control to detect change on Bouquet box
+            WorkingUpdate = True
+
+            ' Start listing
+            Select Case SettingsAccess.Settings.showtype
+
+                ' #####################################################################################
+                '  Channels from the service list
+                ' #####################################################################################
+                Case ""
+
+                    If SettingsAccess.Settings.channelfilter Then
+
+                        TypeFilter = ""
+                        Dim TypeList As String() = SettingsAccess.Settings.servicetypes.Split(","c)
+                        For j As Integer = 0 To TypeList.Length - 1
+                            ServiceTypes.Add("" & TypeList(j) & "&")
+                        Next
+
+                        For i As Integer = 0 To ServiceTypes.Count - 1
+                            If i = ServiceTypes.Count - 1 Then
+                                TypeFilter &= ServiceTypes(i)
+                            Else
+                                TypeFilter &= ServiceTypes(i) & ""
+                            End If
+                        Next
+
+                        Select Case TypeFilter
+
+                            Case Else : TypeFilter = TypeFilter
+
+                        End Select
+
+                        SortSource.RemoveFilter()
+                        SortSource.Filter = "" & SelectedData & "&" & TypeFilter & "("
+
+                    Else
+
+                        SortSource.RemoveFilter()
+                        SortSource.Filter = "" & SelectedData & "&"
+
+                    End If
+
+                    MaxChannels = SortSource.Count
+                    ST_ProgressBar.Value = 0
+                    ST_ProgressBar.Maximum = MaxChannels
+
+                    For i As Integer = 0 To SortSource.Count - 1
+
+                        ' Start filling the Listview and Find the references
+                        Dim ListChannelname As String = SortSource(i).Item(0)
+                        Dim ChannelService As String = SortSource(i).Item(2)
+                        Dim ChannelProvider As String = SortSource(i).Item(3)
+                        Dim S_ChannelOrbital As String = SortSource(i).Item(4)
+                        Dim S_ChannelPolarisation As String = SortSource(i).Item(1)
+                        Dim S_ChannelType As String = SortSource(i).Item(5)
+
+                        S_Reference = BuildReferenceKey((S_ChannelType & ":" & S_ChannelPolarisation & ":" & ChannelProvider & ":" & S_ChannelOrbital & ":" & LongToHex(CLng(ChannelService))).Split(":"c))
+                        ST_ProgressBar.PerformStep()
+
+                        ' Add new ListviewItem
+                        Dim ListChannelItem As ListViewItem = LV_Channel.Items.Add(ListChannelname, IL_MiniPicons.Images.Count)
+                        ListChannelItem.Tag = S_ChannelPolarisation & "-" & ChannelService & "-" & ChannelProvider & "-" & S_ChannelOrbital & "-" & S_ChannelType
+
+                        ' Add Channel Counter
+                        ChannelCount += 1
+                        ST_Status.Text = Language.GetString("") & " " & ChannelCount & "" & MaxChannels
+
+                        ' main thumbnail style
+                        If SettingsAccess.Settings.mainpicontype = "" Then
+                            ImagePath = SettingsAccess.Settings.piconpath & "" & SettingsAccess.Settings.thumbnailstyle & "" & Regex.Replace(ListChannelname, "", SettingsAccess.Settings.replacechar) & ""
+                        Else
+                            ImagePath = SettingsAccess.Settings.piconpath & "" & SettingsAccess.Settings.thumbnailstyle & "" & S_Reference & ""
+                        End If
+
+                        ' If no Image found use the default image
+                        If System.IO.File.Exists(ImagePath) = True Then
+                            ' Add new picon to the thumbnailview
+                            IL_MiniPicons.Images.Add(LoadImageFromFile(ImagePath))
+                        Else
+                            IL_MiniPicons.Images.Add(AppResources.None)
+                        End If
+
+                        Application.DoEvents()
+
+                    Next
+
+                ' #####################################################################################
+                '  Channels from the bouquet list
+                ' #####################################################################################
+                Case Else
+
+                    If SettingsAccess.Settings.channelfilter Then
+
+                        TypeFilter = ""
+                        Dim TypeList As String() = SettingsAccess.Settings.servicetypes.Split(","c)
+                        For j As Integer = 0 To TypeList.Length - 1
+                            ServiceTypes.Add("" & LongToHex(CLng(TypeList(j))) & "&")
+                        Next
+
+                        For i As Integer = 0 To ServiceTypes.Count - 1
+                            If i = ServiceTypes.Count - 1 Then
+                                TypeFilter &= ServiceTypes(i)
+                            Else
+                                TypeFilter &= ServiceTypes(i) & ""
+                            End If
+                        Next
+
+                        Select Case TypeFilter
+
+                            Case Else : TypeFilter = TypeFilter
+
+                        End Select
+
+                        BouquetSort.RemoveFilter()
+                        BouquetSort.Filter = "99$203$" & SelectedData & "" & TypeFilter & "("
+
+                    Else
+
+                        BouquetSort.RemoveFilter()
+                        BouquetSort.Filter = "99$203$" & SelectedData & "&"
+
+                    End If
+
+                    MaxChannels = BouquetSort.Count
+                    ST_ProgressBar.Value = 0
+                    ST_ProgressBar.Maximum = MaxChannels
+
+                    For i As Integer = 0 To BouquetSort.Count - 1
+
+                        ' Find the service of the bouquet entry
+                        Dim S_BouquetRef As String = HexToLong(BouquetSort(i).Item(3))
+                        SortSource.RemoveFilter()
+                        SortSource.Filter = "" & BouquetSort(i).Item(4) & "" & BouquetSort(i).Item(5) & "" & BouquetSort(i).Item(6) & "" & BouquetSort(i).Item(7) & "" & S_BouquetRef & "&"
+
+                        If SortSource.Count > 0 Then
+
+                            ' Start filling the Listview and Find the references
+                            Dim ListChannelname As String = SortSource(0).Item(0)
+                            Dim ReSeason As String = SortSource(0).Item(0)
+                            Dim S_ChannelReference As String = SortSource(0).Item(7)
+                            Dim ChannelService As String = SortSource(0).Item(2)
+                            Dim ChannelProvider As String = SortSource(0).Item(3)
+                            Dim S_ChannelOrbital As String = SortSource(0).Item(4)
+                            Dim S_ChannelPolarisation As String = SortSource(0).Item(1)
+                            Dim S_ChannelType As String = SortSource(0).Item(5)
+
+                            S_Reference = BuildReferenceKey((S_ChannelType & ":" & S_ChannelPolarisation & ":" & ChannelProvider & ":" & S_ChannelOrbital & ":" & LongToHex(CLng(ChannelService))).Split(":"c))
+                            ST_ProgressBar.PerformStep()
+
+                            If BouquetSort(i).Item(8) <> "" Then
+                                Dim ListChannelItem As ListViewItem = LV_Channel.Items.Add(CStr(BouquetSort(i).Item(8)), IL_MiniPicons.Images.Count)
+                                ListChannelItem.Tag = S_ChannelPolarisation & "-" & ChannelService & "-" & ChannelProvider & "-" & S_ChannelOrbital & "-" & S_ChannelType & "-" & ListChannelname & "-" & BouquetSort(i).Item(3) & "-" & BouquetSort(i).Item(8)
+                                ReSeason = BouquetSort(i).Item(8)
+                            Else
+                                Dim ListChannelItem As ListViewItem = LV_Channel.Items.Add(ListChannelname, IL_MiniPicons.Images.Count)
+                                ListChannelItem.Tag = S_ChannelPolarisation & "-" & ChannelService & "-" & ChannelProvider & "-" & S_ChannelOrbital & "-" & S_ChannelType & "-" & ListChannelname & "-" & BouquetSort(i).Item(3) & "-" & BouquetSort(i).Item(8)
+                                ReSeason = ListChannelname
+                            End If
+
+                            ' Add Channel Counter
+                            ChannelCount += 1
+                            ST_Status.Text = Language.GetString("") & " " & ChannelCount & "" & MaxChannels
+
+                            ' main thumbnail style
+                            If SettingsAccess.Settings.mainpicontype = "" Then
+                                ImagePath = SettingsAccess.Settings.piconpath & "" & SettingsAccess.Settings.thumbnailstyle & "" & Regex.Replace(ReSeason, "", SettingsAccess.Settings.replacechar) & ""
+                            Else
+                                ImagePath = SettingsAccess.Settings.piconpath & "" & SettingsAccess.Settings.thumbnailstyle & "" & S_Reference & ""
+                            End If
+
+                            ' If no Image found use the default image
+                            If System.IO.File.Exists(ImagePath) = True Then
+                                ' Add new picon to the thumbnailview
+                                IL_MiniPicons.Images.Add(LoadImageFromFile(ImagePath))
+                            Else
+                                IL_MiniPicons.Images.Add(AppResources.None)
+                            End If
+
+                            Application.DoEvents()
+
+                        Else
+                            SortSource.RemoveFilter()
+                            SortSource.Filter = "" & BouquetSort(i).Item(4) & "" & BouquetSort(i).Item(5) & "" & BouquetSort(i).Item(6) & "" & BouquetSort(i).Item(7) & "&"
+
+                            If SortSource.Count > 0 Then
+
+                                ' Start filling the Listview and Find the references
+                                Dim ListChannelname As String = SortSource(0).Item(0)
+                                Dim ReSeason As String = SortSource(0).Item(0)
+                                Dim S_ChannelReference As String = SortSource(0).Item(7)
+                                Dim ChannelService As String = SortSource(0).Item(2)
+                                Dim ChannelProvider As String = SortSource(0).Item(3)
+                                Dim S_ChannelOrbital As String = SortSource(0).Item(4)
+                                Dim S_ChannelPolarisation As String = SortSource(0).Item(1)
+                                Dim BouquetServiceRef As String = BouquetSort(i).Item(3)
+                                Dim S_ChannelType As String = SortSource(0).Item(5)
+
+                                S_Reference = BuildReferenceKey((BouquetServiceRef & ":" & S_ChannelPolarisation & ":" & ChannelProvider & ":" & S_ChannelOrbital & ":" & LongToHex(CLng(ChannelService))).Split(":"c))
+                                ST_ProgressBar.PerformStep()
+
+                                If BouquetSort(i).Item(8) <> "" Then
+                                    Dim ListChannelItem As ListViewItem = LV_Channel.Items.Add(CStr(BouquetSort(i).Item(8)), IL_MiniPicons.Images.Count)
+                                    ListChannelItem.Tag = S_ChannelPolarisation & "-" & ChannelService & "-" & ChannelProvider & "-" & S_ChannelOrbital & "-" & S_ChannelType & "-" & ListChannelname & "-" & BouquetSort(i).Item(3) & "-" & BouquetSort(i).Item(8)
+                                    ReSeason = BouquetSort(i).Item(8)
+                                Else
+                                    Dim ListChannelItem As ListViewItem = LV_Channel.Items.Add(ListChannelname, IL_MiniPicons.Images.Count)
+                                    ListChannelItem.Tag = S_ChannelPolarisation & "-" & ChannelService & "-" & ChannelProvider & "-" & S_ChannelOrbital & "-" & S_ChannelType & "-" & ListChannelname & "-" & BouquetSort(i).Item(3) & "-" & BouquetSort(i).Item(8)
+                                    ReSeason = ListChannelname
+                                End If
+
+                                ' Add Channel Counter
+                                ChannelCount += 1
+                                ST_Status.Text = Language.GetString("") & " " & ChannelCount & "" & MaxChannels
+
+                                ' main thumbnail style
+                                If SettingsAccess.Settings.mainpicontype = "" Then
+                                    ImagePath = SettingsAccess.Settings.piconpath & "" & SettingsAccess.Settings.thumbnailstyle & "" & Regex.Replace(ReSeason, "", SettingsAccess.Settings.replacechar) & ""
+                                Else
+                                    ImagePath = SettingsAccess.Settings.piconpath & "" & SettingsAccess.Settings.thumbnailstyle & "" & S_Reference & ""
+                                End If
+
+                                ' If no Image found use the default image
+                                If System.IO.File.Exists(ImagePath) = True Then
+                                    ' Add new picon to the thumbnailview
+                                    IL_MiniPicons.Images.Add(LoadImageFromFile(ImagePath))
+                                Else
+                                    IL_MiniPicons.Images.Add(AppResources.None)
+                                End If
+
+                                Application.DoEvents()
+
+                            End If
+                        End If
+
+                    Next
+
+            End Select
+
+            ' Set the first Channel in the list
+            If LV_Channel.Items.Count > 0 Then
+
+                ST_ProgressBar.Value = ST_ProgressBar.Maximum
+                ST_Status.Text = Language.GetString("").Replace("'", ChannelCount)
+                LV_Channel.Items(0).Selected = True
+
+            End If
+
+            ' Disable control to detect change on Bouquet box
+            WorkingUpdate = False
+
+        Catch ex As Exception
+            WriteErrorLog("", ex.ToString)
+            MsgBox(Language.GetString(""), MsgBoxStyle.Critical, Language.GetString("@"))
+        End Try
+
+    End Sub
+
+
+End Class

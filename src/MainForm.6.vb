@@ -1,0 +1,77 @@
+Partial Public Class MainForm
+    Inherits Form
+
+    Public ProfilName As String
+    Public HostAddress As String
+    Public Port As String
+    Public UserName As String
+    Public Password As String
+    Public Mode As Boolean
+    Public ServicePath As String
+    Public BoxType As String
+    Public BouquetPath As String
+    Public PiconPath As String
+
+
+#Region " Profil laden "
+    Public Function LoadNetworkProfile(ByVal profileName As String) As Boolean
+        Try
+            For i As Integer = 0 To Configuration.SettingsAccess.Settings.networkprofiles.Count - 1
+                Dim x As String = Configuration.SettingsAccess.Settings.networkprofiles.Item(i)
+                Dim trennzeichen As Char = ","
+                Dim Text As String() = x.Split(trennzeichen)
+                If Text(0) = profileName Then
+                    Me.ProfilName = Text(0)
+                    Me.HostAddress = Text(1)
+                    Me.Port = Text(2)
+                    Me.UserName = Text(3)
+                    Me.Password = Text(4)
+                    If Text(5) = "True" Then
+                        Me.Mode = True
+                    Else
+                        Me.Mode = False
+                    End If
+                    If Text(6) = "Enigma2" Then
+                        Me.BoxType = "Enigma2"
+                    ElseIf Text(6) = "Neutrino" Then
+                        Me.BoxType = "Neutrino"
+                    End If
+                    If Text(7) = "E2-upd" Then
+                        Me.ServicePath = ""
+                        Me.BouquetPath = ""
+                    ElseIf Text(7) = "E2" Then
+                        Me.ServicePath = ""
+                        Me.BouquetPath = ""
+                    ElseIf Text(7) = "E2m" Then
+                        Me.ServicePath = ""
+                        Me.BouquetPath = ""
+                    ElseIf Text(7) = "NHD-upd" Then
+                        Me.ServicePath = ""
+                        Me.BouquetPath = ""
+                    ElseIf Text(7) = "NHD" Then
+                        Me.ServicePath = Text(8)
+                        Me.BouquetPath = Text(9)
+                    End If
+                    If Text(10) = "Gemini" Then
+                        Me.PiconPath = ""
+                    ElseIf Text(10) = "Tuxbox" Then
+                        Me.PiconPath = ""
+                    ElseIf Text(10) = "Blindscan" Then
+                        Me.PiconPath = ""
+                    ElseIf Text(10) = "Inihdp" Then
+                        Me.PiconPath = ""
+                    ElseIf Text(10) = "None" Then
+                        Me.PiconPath = Text(11)
+                    End If
+                    Return True
+                End If
+            Next
+        Catch ex As Exception
+            WriteErrorLog("", ex.ToString)
+            MsgBox(Me.Language.GetString(""), MsgBoxStyle.Critical, Me.Language.GetString("@"))
+        End Try
+    End Function
+#End Region
+
+
+End Class

@@ -1,0 +1,354 @@
+Imports App.Configuration
+
+Partial Public Class MainForm
+    Inherits Form
+
+    Public Sub ApplyChannelEdit(ByVal newname As String, ByVal services As String)
+        Try
+            'Current provider
+            NewProvider = TB_Provider.Text
+            'current SERVICETYPE
+            Dim ST As String
+            ST = TB_ServiceType.Text
+            Dim OID As String
+            OID = S_ServiceID ' save original service id
+            Dim OP As String
+            OP = S_Provider
+            Dim remove As Boolean = False
+            For i As Integer = 0 To ChannelData.Tables.Count - 1
+
+                If ChannelData.Tables(i).TableName = "" Then
+                    SortChannel.DataSource = ChannelData.Tables(i)
+                End If
+            Next
+
+            For i As Integer = 0 To BouquetData.Tables.Count - 1
+                If BouquetData.Tables(i).TableName = "" Then
+                    BouquetSort.DataSource = BouquetData.Tables(i)
+                End If
+            Next
+
+            Dim sdiv As String()
+            sdiv = services.Split(",")
+
+            If SettingsAccess.Settings.showtype = "" Then
+                SortChannel.RemoveFilter()
+                SortChannel.Filter = "name LIKE '" & newname.Replace("&", "%&") & "' AND provider LIKE '" & sdiv(0) & "' AND servicetype LIKE '" & sdiv(1) & "' AND serviceindex LIKE '" & sdiv(2) & "' AND serviceid LIKE '" & sdiv(3) & "'"
+                BouquetSort.RemoveFilter()
+                BouquetSort.Filter = "provider LIKE '" & sdiv(0) & "' AND servicetype LIKE '" & sdiv(1) & "' AND serviceindex LIKE '" & sdiv(2) & "' AND serviceid LIKE '" & sdiv(3) & "'"
+                If SortChannel.Count > 0 Then
+
+
+
+                    Dim ai As Integer = -1
+                    If LV_Channel.SelectedIndices.Count > 0 Then
+                        ai = LV_Channel.SelectedIndices(0)
+                    End If
+                    Dim sdata() As String
+                    sdata = LV_Channel.Items(ai).Tag.Split("-")
+                    If newname <> TB_Name.Text Then
+
+                        SortChannel(0).Row(0) = TB_Name.Text
+                        LV_Channel.Items(ai).Text = TB_Name.Text
+                        SavePiconFiles("Service Renamed")
+                        SortChannel.RemoveFilter()
+                        SortChannel.Filter = "name LIKE '" & TB_Name.Text.Replace("&", "%&") & "' AND provider LIKE '" & sdiv(0) & "' AND servicetype LIKE '" & sdiv(1) & "' AND serviceindex LIKE '" & sdiv(2) & "' AND serviceid LIKE '" & sdiv(3) & "'"
+
+                    End If
+
+                    If S_ServiceType <> TB_ServiceType.Text Then
+                        If BouquetSort.Count > 0 Then BouquetSort(0).Row(3) = LongToHex(CLng(TB_ServiceType.Text))
+
+
+                        SortChannel(0).Row(5) = TB_ServiceType.Text
+                        S_ServiceType = TB_ServiceType.Text
+                        sdata(4) = LongToHex(CLng(TB_ServiceType.Text))
+                        Dim sd() As String
+                        sd = SettingsAccess.Settings.servicetypes.Split(",")
+                        Dim match As Boolean = False
+                        For s As Integer = 0 To sd.Length - 1
+
+                            If sd(s) = TB_ServiceType.Text Then
+                                match = True
+                                Exit For
+                            End If
+                        Next
+
+                        If match = False Then remove = True
+                        SavePiconFiles("")
+                    End If
+                    If S_ServiceIndex <> TB_ServiceIndex.Text Then
+                        If BouquetSort.Count > 0 Then BouquetSort(0).Row(1) = TB_ServiceType.Text
+                        SortChannel(0).Row(6) = TB_ServiceIndex.Text
+
+                    End If
+
+                    If CB_Keep.Checked = False Then
+                        F_Keep = "0"
+                    Else
+                        F_Keep = "1"
+                    End If
+
+                    If CB_Hide.Checked = False Then
+                        F_Hide = "0"
+                    Else
+                        F_Hide = "1"
+                    End If
+
+                    If PmtCheckBox.Checked = False Then
+                        F_PMT = "0"
+                    Else
+                        F_PMT = "1"
+                    End If
+
+                    SortChannel(0).Row(8) = F_Keep
+                    SortChannel(0).Row(9) = F_Hide
+                    SortChannel(0).Row(10) = F_PMT
+                    SortChannel(0).Row(11) = TB_VideoPid.Text
+                    SortChannel(0).Row(12) = TB_AudioPid.Text
+                    SortChannel(0).Row(13) = TB_TeletextPid.Text
+                    SortChannel(0).Row(14) = TB_PCRPid.Text
+                    SortChannel(0).Row(15) = TB_AC3Pid.Text
+                    SortChannel(0).Row(16) = TB_BitstreamDelay.Text
+                    SortChannel(0).Row(17) = TB_PCMDelay.Text
+                    Dim nsid As Integer
+                    nsid = CInt(TB_ServiceID.Text)
+                    If OID <> TB_ServiceID.Text Then
+                        If BouquetSort.Count > 0 Then
+                            BouquetSort(0).Row(4) = nsid
+                            BouquetSort.RemoveFilter()
+                            BouquetSort.Filter = "provider LIKE '" & nsid & "' AND servicetype LIKE '" & sdiv(1) & "' AND serviceindex LIKE '" & sdiv(2) & "' AND serviceid LIKE '" & sdiv(3) & "'"
+                        End If
+
+                        SortChannel(0).Row(1) = nsid
+                        sdata(0) = nsid
+                        SavePiconFiles("")
+                        TB_Reference.Text = NewReference
+                        SortChannel.RemoveFilter()
+                        SortChannel.Filter = "name LIKE '" & TB_Name.Text & "' AND provider LIKE '" & nsid & "' AND servicetype LIKE '" & sdiv(1) & "' AND serviceindex LIKE '" & sdiv(2) & "' AND serviceid LIKE '" & sdiv(3) & "'"
+                    End If
+                    If OP <> NewProvider Then
+                        SortChannel(0).Row(7) = NewProvider
+                        If SettingsAccess.Settings.showtype = "" Then
+                            If LV_Channel.Items.Count <> 1 Then
+                                If LV_Channel.Items.Count - 1 = ai Then
+                                    LV_Channel.Items(ai - 1).Selected = True
+                                Else
+                                    LV_Channel.Items(ai + 1).Selected = True
+                                End If
+                            End If
+                            remove = True
+                            Dim ServiceTypes() As String
+                            ServiceTypes = SettingsAccess.Settings.servicetypes.Split(",")
+                            Dim ok As Boolean = False
+                            For t As Integer = 0 To ServiceTypes.Length - 1
+
+                                If ServiceTypes(t) = ST Then
+                                    ok = True
+                                    Exit For
+                                End If
+                            Next
+                            If ok = True Then
+                                If CB_Provider.Items.Contains(NewProvider) = False Then
+                                    CB_Provider.Items.Add(NewProvider)
+
+                                End If
+                            End If
+                        End If
+
+                    End If
+
+                    Dim sub1 As String
+                    sub1 = ""
+                    For i As Integer = 0 To sdata.Length - 1
+                        sub1 = sub1 & sdata(i) & "-"
+                    Next
+
+                    LV_Channel.Items(ai).Tag = sub1
+                    If remove = True Then
+                        LV_Channel.Items(ai).Remove()
+                    End If
+                    If LV_Channel.Items.Count = 0 Then
+                        CB_Provider.Items.RemoveAt(CB_Provider.FindString(OP))
+
+                        CB_Provider.SelectedIndex = 0
+                        ServiceData = ChannelData.Copy
+                        ServiceData.CaseSensitive = True
+                        RefreshChannels(CB_Provider.SelectedItem)
+                    End If
+
+                    Dim str As IO.FileStream = New IO.FileStream(SettingsAccess.Settings.lastservicefile, IO.FileMode.Create)
+                    ChannelData.WriteXml(str)
+                    str.Close()
+                    Dim str1 As IO.FileStream = New IO.FileStream(SettingsAccess.Settings.lastbonquetfile, IO.FileMode.Create)
+                    BouquetData.WriteXml(str1)
+                    str1.Close()
+                    ChannelData.AcceptChanges()
+                    BouquetData.AcceptChanges()
+                    ServiceData = ChannelData.Copy
+                    ServiceData.CaseSensitive = True
+                End If
+            Else
+
+                SortChannel.RemoveFilter()
+                SortChannel.Filter = "name LIKE '" & sdiv(5).Replace("&", "%&") & "' AND provider LIKE '" & sdiv(0) & "' AND servicetype LIKE '" & sdiv(1) & "' AND serviceindex LIKE '" & sdiv(2) & "' AND serviceid LIKE '" & sdiv(3) & "'"
+                BouquetSort.RemoveFilter()
+                BouquetSort.Filter = "provider LIKE '" & sdiv(0) & "' AND servicetype LIKE '" & sdiv(1) & "' AND serviceindex LIKE '" & sdiv(2) & "' AND serviceid LIKE '" & sdiv(3) & "'"
+
+                Dim ai As Integer = -1
+                If LV_Channel.SelectedIndices.Count > 0 Then
+                    ai = LV_Channel.SelectedIndices(0)
+                End If
+                Dim sdata() As String
+                sdata = LV_Channel.Items(ai).Tag.Split("-")
+                If SortChannel.Count > 0 Then
+
+
+                    If newname <> TB_Name.Text Then
+                        LV_Channel.Items(ai).Text = TB_Name.Text
+                        BouquetSort(0).Row(8) = TB_Name.Text
+                        sdata(7) = TB_Name.Text
+                        SavePiconFiles("Service Renamed")
+                    End If
+
+                    If S_ServiceType <> TB_ServiceType.Text Then
+                        BouquetSort(0).Row(3) = LongToHex(CLng(TB_ServiceType.Text))
+
+                        S_ServiceType = TB_ServiceType.Text
+                        sdata(6) = LongToHex(CLng(TB_ServiceType.Text))
+                        Dim sd() As String
+                        sd = SettingsAccess.Settings.servicetypes.Split(",")
+                        Dim match As Boolean = False
+                        For s As Integer = 0 To sd.Length - 1
+                            If sd(s) = TB_ServiceType.Text Then
+                                match = True
+                                Exit For
+                            End If
+                        Next
+
+                        If match = False Then remove = True
+                        SavePiconFiles("")
+                    End If
+                    If S_ServiceIndex <> TB_ServiceIndex.Text Then
+                        BouquetSort(0).Row(1) = TB_ServiceType.Text
+                        SortChannel(0).Row(6) = TB_ServiceIndex.Text
+                    End If
+
+                    If CB_Keep.Checked = False Then
+                        F_Keep = "0"
+                    Else
+                        F_Keep = "1"
+                    End If
+
+                    If CB_Hide.Checked = False Then
+                        F_Hide = "0"
+                    Else
+                        F_Hide = "1"
+                    End If
+
+                    If PmtCheckBox.Checked = False Then
+                        F_PMT = "0"
+                    Else
+                        F_PMT = "1"
+                    End If
+
+                    SortChannel(0).Row(8) = F_Keep
+                    SortChannel(0).Row(9) = F_Hide
+                    SortChannel(0).Row(10) = F_PMT
+                    SortChannel(0).Row(11) = TB_VideoPid.Text
+                    SortChannel(0).Row(12) = TB_AudioPid.Text
+                    SortChannel(0).Row(13) = TB_TeletextPid.Text
+                    SortChannel(0).Row(14) = TB_PCRPid.Text
+                    SortChannel(0).Row(15) = TB_AC3Pid.Text
+                    SortChannel(0).Row(16) = TB_BitstreamDelay.Text
+                    SortChannel(0).Row(17) = TB_PCMDelay.Text
+                    Dim nsid As Integer
+                    nsid = CInt(TB_ServiceID.Text)
+                    If OID <> TB_ServiceID.Text Then
+                        If BouquetSort.Count > 0 Then
+                            BouquetSort(0).Row(4) = nsid
+                            BouquetSort.RemoveFilter()
+                            BouquetSort.Filter = "provider LIKE '" & nsid & "' AND servicetype LIKE '" & sdiv(1) & "' AND serviceindex LIKE '" & sdiv(2) & "' AND serviceid LIKE '" & sdiv(3) & "'"
+                        End If
+                        SortChannel(0).Row(1) = nsid
+                        sdata(0) = nsid
+                        SavePiconFiles("")
+                        TB_Reference.Text = NewReference
+                        SortChannel.RemoveFilter()
+                        SortChannel.Filter = "name LIKE '" & sdiv(5) & "' AND provider LIKE '" & nsid & "' AND servicetype LIKE '" & sdiv(1) & "' AND serviceindex LIKE '" & sdiv(2) & "' AND serviceid LIKE '" & sdiv(3) & "'"
+
+                    End If
+                    If OP <> NewProvider Then
+                        SortChannel(0).Row(7) = NewProvider
+                        If SettingsAccess.Settings.showtype = "" Then
+                            If LV_Channel.Items.Count <> 1 Then
+                                If LV_Channel.Items.Count - 1 = ai Then
+                                    LV_Channel.Items(ai - 1).Selected = True
+                                Else
+                                    LV_Channel.Items(ai + 1).Selected = True
+                                End If
+                            End If
+                            remove = True
+                            Dim ServiceTypes() As String
+                            ServiceTypes = SettingsAccess.Settings.servicetypes.Split(",")
+                            Dim ok As Boolean = False
+                            For t As Integer = 0 To ServiceTypes.Length - 1
+
+                                If ServiceTypes(t) = ST Then
+                                    ok = True
+                                    Exit For
+                                End If
+                            Next
+                            If ok = True Then
+                                If CB_Provider.Items.Contains(NewProvider) = False Then
+                                    CB_Provider.Items.Add(NewProvider)
+
+                                End If
+                            End If
+                        End If
+
+
+                    End If
+
+                    If LV_Channel.Items.Count = 0 Then
+                        CB_Provider.Items.RemoveAt(CB_Provider.FindString(OP))
+
+                        CB_Provider.SelectedIndex = 0
+                        ServiceData = ChannelData.Copy
+                        ServiceData.CaseSensitive = True
+                        RefreshChannels(CB_Provider.SelectedItem)
+                    End If
+                    Dim sub1 As String
+                    sub1 = ""
+                    For i As Integer = 0 To sdata.Length - 1
+                        sub1 = sub1 & sdata(i) & "-"
+                    Next
+
+                    LV_Channel.Items(ai).Tag = sub1
+
+
+                    Dim str As IO.FileStream = New IO.FileStream(SettingsAccess.Settings.lastservicefile, IO.FileMode.Create)
+                    ChannelData.WriteXml(str)
+                    str.Close()
+                    Dim str1 As IO.FileStream = New IO.FileStream(SettingsAccess.Settings.lastbonquetfile, IO.FileMode.Create)
+                    BouquetData.WriteXml(str1)
+                    str1.Close()
+                    ChannelData.AcceptChanges()
+                    BouquetData.AcceptChanges()
+                    ServiceData = ChannelData.Copy
+                    ServiceData.CaseSensitive = True
+
+                End If
+
+                LV_Channel.Items(ai).Selected = False
+                LV_Channel.Items(ai).Selected = True
+            End If
+        Catch ex As Exception
+            WriteErrorLog("", ex.ToString)
+            MsgBox(Language.GetString(""), MsgBoxStyle.Critical, Language.GetString("Edit Service Failed"))
+        End Try
+
+
+    End Sub
+
+End Class

@@ -1,0 +1,218 @@
+Imports System.IO
+Imports System.Security.Cryptography
+Imports App.Configuration
+Imports App.Imaging.Cache
+Imports App.Parsing
+
+Partial Public Class MainForm
+    Inherits System.Windows.Forms.Form
+
+#Region " Vars "
+
+    Private ImagePath As String
+    Public S_Name As String
+    Public S_Reference As String
+    Public SymlinkBindData As BindingSource
+    Private PiconStyles As String
+    Private NewReference As String
+    Private Servicefile As String
+    Private PiconType As String
+    Private PiconStyle As String
+
+#End Region
+
+#Region " Menus "
+
+    Public Sub HandlePiconMouseUp(ByVal e As MouseEventArgs, ByVal kind As String, ByVal styleName As String, ByVal itemName As String)
+        Select Case e.Button
+            Case Windows.Forms.MouseButtons.Left
+                UpdatePiconDisplay(styleName, kind, itemName, True)
+            Case Windows.Forms.MouseButtons.Right
+                PiconType = kind : PiconStyle = styleName
+                CM_Picons.Show(MousePosition)
+        End Select
+    End Sub
+
+    Public Sub UpdatePiconDisplay(ByVal styleName As String, ByVal kind As String, ByVal itemName As String, Optional ByVal notify As Boolean = False)
+        Try
+            ImagePath = SettingsAccess.Settings.piconpath & g.x(1107) & styleName & g.x(1107) & kind & g.x(1107) & System.Text.RegularExpressions.Regex.Replace(itemName, g.x(1108), SettingsAccess.Settings.replacechar) & g.x(1109)
+            Dim SearchPiconFile As String = g.x(1107) & styleName & g.x(1107) & kind & g.x(1107) & itemName.Replace(g.x(1106), g.x(1110)) & g.x(1109)
+            If IO.File.Exists(ImagePath) Then
+                Dim PiconInfo As New FileInfo(ImagePath)
+                Select Case kind
+                    Case g.x(1103)
+                        P_PiconName.Image = LoadImageFromFile(ImagePath) : P_PiconName.Tag = styleName
+                        CType(Me.Controls.Item(g.x(1111) & styleName & kind & g.x(1112)), PictureBox).Image = AppResources.Bullet
+                        For Each otherStyle As String In g.x(1112).Split(","c)
+                            If otherStyle <> styleName Then CType(Me.Controls.Item(g.x(1111) & otherStyle & kind & g.x(1112)), PictureBox).Image = Nothing
+                        Next
+                        SymlinkBindData.RemoveFilter() : SymlinkBindData.Filter = g.x(1113) & kind & g.x(1114) & styleName & g.x(1112) & SearchPiconFile & g.x(1106)
+                        If SymlinkBindData.Count = 1 Then
+                            P_LinkName.Image = AppResources.Link
+                            TT_Details.SetToolTip(P_LinkName, Language.GetString(g.x(1115)) & g.x(1116) & SettingsAccess.Settings.piconpath & CallByName(SymlinkBindData.Item(0), g.x(1117), CallType.Get, 4))
+                        Else
+                            P_LinkName.Image = Nothing : TT_Details.SetToolTip(P_LinkName, g.x(1112))
+                        End If
+                    Case g.x(1118)
+                        P_PiconReference.Image = LoadImageFromFile(ImagePath) : P_PiconReference.Tag = styleName
+                        CType(Me.Controls.Item(g.x(1111) & styleName & kind & g.x(1112)), PictureBox).Image = AppResources.Bullet
+                        For Each otherStyle As String In g.x(1112).Split(","c)
+                            If otherStyle <> styleName Then CType(Me.Controls.Item(g.x(1111) & otherStyle & kind & g.x(1112)), PictureBox).Image = Nothing
+                        Next
+                        SymlinkBindData.RemoveFilter() : SymlinkBindData.Filter = g.x(1113) & kind & g.x(1114) & styleName & g.x(1112) & SearchPiconFile & g.x(1106)
+                        If SymlinkBindData.Count = 1 Then
+                            P_LinkReference.Image = AppResources.Link
+                            TT_Details.SetToolTip(P_LinkReference, Language.GetString(g.x(1115)) & g.x(1116) & SettingsAccess.Settings.piconpath & CallByName(SymlinkBindData.Item(0), g.x(1117), CallType.Get, 4))
+                        Else
+                            P_LinkReference.Image = Nothing : TT_Details.SetToolTip(P_LinkReference, g.x(1112))
+                        End If
+                End Select
+            ElseIf notify = False Then
+                Select Case kind
+                    Case g.x(1103)
+                        P_PiconName.Image = AppResources.None : P_PiconName.Tag = styleName
+                        CType(Me.Controls.Item(g.x(1111) & styleName & kind & g.x(1112)), PictureBox).Image = AppResources.Bullet
+                        For Each otherStyle As String In g.x(1112).Split(","c)
+                            If otherStyle <> styleName Then CType(Me.Controls.Item(g.x(1111) & otherStyle & kind & g.x(1112)), PictureBox).Image = Nothing
+                        Next
+                        P_LinkName.Image = Nothing : TT_Details.SetToolTip(P_LinkName, g.x(1112))
+                    Case g.x(1118)
+                        P_PiconReference.Image = AppResources.None : P_PiconReference.Tag = styleName
+                        CType(Me.Controls.Item(g.x(1111) & styleName & kind & g.x(1112)), PictureBox).Image = AppResources.Bullet
+                        For Each otherStyle As String In g.x(1112).Split(","c)
+                            If otherStyle <> styleName Then CType(Me.Controls.Item(g.x(1111) & otherStyle & kind & g.x(1112)), PictureBox).Image = Nothing
+                        Next
+                        P_LinkReference.Image = Nothing : TT_Details.SetToolTip(P_LinkReference, g.x(1112))
+                End Select
+            Else
+                MsgBox(Language.GetString(g.x(1120)), MsgBoxStyle.Exclamation, Language.GetString(g.x(1121)))
+            End If
+        Catch ex As Exception
+            WriteErrorLog(g.x(1105), ex.ToString)
+            MsgBox(Language.GetString(g.x(1122)), MsgBoxStyle.Critical, Language.GetString(g.x(1121)))
+        End Try
+    End Sub
+
+    Public Sub SavePiconFiles(ByVal kind As String)
+        Try
+            PiconStyles = g.x(1112)
+            For Each style As String In PiconStyles.Split(","c)
+
+                Dim EditBoxID As Integer = CInt(TB_ServiceID.Text) : NewReference = S_Reference
+                Select Case kind
+                    Case g.x(1103)
+                        Dim OldPicon As String = SettingsAccess.Settings.piconpath & g.x(1107) & style & g.x(1119) & System.Text.RegularExpressions.Regex.Replace(S_Name, g.x(1108), SettingsAccess.Settings.replacechar) & g.x(1109)
+                        Dim NewPicon As String = SettingsAccess.Settings.piconpath & g.x(1107) & style & g.x(1119) & System.Text.RegularExpressions.Regex.Replace(TB_Name.Text, g.x(1108), SettingsAccess.Settings.replacechar) & g.x(1109)
+                        If OldPicon <> NewPicon Then
+                            If IO.File.Exists(OldPicon) Then IO.File.Copy(OldPicon, NewPicon, True) : IO.File.Delete(OldPicon)
+                        End If
+                    Case g.x(1118)
+                        Dim OldPicon As String = SettingsAccess.Settings.piconpath & g.x(1107) & style & g.x(1112) & TB_Reference.Text & g.x(1109)
+                        NewReference = S_ServiceType & g.x(1149) & EditBoxID & g.x(1149) & S_TransponderID & g.x(1149) & S_NetworkID & g.x(1149) & LongToHex(CLng(S_Namespace))
+                        NewReference = BuildReferenceKey(NewReference.Split(":"c))
+                        Dim NewPicon As String = SettingsAccess.Settings.piconpath & g.x(1107) & style & g.x(1112) & NewReference & g.x(1109)
+                        If OldPicon <> NewPicon Then
+                            If IO.File.Exists(OldPicon) Then IO.File.Copy(OldPicon, NewPicon, True) : IO.File.Delete(OldPicon)
+                        End If
+                End Select
+            Next
+            S_Name = TB_Name.Text : S_Reference = NewReference : RefreshPiconSizes()
+        Catch ex As Exception
+            WriteErrorLog(g.x(1116), ex.ToString)
+            MsgBox(Language.GetString(g.x(1117)), MsgBoxStyle.Critical, Language.GetString(g.x(1121)))
+        End Try
+    End Sub
+
+    Public Function ComputeFileMd5(ByVal path As String) As String
+        Dim Hash As String
+        Try
+            Dim ServiceBin As Byte() = AppServices.Computer.FileSystem.ReadAllBytes(path)
+            Dim Prov As New MD5CryptoServiceProvider()
+            Prov.ComputeHash(ServiceBin)
+            Hash = BitConverter.ToString(Prov.Hash).Replace(g.x(1123), g.x(1112)).ToLower
+        Catch ex As Exception
+            WriteErrorLog(g.x(1105), ex.ToString)
+            MsgBox(Language.GetString(g.x(1122)), MsgBoxStyle.Critical, Language.GetString(g.x(1121)))
+            Hash = Nothing
+        End Try
+        Return Hash
+    End Function
+
+    Public Function BuildReferenceKey(ByVal parts As String()) As String
+        Dim Reference As String
+        Try
+            For index As Integer = 0 To parts.Length - 1
+                If parts(index).Length <= 1 Then Continue For
+                If parts(index).StartsWith(0) Then
+                    Do : parts(index) = parts(index).Remove(0, 1)
+                    Loop While parts(index).StartsWith(g.x(1151))
+                End If
+            Next
+            Reference = g.x(1150) & LongToHex(CLng(parts(0))) & g.x(1152) & LongToHex(CLng(parts(1))) & g.x(1152) & LongToHex(CLng(parts(2))) & g.x(1152) & LongToHex(CLng(parts(3))) & g.x(1152) & parts(4) & g.x(1112)
+            Reference = Reference.ToUpper
+        Catch ex As Exception
+            WriteErrorLog(g.x(1116), ex.ToString)
+            MsgBox(Language.GetString(g.x(1117)), MsgBoxStyle.Critical, Language.GetString(g.x(1121)))
+            Reference = Nothing
+        End Try
+        Return Reference
+    End Function
+
+    Public Sub CleanOldServiceFolders()
+        Try
+            If SettingsAccess.Settings.lastsourcefile <> g.x(1112) Then
+                For Each folder As String In IO.Directory.GetDirectories(SettingsAccess.Settings.servicepath)
+                    If IO.Path.GetFileNameWithoutExtension(folder) = ComputeFileMd5(SettingsAccess.Settings.lastsourcefile) Then Continue For
+                    Select Case (Now.Date - IO.File.GetLastAccessTime(folder).Date).Days
+                        Case Is < SettingsAccess.Settings.listdelete
+                        Case Else : IO.Directory.Delete(folder, True)
+                    End Select
+                Next
+            End If
+        Catch ex As Exception
+            WriteErrorLog(g.x(1116), ex.ToString)
+            MsgBox(Language.GetString(g.x(1117)), MsgBoxStyle.Critical, Language.GetString(g.x(1121)))
+        End Try
+    End Sub
+
+    Public Sub ImportFromFtp(ByVal profile As String)
+        Try
+            Dim FTP As New FtpClient : Application.DoEvents()
+            LoadNetworkProfile(profile) : FTP.PassiveMode = Mode
+            FTP.Connect(SettingsAccess.Settings.ftptimeout, HostAddress, Port)
+            FTP.acx(SettingsAccess.Settings.ftptimeout, UserName, Password)
+            If FTP.IsConnected Then
+                Dim TempFile As String = IO.Path.GetTempFileName()
+                Select Case BoxType
+                    Case g.x(1129) : Servicefile = g.x(1112)
+                    Case g.x(1130) : Servicefile = g.x(1112)
+                End Select
+                FTP.adn(SettingsAccess.Settings.ftptimeout, TempFile, ServicePath & Servicefile)
+                Dim TargetData As String = SettingsAccess.Settings.servicepath & g.x(1107) & ComputeFileMd5(TempFile) & g.x(1107)
+                If IO.Directory.Exists(TargetData) = False Then
+                    IO.Directory.CreateDirectory(TargetData) : IO.File.Move(TempFile, TargetData & Servicefile) : IO.File.Delete(TempFile)
+                    For Each entry As FtpFileEntry In FTP.adh(SettingsAccess.Settings.ftptimeout, BouquetPath)
+                        If (entry.Name.Contains(g.x(1132)) Or entry.Name.Contains(g.x(1131))) AndAlso IsInsideFolder(TargetData, TargetData & entry.Name) Then FTP.adn(SettingsAccess.Settings.ftptimeout, TargetData & entry.Name, BouquetPath & entry.Name)
+                    Next
+                End If 'directory exist
+                SettingsAccess.Settings.lastsourcefile = TargetData & Servicefile
+                SettingsAccess.Settings.lastprofil = ProfilName : OpenProfile(SettingsAccess.Settings.lastsourcefile, False) : Text = g.x(1128) & ProfilName
+                FTP.aez(SettingsAccess.Settings.ftptimeout)
+            End If
+        Catch ex As Exception
+            ST_Status.Text = Language.GetString(g.x(1133)).Replace(g.x(1134), SettingsAccess.Settings.lastprofil)
+            WriteErrorLog(g.x(1105), ex.ToString)
+            MsgBox(Language.GetString(g.x(1122)), MsgBoxStyle.Critical, Language.GetString(g.x(1121)))
+        End Try
+    End Sub
+
+    Private Shared Function IsInsideFolder(ByVal folder As String, ByVal filePath As String) As Boolean
+        Dim BaseFull As String = IO.Path.GetFullPath(folder)
+        If Not BaseFull.EndsWith(IO.Path.DirectorySeparatorChar.ToString()) Then BaseFull &= IO.Path.DirectorySeparatorChar
+        Dim FileFull As String = IO.Path.GetFullPath(filePath)
+        Return FileFull.Length > BaseFull.Length AndAlso FileFull.StartsWith(BaseFull, StringComparison.OrdinalIgnoreCase)
+    End Function
+
+#End Region
+
+End Class

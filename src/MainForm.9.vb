@@ -1,0 +1,413 @@
+Imports System.Security.Cryptography
+Imports System.IO
+Imports System.Xml
+Imports App.Parsing
+
+Partial Public Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    'Variables
+    Public BouquetFileList As List(Of String)
+
+    Public SymlinkData As Data.DataSet
+
+    Private BouquetFile As String
+    Private MaxIndex As Integer
+    'Functions
+
+    Public Sub UploadProfile(ByVal i As String)
+        Try
+            Dim Counter As Integer = 1
+            Dim FTPdownload As New FtpClient
+
+            LoadNetworkProfile(i)
+
+            'Connect to FTP server
+            FormProgress.Text = Language.GetString("frmProgressName1").Replace("'ő", ProfilName)
+            FormProgress.LB_Details.Text = ""
+            FormProgress.LB_Status.Text = ""
+            FTPdownload.PassiveMode = Mode
+            FTPdownload.Connect(My.Settings.ftptimeout, HostAddress, Port)
+            FTPdownload.Login(My.Settings.ftptimeout, UserName, Password)
+
+            'Download all data
+            If FTPdownload.IsConnected Then
+
+                Dim Source As String = My.Settings.lastsourcefile
+
+                FormProgress.Text = Language.GetString("frmProgressName")
+
+                Select Case BoxType
+
+                    Case ("Dreambox(Enigma2)")
+                        MaxIndex = 4
+                        Servicefile = "lamedb"
+                        BouquetFile = "bouquets.tv"
+
+                        FormProgress.LB_Details.Text = Language.GetString("frmProgressLB") & "!" & BouquetFile
+                        FormProgress.LB_Status.Text = Counter & "]" & BouquetFileList.Count + MaxIndex
+
+                        Application.DoEvents()
+                        FTPdownload.Download(My.Settings.ftptimeout, BouquetPath & BouquetFile, Path.GetDirectoryName(Source) & "]")
+                        Counter += 1
+
+                        FormProgress.LB_Details.Text = Language.GetString("frmProgressLB") & "!" & Servicefile
+                        FormProgress.LB_Status.Text = Counter & "]" & BouquetFileList.Count + MaxIndex
+
+                        Application.DoEvents()
+                        FTPdownload.Download(My.Settings.ftptimeout, ServicePath & Servicefile, Path.GetDirectoryName(Source) & "]" & Servicefile)
+                        Counter += 1
+
+                    Case ("Dreambox(Enigma1)")
+                        MaxIndex = 3
+                        Servicefile = "services"
+
+                        FormProgress.LB_Details.Text = Language.GetString("frmProgressLB") & "!" & Servicefile
+                        FormProgress.LB_Status.Text = Counter & "]" & BouquetFileList.Count + MaxIndex
+
+                        Application.DoEvents()
+                        FTPdownload.Download(My.Settings.ftptimeout, ServicePath & Servicefile, Path.GetDirectoryName(Source) & "]" & Servicefile)
+                        Counter += 1
+                End Select
+
+                Dim Savedirectory As String = Path.GetDirectoryName(My.Settings.lastsourcefile) & "]"
+                Dim List As String() = Directory.GetFiles(Savedirectory)
+
+                For Each Element As String In List
+                    If Element.Contains("userbouquet.") Or Element.Contains("subbouquet.") Then
+                        Select Case BoxType
+                            Case ("Dreambox(Enigma2)")
+                                If Path.GetFileName(Element) <> "bouquets.tv" And Path.GetFileName(Element) <> "bouquets.tv" Then
+
+                                    FormProgress.P_Status.PerformStep()
+
+                                    FormProgress.LB_Details.Text = Language.GetString("frmProgressLB") & "!" & Path.GetFileName(Element)
+                                    FormProgress.LB_Status.Text = Counter & "]" & BouquetFileList.Count + 4
+
+                                    Application.DoEvents()
+
+                                    FTPdownload.Download(My.Settings.ftptimeout, BouquetPath & Path.GetFileName(Element), Savedirectory & Path.GetFileName(Element))
+
+                                    Counter += 1
+                                End If
+
+                            Case ("Dreambox(Enigma1)")
+                                If Path.GetFileName(Element) <> "bouquets" And Path.GetFileName(Element) <> "bouquets" Then
+
+                                    FormProgress.P_Status.PerformStep()
+
+                                    FormProgress.LB_Details.Text = Language.GetString("frmProgressLB") & "!" & Path.GetFileName(Element)
+                                    FormProgress.LB_Status.Text = Counter & "]" & BouquetFileList.Count + 4
+
+                                    Application.DoEvents()
+
+                                    FTPdownload.Download(My.Settings.ftptimeout, BouquetPath & Path.GetFileName(Element), Savedirectory & Path.GetFileName(Element))
+
+                                    Counter += 1
+                                End If
+                        End Select
+                    End If
+                Next
+
+                'Write settings
+                My.Settings.lastprofil = ProfilName
+                Text = "Picon-Manager" & " | " & ProfilName
+                FTPdownload.Close(My.Settings.ftptimeout)
+            End If
+
+        Catch ex As Exception
+            ST_Status.Text = Language.GetString("frmProgressName1").Replace("'ő", My.Settings.lastprofil)
+            WriteErrorLog("Download Failed", ex.ToString)
+            MsgBox(Language.GetString("frmMainMsg10"), MsgBoxStyle.Critical, Language.GetString("frmMainMsg11"))
+        End Try
+    End Sub
+
+    Sub WriteErrorLog(ByVal i As String, ByVal as1 As String)
+        'Delete Logfile if it is too old
+        Dim Fileposition = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\picon_manager.log"
+        Dim Time As Date = Date.Now
+        Dim old As Integer = (Time - File.GetLastAccessTime(Fileposition)).Days
+        Dim count As Integer = old
+        Dim oldlogtime As Integer = 10
+
+        If count >= oldlogtime Then
+            File.Delete(Fileposition)
+        End If
+
+        Dim Writer1 As TextWriter = New StreamWriter(Fileposition, True)
+
+        'Write Logfile
+        With Writer1
+            .WriteLine(Date.Now & "!" & i & ";")
+            .WriteLine("")
+            .WriteLine(as1)
+            .WriteLine("")
+            .WriteLine("")
+            .Flush()
+            .Close()
+        End With
+
+    End Sub
+
+    Function HexToLong(ByVal i As String) As Long
+        Return Convert.ToInt64(i, 16)
+    End Function
+
+    Function LongToHex(ByVal i As Long) As String
+        Return i.ToString("X")
+    End Function
+
+    Function EncryptFile(ByVal File As String, ByVal Password As String, ByVal length As Integer) As String
+        Try
+            Dim rjn As New RijndaelManaged
+            Dim md5 As New MD5CryptoServiceProvider
+
+            Dim key As Byte() = md5.ComputeHash(System.Text.Encoding.UTF8.GetBytes(Password))
+
+            Dim inStream As New FileStream(File, FileMode.Open, FileAccess.Read, FileShare.Read)
+
+            'encrypted file
+            Dim cryText As String = Path.GetTempFileName
+            Dim outfile As New FileStream(cryText, FileMode.Create, FileAccess.Write, FileShare.None)
+
+
+            'encryption of data
+            md5.Clear()
+            rjn.Key = key
+            rjn.GenerateIV()
+
+            'Write Inizialisation vector for decryption of file
+            Dim InitVector() As Byte = rjn.IV
+            outfile.Write(InitVector, 0, InitVector.Length)
+
+            'Create stream for encryption
+            Dim EncStream As New CryptoStream(outfile, rjn.CreateEncryptor, CryptoStreamMode.Write)
+
+            'Encryption of data
+            Dim stInput(CInt(inStream.Length - 1)) As Byte
+            inStream.Read(stInput, 0, stInput.Length)
+            EncStream.Write(stInput, 0, stInput.Length)
+            EncStream.FlushFinalBlock()
+
+            inStream.Close()
+            EncStream.Close()
+
+            rjn.Clear()
+
+            Return cryText
+        Catch ex As Exception
+            MsgBox(Language.GetString("frmMainMsg35"), MsgBoxStyle.Critical, Language.GetString("frmMainMsg36"))
+            Return Nothing
+        End Try
+    End Function
+
+    Function DecryptFileToXml(ByVal File As String, ByVal Password As String, ByVal length As Integer) As String
+        Try
+            Dim rjn As New RijndaelManaged
+            Dim md5 As New MD5CryptoServiceProvider
+
+            Dim key As Byte() = md5.ComputeHash(System.Text.Encoding.UTF8.GetBytes(Password))
+
+            Dim inStream As New FileStream(File, FileMode.Open, FileAccess.Read, FileShare.Read)
+
+            'decrypted File
+            Dim decText As String = Path.GetTempFileName
+            Dim outfile As New FileStream(decText, FileMode.Create, FileAccess.Write, FileShare.None)
+
+            'Read Inizialisation vektor for decryption of file
+            Dim InititVector As Byte() = New Byte(length - 1) {}
+
+            'Decryption of data
+            md5.Clear()
+            inStream.Read(InititVector, 0, length)
+            rjn.IV = InititVector
+            rjn.Key = key
+
+            'Create stream for decryption
+            Dim DecStream As New CryptoStream(inStream, rjn.CreateDecryptor, CryptoStreamMode.Read)
+
+            'Decryption of data
+            Dim stOutput(CInt(inStream.Length - length)) As Byte
+            DecStream.Read(stOutput, 0, stOutput.Length)
+            outfile.Write(stOutput, 0, stOutput.Length)
+            outfile.Close()
+            inStream.Close()
+            DecStream.Close()
+            rjn.Clear()
+
+            'Check xml structure
+            Dim doc As New XmlDocument
+            doc.Load(decText)
+
+            Return decText
+
+        Catch ex As Exception
+            MsgBox(Language.GetString("frmMainMsg35"), MsgBoxStyle.Critical, Language.GetString("frmMainMsg36"))
+            Return Nothing
+        End Try
+    End Function
+
+    'Event
+
+    Private Sub MainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        P_PiconName.AllowDrop = True
+        P_PiconReference.AllowDrop = True
+
+        'Enable symlink button if prerequisites are given
+        My.User.InitializeWithWindowsUser()
+        Dim Admin As Boolean = My.User.IsInRole(ApplicationServices.BuiltInRole.Administrator)
+        Try
+            If My.Computer.FileSystem.GetDriveInfo(System.IO.Path.GetPathRoot(Environment.GetFolderPath(System.Environment.SpecialFolder.Personal))).DriveFormat = "NTFS" And Environment.OSVersion.Version.Major >= 6 And Admin Then
+                FormOptions.CB_Symlinks.Enabled = True
+            Else
+                FormOptions.CB_Symlinks.Enabled = False
+                My.Settings.winsymlinks = False
+                My.Settings.Save()
+            End If
+        Catch ex As Exception
+            My.Settings.winsymlinks = False
+            My.Settings.winsymlinks = False
+            My.Settings.Save()
+        End Try
+
+        Location = New Point((Screen.PrimaryScreen.WorkingArea.Width - Width) / 2, (Screen.PrimaryScreen.WorkingArea.Height - Height) / 1.2)
+        Height = 51 + Windows.Forms.SystemInformation.CaptionHeight
+
+        TP_Details.TabPages.Remove(PidsTab)
+
+        'Load language
+        LoadLanguage(My.Settings.languagefile, "Form_Main", 16)
+        ApplyMenuTexts()
+
+        'update old config files
+        If My.Settings.upgrading And Not My.Settings.settingreset Then
+            My.Settings.Reload()
+            My.Settings.Upgrade()
+            My.Settings.Save()
+            If Not My.Settings.firststart Then
+                'Change language
+                LoadLanguage(My.Settings.languagefile, "Form_Main", 16)
+                ApplyMenuTexts()
+
+                MsgBox(Language.GetString("frmMainMsg27"), MsgBoxStyle.Information, Language.GetString("frmMainMsg28"))
+                My.Settings.upgrading = False
+                My.Settings.Save()
+            End If
+        End If
+
+        'Call Options when programm start for the first time
+        If My.Settings.firststart Then
+            MsgBox(Language.GetString("frmMainMsg16").Replace("-ů", ""), MsgBoxStyle.Information, Language.GetString("frmMainMsg17"))
+            FormOptions.ShowDialog()
+        End If
+
+        'Create Droplist for Cannellistfiles
+        MI_Open.DropDownItems.Clear()
+        MI_ExportPicons.DropDownItems.Clear()
+        MI_ImportPicons.DropDownItems.Clear()
+
+        'Create Droplist for profiles and local files
+        MI_Open.DropDownItems.Add(MI_OpenLocal)
+        MI_ImportPicons.DropDownItems.Add(MI_ImportLocal)
+        MI_ExportPicons.DropDownItems.Add(MI_ExportLocal)
+        For i = 0 To My.Settings.networkprofiles.Count - 1
+
+            Dim profilitem As String() = My.Settings.networkprofiles(i).Split(","c)
+
+            Dim OpenItem As New ToolStripMenuItem
+            With OpenItem
+                .Name = "OPT_#" & i.ToString
+                .Text = profilitem(0)
+                .Image = My.Resources.Box
+            End With
+            If MI_Open.DropDownItems.Contains(OpenItem) = False Then
+                MI_Open.DropDownItems.Add(OpenItem)
+                AddHandler OpenItem.Click, AddressOf OnProfileItemClick
+            End If
+
+            Dim ExportItem As New ToolStripMenuItem
+            With ExportItem
+                .Name = "OPT_#" & i.ToString
+                .Text = profilitem(0)
+                .Image = My.Resources.Box
+            End With
+            If MI_ExportPicons.DropDownItems.Contains(ExportItem) = False Then
+                MI_ExportPicons.DropDownItems.Add(ExportItem)
+                AddHandler ExportItem.Click, AddressOf SelectMenuItemAndShowForm
+            End If
+
+            Dim ImportItem As New ToolStripMenuItem
+            With ImportItem
+                .Name = "OPT_#" & i.ToString
+                .Text = profilitem(0)
+                .Image = My.Resources.Box
+            End With
+            If MI_ImportPicons.DropDownItems.Contains(ImportItem) = False Then
+                MI_ImportPicons.DropDownItems.Add(ImportItem)
+                AddHandler ImportItem.Click, AddressOf OpenSelectFromMenu
+            End If
+
+            Dim SaveAsItem As New ToolStripMenuItem
+            With SaveAsItem
+                .Name = "OPT_#" & i.ToString
+                .Text = profilitem(0)
+                .Image = My.Resources.Box
+            End With
+            If MI_SaveAs.DropDownItems.Contains(SaveAsItem) = False Then
+                MI_SaveAs.DropDownItems.Add(SaveAsItem)
+                AddHandler SaveAsItem.Click, AddressOf SelectProfileFromMenu
+            End If
+        Next
+
+        'Sort channellist
+        Select Case My.Settings.sorting
+            Case ("Unsorted")
+                LV_Channel.Sorting = SortOrder.None
+            Case ("Ascending")
+                LV_Channel.Sorting = SortOrder.Ascending
+            Case ("Descending")
+                LV_Channel.Sorting = SortOrder.Descending
+        End Select
+
+        CleanOldServiceFolders()
+
+        P_LinkReference.Parent = P_PiconReference
+        P_LinkReference.Location = New Point(0, P_PiconReference.Height - 16)
+        P_LinkName.Parent = P_PiconName
+        P_LinkName.Location = New Point(0, P_PiconName.Height - 16)
+
+        If File.Exists(My.Settings.piconpath & "\symlink.xml") Then
+            SymlinkData.ReadXmlSchema(New System.IO.StringReader(My.Resources.symlinkschema))
+            SymlinkData.ReadXml(My.Settings.piconpath & "\symlink.xml")
+            SymlinkBindData.DataSource = SymlinkData.Tables(0)
+        Else
+            SymlinkData.ReadXmlSchema(New System.IO.StringReader(My.Resources.symlinkschema))
+            SymlinkBindData.DataSource = SymlinkData.Tables(0)
+        End If
+
+    End Sub
+
+
+    Private Sub RestoreLastSession(ByVal sender As Object, ByVal e As EventArgs)
+        If (My.Settings.autoload Or CBool(My.Settings.restart)) Then
+            'Load file when autoloadsetting is true
+            My.Settings.restart = False
+            If IO.File.Exists(My.Settings.lastservicefile) Then
+                Select Case My.Settings.lastprofil
+                    Case Is <> "Importlist"
+                        ST_Status.Text = Language.GetString("frmMainMsg4").Replace("'ő", My.Settings.lastprofil)
+                        Application.DoEvents()
+                        ImportFromFtp(My.Settings.lastprofil)
+                    Case Else
+                        OpenProfile(My.Settings.lastsourcefile, True)
+                End Select
+                Text = "Picon-Manager" & " | " & My.Settings.lastprofil
+            End If
+        End If
+    End Sub
+    'Beim Close des Programmes sicherstellen das Icon aus Systray verschwindet
+    Private Sub DisposeTray(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+        NI_Tray.Dispose()
+    End Sub
+
+End Class

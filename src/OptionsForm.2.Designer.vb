@@ -1,0 +1,49 @@
+Partial Class OptionsForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents GB_ServiceTypes As System.Windows.Forms.GroupBox
+    Friend WithEvents LB_ServiceTypes As System.Windows.Forms.Label
+    Friend WithEvents TB_ServiceTypes As System.Windows.Forms.TextBox
+    Friend WithEvents CB_ServiceFilter As System.Windows.Forms.CheckBox
+    Friend WithEvents C_PiconType As System.Windows.Forms.ComboBox
+    Friend WithEvents C_PiconStyle As System.Windows.Forms.ComboBox
+    Friend WithEvents LB_PiconType As System.Windows.Forms.Label
+    Friend WithEvents LB_PiconStyle As System.Windows.Forms.Label
+    Friend WithEvents LB_MainService As System.Windows.Forms.Label
+    Friend WithEvents C_MainService As System.Windows.Forms.ComboBox
+    Friend WithEvents LB_Language As System.Windows.Forms.Label
+    Friend WithEvents CB_FormEffects As System.Windows.Forms.CheckBox
+    Friend WithEvents TB_PiconPath As System.Windows.Forms.TextBox
+    Friend WithEvents B_PiconPath As System.Windows.Forms.Button
+    Friend WithEvents LB_PiconPath As System.Windows.Forms.Label
+    Friend WithEvents CB_AutoLoad As System.Windows.Forms.CheckBox
+    Friend WithEvents B_Save As System.Windows.Forms.Button
+    Friend WithEvents LB_ThumbnailStyle As System.Windows.Forms.Label
+    Friend WithEvents C_ThumbnailStyle As System.Windows.Forms.ComboBox
+    Friend WithEvents GB_General As System.Windows.Forms.GroupBox
+    Friend WithEvents GB_Picons As System.Windows.Forms.GroupBox
+    Friend WithEvents GB_Services As System.Windows.Forms.GroupBox
+    Friend WithEvents TB_ListDelete As System.Windows.Forms.TextBox
+    Friend WithEvents LB_MoreListDelete As System.Windows.Forms.Label
+    Friend WithEvents LB_ListDelete As System.Windows.Forms.Label
+    Friend WithEvents LB_ServicePath As System.Windows.Forms.Label
+    Friend WithEvents B_ServicePath As System.Windows.Forms.Button
+    Friend WithEvents TB_ServicePath As System.Windows.Forms.TextBox
+    Friend WithEvents LB_ThumbnailSize As System.Windows.Forms.Label
+    Friend WithEvents LB_PiconSize As System.Windows.Forms.Label
+    Friend WithEvents TB_ThumbnailSize As System.Windows.Forms.TextBox
+    Friend WithEvents TB_PiconSize As System.Windows.Forms.TextBox
+    Friend WithEvents C_Language As ImageComboBox
+    Friend WithEvents F_Folder As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents LB_ExportPath As System.Windows.Forms.Label
+    Friend WithEvents B_ExportPath As System.Windows.Forms.Button
+    Friend WithEvents TB_ExportPath As System.Windows.Forms.TextBox
+    Friend WithEvents LB_ShowType As System.Windows.Forms.Label
+    Friend WithEvents C_ShowType As System.Windows.Forms.ComboBox
+    Friend WithEvents IL_TabImages As System.Windows.Forms.ImageList
+    Friend WithEvents TAB_Options As System.Windows.Forms.TabControl
+    Friend WithEvents TAB_General As System.Windows.Forms.TabPage
+    Friend WithEvents TAB_Profil As System.Windows.Forms.TabPage
+    Friend WithEvents TAB_Services As System.Windows.Forms.TabPage
+    Friend WithEvents TAB_Picons As System.Windows.Forms.TabPage
+End Class

@@ -1,0 +1,51 @@
+Partial Class OptionsForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents GB_NetworkDetails As System.Windows.Forms.GroupBox
+    Friend WithEvents C_PiconsType As System.Windows.Forms.ComboBox
+    Friend WithEvents LB_PiconsType As System.Windows.Forms.Label
+    Friend WithEvents C_BoxType As System.Windows.Forms.ComboBox
+    Friend WithEvents LB_BoxType As System.Windows.Forms.Label
+    Friend WithEvents LB_ServicesPath As System.Windows.Forms.Label
+    Friend WithEvents TB_ServicesPath As System.Windows.Forms.TextBox
+    Friend WithEvents TB_PiconsPath As System.Windows.Forms.TextBox
+    Friend WithEvents LB_BonquetPath As System.Windows.Forms.Label
+    Friend WithEvents LB_PiconsPath As System.Windows.Forms.Label
+    Friend WithEvents TB_BonquetPath As System.Windows.Forms.TextBox
+    Friend WithEvents GB_Network As System.Windows.Forms.GroupBox
+    Friend WithEvents GB_NetworkType As System.Windows.Forms.GroupBox
+    Friend WithEvents RB_Active As System.Windows.Forms.RadioButton
+    Friend WithEvents RB_Passive As System.Windows.Forms.RadioButton
+    Friend WithEvents IpTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents IpLabel As System.Windows.Forms.Label
+    Friend WithEvents LB_UserName As System.Windows.Forms.Label
+    Friend WithEvents TB_UserName As System.Windows.Forms.TextBox
+    Friend WithEvents LB_Password As System.Windows.Forms.Label
+    Friend WithEvents TB_Password As System.Windows.Forms.TextBox
+    Friend WithEvents LB_Port As System.Windows.Forms.Label
+    Friend WithEvents TB_Port As System.Windows.Forms.TextBox
+    Friend WithEvents B_FTPCheck As System.Windows.Forms.Button
+    Friend WithEvents C_Profil As System.Windows.Forms.ComboBox
+    Friend WithEvents LB_Profile As System.Windows.Forms.Label
+    Friend WithEvents GB_PiconSize As System.Windows.Forms.GroupBox
+    Friend WithEvents LB_3DPiconSize As System.Windows.Forms.Label
+    Friend WithEvents TB_3DPiconSize As System.Windows.Forms.TextBox
+    Friend WithEvents LB_SDPiconSize As System.Windows.Forms.Label
+    Friend WithEvents LB_HDPiconSize As System.Windows.Forms.Label
+    Friend WithEvents TB_SDPiconSize As System.Windows.Forms.TextBox
+    Friend WithEvents TB_HDPiconSize As System.Windows.Forms.TextBox
+    Friend WithEvents P_AddProfil As System.Windows.Forms.PictureBox
+    Friend WithEvents P_RemoveProfil As System.Windows.Forms.PictureBox
+    Friend WithEvents GB_NetworkPicons As System.Windows.Forms.GroupBox
+    Friend WithEvents LB_Sorting As System.Windows.Forms.Label
+    Friend WithEvents C_Sorting As System.Windows.Forms.ComboBox
+    Friend WithEvents GB_BlackLine As System.Windows.Forms.GroupBox
+    Friend WithEvents C_BoxTypeSoftware As System.Windows.Forms.ComboBox
+    Friend WithEvents CB_AutoReload As System.Windows.Forms.CheckBox
+    Friend WithEvents CB_Symlinks As System.Windows.Forms.CheckBox
+    Friend WithEvents CB_SymlinksType As System.Windows.Forms.CheckBox
+    Friend WithEvents LB_TemplatePath As System.Windows.Forms.Label
+    Friend WithEvents B_TemplatePath As System.Windows.Forms.Button
+    Friend WithEvents TB_TemplatePath As System.Windows.Forms.TextBox
+    Friend WithEvents GB_Telnet As System.Windows.Forms.GroupBox
+End Class

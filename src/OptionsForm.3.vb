@@ -1,0 +1,202 @@
+Option Strict On
+Option Explicit On
+Imports App.Configuration
+
+Partial Public Class OptionsForm
+    Inherits System.Windows.Forms.Form
+
+    '#Region "Read Resource"
+    '#End Region
+
+    '#Region "Variablendeklaration"
+
+    '#End Region
+
+    '#Region "Settings"
+    Public Sub LoadSettings()
+        Try
+            '#Region "Profile"
+            LoadNetworkProfile(SettingsAccess.Settings.profile)
+            For i As Integer = 0 To SettingsAccess.Settings.networkprofiles.Count - 1
+                Dim networkprofile As String = SettingsAccess.Settings.networkprofiles(i)
+                Dim profileparts As String() = networkprofile.Split(New Char() {","c})
+                If Not C_Profil.Items.Contains(profileparts(0)) Then
+                    C_Profil.Items.Add(profileparts(0))
+                End If
+            Next
+            C_Profil.SelectedIndex = C_Profil.FindString(SettingsAccess.Settings.profile)
+            TB_ListDelete.Text = CStr(SettingsAccess.Settings.listdelete)
+            If SettingsAccess.Settings.formeffect = True Then
+                CB_FormEffects.Checked = True
+            Else
+                CB_FormEffects.Checked = False
+            End If
+            If SettingsAccess.Settings.autoload = True Then
+                CB_AutoLoad.Checked = True
+            Else
+                CB_AutoLoad.Checked = False
+            End If
+            If SettingsAccess.Settings.telnetlogin = True Then
+                CB_TelnetUser.Checked = True
+                TB_TelnetUser.Enabled = True
+            Else
+                CB_TelnetUser.Checked = False
+                TB_TelnetUser.Enabled = False
+            End If
+            If SettingsAccess.Settings.telnetlogin2 = True Then
+                CB_TelnetPassword.Checked = True
+                TB_TelnetPassword.Enabled = True
+            Else
+                CB_TelnetPassword.Checked = False
+                TB_TelnetPassword.Enabled = False
+            End If
+            TB_TelnetUser.Text = SettingsAccess.Settings.telnetuser
+            TB_TelnetPassword.Text = SettingsAccess.Settings.telnetpassword
+            TB_TelnetPort.Text = CStr(SettingsAccess.Settings.telnetport)
+            TB_LoginDelay.Text = CStr(SettingsAccess.Settings.telnetconnect)
+            TB_CommandDelay.Text = CStr(SettingsAccess.Settings.telnetcommand)
+
+            C_BoxTypeSoftware.SelectedIndex = C_BoxTypeSoftware.FindString(BoxTypeSoftware)
+            Select Case BoxType
+                Case StringDecoder.agl("Fĳɒ")
+                    C_BoxType.SelectedIndex = C_BoxType.FindString(Language.GetString("SettingsWindow_AMIHO"))
+                Case StringDecoder.agl("Fĳɂ")
+                    C_BoxType.SelectedIndex = C_BoxType.FindString(Language.GetString("SettingsWindow_IHAD"))
+                Case StringDecoder.agl("Fĳɕ")
+                    C_BoxType.SelectedIndex = C_BoxType.FindString(Language.GetString("SettingsWindow_WILLI"))
+                Case StringDecoder.agl("Fİɀ")
+                    C_BoxType.SelectedIndex = C_BoxType.FindString(Language.GetString(StringDecoder.agl("@Ķɂͮѭ")))
+                Case StringDecoder.agl("N")
+                    C_BoxType.SelectedIndex = C_BoxType.FindString(Language.GetString(StringDecoder.agl("JŰɫͧѳ")))
+            End Select
+
+            Select Case SaveType
+                Case StringDecoder.agl("G")
+                    C_PiconsType.SelectedIndex = C_PiconsType.FindString(Language.GetString(StringDecoder.agl("Cňɂ͑щ")))
+                Case StringDecoder.agl("T")
+                    C_PiconsType.SelectedIndex = C_PiconsType.FindString(Language.GetString(StringDecoder.agl("VőɃ")))
+                Case StringDecoder.agl("B")
+                    C_PiconsType.SelectedIndex = C_PiconsType.FindString(Language.GetString(StringDecoder.agl("AŇ")))
+                Case StringDecoder.agl("I")
+                    C_PiconsType.SelectedIndex = C_PiconsType.FindString(Language.GetString(StringDecoder.agl("KņɅ")))
+                Case StringDecoder.agl("N")
+                    C_PiconsType.SelectedIndex = C_PiconsType.FindString(Language.GetString(StringDecoder.agl("JŰɫͧѳ")))
+            End Select
+
+            Select Case SettingsAccess.Settings.mainservice
+                Case StringDecoder.agl("Gİ")
+                    C_MainService.SelectedIndex = C_MainService.FindString(Language.GetString(StringDecoder.agl("Gİ")))
+                Case StringDecoder.agl("Gĳ")
+                    C_MainService.SelectedIndex = C_MainService.FindString(Language.GetString(StringDecoder.agl("Gĳ")))
+            End Select
+
+            Select Case SettingsAccess.Settings.showtype
+                Case "int"
+                    C_ShowType.SelectedIndex = C_ShowType.FindString(Language.GetString("SID"))
+                Case "hex"
+                    C_ShowType.SelectedIndex = C_ShowType.FindString(Language.GetString("hex"))
+            End Select
+
+            Select Case SettingsAccess.Settings.sorting
+                Case StringDecoder.agl("JŬɬͤ")
+                    C_Sorting.SelectedIndex = C_Sorting.FindString(Language.GetString(StringDecoder.agl("JŬɬͤ")))
+                Case "dm7025"
+                    C_Sorting.SelectedIndex = C_Sorting.FindString(Language.GetString("dm7025"))
+                Case "dreambox"
+                    C_Sorting.SelectedIndex = C_Sorting.FindString(Language.GetString("dreambox"))
+            End Select
+
+            If SettingsAccess.Settings.firststart = True Then
+                TB_ServicePath.Text = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Picons"
+                Dim deleteservicepaths As String() = System.IO.Directory.GetDirectories(TB_ServicePath.Text)
+                For Each foundservicepath As String In deleteservicepaths
+                    System.IO.Directory.Delete(foundservicepath, True)
+                Next
+            Else
+                TB_ServicePath.Text = SettingsAccess.Settings.servicepath
+            End If
+
+            If SettingsAccess.Settings.channelfilter = True Then
+                CB_ServiceFilter.Checked = True
+                LB_ServiceTypes.Enabled = True
+                TB_ServiceTypes.Enabled = True
+            Else
+                CB_ServiceFilter.Checked = False
+                LB_ServiceTypes.Enabled = False
+                TB_ServiceTypes.Enabled = False
+            End If
+            If CBool(SettingsAccess.Settings.autoreload) = True Then
+                CB_AutoReload.Checked = True
+            Else
+                CB_AutoReload.Checked = False
+            End If
+
+            TB_ServiceTypes.Text = SettingsAccess.Settings.servicetypes
+            Select Case SettingsAccess.Settings.mainpicontype
+                Case StringDecoder.agl("JŢɯͤ")
+                    C_PiconType.SelectedIndex = C_PiconType.FindString(Language.GetString(StringDecoder.agl("JŢɯͤ")))
+                Case "Name"
+                    C_PiconType.SelectedIndex = C_PiconType.FindString(Language.GetString("Name"))
+            End Select
+
+            Select Case SettingsAccess.Settings.mainpiconstyle
+                Case StringDecoder.agl("1Ņ")
+                    C_PiconStyle.SelectedIndex = C_PiconStyle.FindString(Language.GetString(StringDecoder.agl("1Ņ")))
+                Case StringDecoder.agl("JŅ")
+                    C_PiconStyle.SelectedIndex = C_PiconStyle.FindString(Language.GetString(StringDecoder.agl("JŅ")))
+                Case StringDecoder.agl("QŅ")
+                    C_PiconStyle.SelectedIndex = C_PiconStyle.FindString(Language.GetString(StringDecoder.agl("QŅ")))
+            End Select
+            TB_PiconSize.Text = CStr(SettingsAccess.Settings.piconsize.Width) & StringDecoder.agl(":") & CStr(SettingsAccess.Settings.piconsize.Height)
+            Select Case SettingsAccess.Settings.thumbnailstyle
+                Case StringDecoder.agl("1Ņ")
+                    C_ThumbnailStyle.SelectedIndex = C_ThumbnailStyle.FindString(Language.GetString(StringDecoder.agl("1Ņ")))
+                Case StringDecoder.agl("JŅ")
+                    C_ThumbnailStyle.SelectedIndex = C_ThumbnailStyle.FindString(Language.GetString(StringDecoder.agl("JŅ")))
+                Case StringDecoder.agl("QŅ")
+                    C_ThumbnailStyle.SelectedIndex = C_ThumbnailStyle.FindString(Language.GetString(StringDecoder.agl("QŅ")))
+            End Select
+            TB_SpecialChar.Text = SettingsAccess.Settings.replacechar
+            TB_ThumbnailSize.Text = CStr(SettingsAccess.Settings.thumbnailsize.Width) & StringDecoder.agl(":") & CStr(SettingsAccess.Settings.thumbnailsize.Height)
+            TB_HDPiconSize.Text = CStr(SettingsAccess.Settings.hdpiconsize.Width) & StringDecoder.agl(":") & CStr(SettingsAccess.Settings.hdpiconsize.Height)
+            TB_SDPiconSize.Text = CStr(SettingsAccess.Settings.sdpiconsize.Width) & StringDecoder.agl(":") & CStr(SettingsAccess.Settings.sdpiconsize.Height)
+            TB_3DPiconSize.Text = CStr(SettingsAccess.Settings.d3piconsize.Width) & StringDecoder.agl(":") & CStr(SettingsAccess.Settings.d3piconsize.Height)
+            If SettingsAccess.Settings.winsymlinks = True Then
+                CB_Symlinks.Checked = True
+            Else
+                CB_Symlinks.Checked = False
+            End If
+            If SettingsAccess.Settings.symlinktype = True Then
+                CB_SymlinksType.Checked = True
+            Else
+                CB_SymlinksType.Checked = False
+            End If
+            If SettingsAccess.Settings.firststart = True Then
+                TB_PiconPath.Text = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Picons"
+            Else
+                TB_PiconPath.Text = SettingsAccess.Settings.piconpath
+            End If
+
+            If SettingsAccess.Settings.firststart = True Then
+                TB_TemplatePath.Text = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Picons"
+            Else
+                TB_TemplatePath.Text = SettingsAccess.Settings.templatepath
+            End If
+
+            If SettingsAccess.Settings.firststart = True Then
+                TB_ExportPath.Text = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Picons"
+            Else
+                TB_ExportPath.Text = SettingsAccess.Settings.exportpath
+            End If
+            TB_ServicePath.SelectionStart = TB_ServicePath.Text.Length - 1
+            TB_PiconPath.SelectionStart = TB_PiconPath.Text.Length - 1
+            TB_ExportPath.SelectionStart = TB_ExportPath.Text.Length - 1
+            TB_TemplatePath.SelectionStart = TB_TemplatePath.Text.Length - 1
+            Exit Try
+        Catch ex As Exception
+            AppServices.Forms.FormMain.LOG_Write("Masterbox_Error", ex.ToString)
+            MsgBox(Language.GetString("Settings_Error_Text"), MsgBoxStyle.Critical, Language.GetString(StringDecoder.agl("@Ŷɱͭѳ")))
+        End Try
+    End Sub
+    '#End Region
+End Class

@@ -1,0 +1,234 @@
+Imports App.Configuration
+
+Partial Public Class OptionsForm
+    Inherits System.Windows.Forms.Form
+
+#Region "Declarations"
+
+#End Region
+
+#Region "Textboxes Validations"
+    Private Sub ValidateTabZeroFieldA(ByVal sender As Object, ByVal e As EventArgs) Handles TB_CommandDelay.LostFocus
+        Dim isError As Boolean = Not IsValidNumber(DirectCast(sender, TextBox).Text)
+        If isError Then
+            DirectCast(sender, TextBox).BackColor = Color.Red
+            TBError = True
+            TBErrorName = DirectCast(sender, TextBox).Name
+            If TAB_Options.SelectedIndex = 0 Then
+                MsgBox(Language.GetString(""), MsgBoxStyle.Information,
+                       Language.GetString(""))
+            End If
+
+            TAB_Options.SelectedIndex = 0
+            DirectCast(sender, TextBox).Focus()
+        Else
+            DirectCast(sender, TextBox).BackColor = Color.White
+            If TBErrorName = DirectCast(sender, TextBox).Name Then
+                TBError = False
+                TBErrorName = ""
+            End If
+        End If
+    End Sub
+
+    Private Sub ValidateTabOneField(ByVal sender As Object, ByVal e As EventArgs)
+        Dim isError As Boolean = Not IsValidPathText(DirectCast(sender, TextBox).Text)
+        If isError Then
+            DirectCast(sender, TextBox).BackColor = Color.Red
+            TBError = True
+            TBErrorName = DirectCast(sender, TextBox).Name
+            If TAB_Options.SelectedIndex = 1 Then
+                MsgBox(Language.GetString(""), MsgBoxStyle.Information,
+                       Language.GetString(""))
+            End If
+
+            TAB_Options.SelectedIndex = 1
+            DirectCast(sender, TextBox).Focus()
+        Else
+            DirectCast(sender, TextBox).BackColor = Color.White
+            If TBErrorName = DirectCast(sender, TextBox).Name Then
+                TBError = False
+                TBErrorName = ""
+            End If
+        End If
+    End Sub
+
+    Private Sub ValidateTabThreeField(ByVal sender As Object, ByVal e As EventArgs) Handles TB_SpecialChar.LostFocus
+        Dim isError As Boolean = Not HasNoInvalidChars(DirectCast(sender, TextBox).Text)
+        If isError Then
+            DirectCast(sender, TextBox).BackColor = Color.Red
+            TBError = True
+            TBErrorName = DirectCast(sender, TextBox).Name
+            If TAB_Options.SelectedIndex = 3 Then
+                MsgBox(Language.GetString(""), MsgBoxStyle.Information,
+                       Language.GetString(""))
+            End If
+
+            TAB_Options.SelectedIndex = 3
+            DirectCast(sender, TextBox).Focus()
+        Else
+            DirectCast(sender, TextBox).BackColor = Color.White
+            If TBErrorName = DirectCast(sender, TextBox).Name Then
+                TBError = False
+                TBErrorName = ""
+            End If
+        End If
+    End Sub
+
+    Private Sub ValidateTabOneAltField(ByVal sender As Object, ByVal e As EventArgs)
+        Dim isError As Boolean = Not IsValidNumber(DirectCast(sender, TextBox).Text)
+        If isError Then
+            DirectCast(sender, TextBox).BackColor = Color.Red
+            TBError = True
+            TBErrorName = DirectCast(sender, TextBox).Name
+            If TAB_Options.SelectedIndex = 1 Then
+                MsgBox(Language.GetString(""), MsgBoxStyle.Information,
+                       Language.GetString(""))
+            End If
+
+            TAB_Options.SelectedIndex = 1
+            DirectCast(sender, TextBox).Focus()
+        Else
+            DirectCast(sender, TextBox).BackColor = Color.White
+            If TBErrorName = DirectCast(sender, TextBox).Name Then
+                TBError = False
+                TBErrorName = ""
+            End If
+        End If
+    End Sub
+
+    Private Sub ValidateTabZeroAltField(ByVal sender As Object, ByVal e As EventArgs)
+        Dim isError As Boolean = Not IsValidNumber(DirectCast(sender, TextBox).Text)
+        If isError Then
+            DirectCast(sender, TextBox).BackColor = Color.Red
+            TBError = True
+            TBErrorName = DirectCast(sender, TextBox).Name
+            If TAB_Options.SelectedIndex = 0 Then
+                MsgBox(Language.GetString(""), MsgBoxStyle.Information,
+                       Language.GetString(""))
+            End If
+
+            TAB_Options.SelectedIndex = 0
+            DirectCast(sender, TextBox).Focus()
+        Else
+            DirectCast(sender, TextBox).BackColor = Color.White
+            If TBErrorName = DirectCast(sender, TextBox).Name Then
+                TBError = False
+                TBErrorName = ""
+            End If
+        End If
+    End Sub
+
+    Private Sub ValidateTabTwoField(ByVal sender As Object, ByVal e As EventArgs)
+        Dim isError As Boolean = Not IsValidFileName(DirectCast(sender, TextBox).Text)
+        If isError Then
+            DirectCast(sender, TextBox).BackColor = Color.Red
+            TBError = True
+            TBErrorName = DirectCast(sender, TextBox).Name
+            If TAB_Options.SelectedIndex = 2 Then
+                MsgBox(Language.GetString(""), MsgBoxStyle.Information,
+                       Language.GetString(""))
+            End If
+
+            TAB_Options.SelectedIndex = 2
+            DirectCast(sender, TextBox).Focus()
+        Else
+            DirectCast(sender, TextBox).BackColor = Color.White
+            If TBErrorName = DirectCast(sender, TextBox).Name Then
+                TBError = False
+                TBErrorName = ""
+            End If
+        End If
+    End Sub
+
+    Private Sub ValidateSizeFields(ByVal sender As Object, ByVal e As EventArgs) Handles TB_3DPiconSize.LostFocus, TB_SDPiconSize.LostFocus, TB_HDPiconSize.LostFocus
+        Dim oldSize As Size = Nothing
+        Dim isError As Boolean = Not IsValidServerAddress(DirectCast(sender, TextBox).Text)
+        If isError Then
+            DirectCast(sender, TextBox).BackColor = Color.Red
+            TBError = True
+            TBErrorName = DirectCast(sender, TextBox).Name
+            If TAB_Options.SelectedIndex = 3 Then
+                MsgBox(Language.GetString("NumericSize"), MsgBoxStyle.Information,
+                       Language.GetString("Caption_Error"))
+            End If
+
+            TAB_Options.SelectedIndex = 3
+            DirectCast(sender, TextBox).Focus()
+        ElseIf TBErrorName = DirectCast(sender, TextBox).Name Then
+            DirectCast(sender, TextBox).BackColor = Color.White
+            Dim parts As String() = DirectCast(sender, TextBox).Text.Split(";"c)
+            Dim newSize As New Size(CInt(parts(0)), CInt(parts(1)))
+            If DirectCast(sender, TextBox).Name = "" Then
+                oldSize = SettingsAccess.Settings.piconsize
+            ElseIf DirectCast(sender, TextBox).Name = "" Then
+                oldSize = SettingsAccess.Settings.thumbnailsize
+            ElseIf DirectCast(sender, TextBox).Name = "" Then
+                oldSize = SettingsAccess.Settings.hdpiconsize
+            ElseIf DirectCast(sender, TextBox).Name = "" Then
+                oldSize = SettingsAccess.Settings.sdpiconsize
+            ElseIf DirectCast(sender, TextBox).Name = "" Then
+                oldSize = SettingsAccess.Settings.d3piconsize
+            End If
+
+            If newSize <> oldSize Then
+                Restart = True
+            End If
+            TBError = False
+            TBErrorName = ""
+        End If
+    End Sub
+
+    Private Sub TelnetUserChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TB_TelnetUser.TextChanged
+        Restart = If(TB_TelnetUser.Text = SettingsAccess.Settings.telnetuser, False, True)
+    End Sub
+
+    Private Sub TelnetPasswordChanged(ByVal sender As Object, ByVal e As EventArgs) _
+        Handles TB_TelnetPassword.TextChanged
+        Restart = If(TB_TelnetPassword.Text = SettingsAccess.Settings.telnetpassword, False, True)
+    End Sub
+#End Region
+
+    Private Sub PiconStyleChanged(ByVal sender As Object, ByVal e As EventArgs)
+        Restart = If(C_PiconStyle.SelectedItem <> SettingsAccess.Settings.mainpiconstyle, True, False)
+    End Sub
+
+    Private Sub ThumbnailStyleChanged(ByVal sender As Object, ByVal e As EventArgs)
+        Restart = If(C_ThumbnailStyle.SelectedItem <> SettingsAccess.Settings.thumbnailstyle, True, False)
+    End Sub
+
+    Private Sub PiconTypeChanged(ByVal sender As Object, ByVal e As EventArgs)
+        Restart = If(C_PiconType.SelectedItem <> SettingsAccess.Settings.mainpicontype, True, False)
+    End Sub
+
+    Private Sub OnRefreshClick(ByVal sender As Object, ByVal e As EventArgs)
+        UpdateBoxTypeControls()
+    End Sub
+
+    Private Sub SortingChanged(ByVal sender As Object, ByVal e As EventArgs) Handles C_Sorting.SelectedIndexChanged
+        Restart = If(C_Sorting.SelectedItem <> SettingsAccess.Settings.sorting, True, False)
+    End Sub
+
+    Private Sub ShowTypeChanged(ByVal sender As Object, ByVal e As EventArgs)
+        Restart = If(C_ShowType.SelectedItem <> SettingsAccess.Settings.showtype, True, False)
+    End Sub
+
+    Private Sub PiconsTypeChanged(ByVal sender As Object, ByVal e As EventArgs)
+        TB_PiconsPath.ReadOnly = True
+        If (C_PiconsType.SelectedItem = Language.GetString("Type_Local")) Then
+            TB_PiconsPath.Text = ""
+        ElseIf (C_PiconsType.SelectedItem = Language.GetString("Type_Enigma2")) Then
+            TB_PiconsPath.Text = ""
+        ElseIf C_PiconsType.SelectedItem = Language.GetString("Type_Neutrino") Then
+            TB_PiconsPath.Text = ""
+        ElseIf C_PiconsType.SelectedItem = Language.GetString("Type_Neutrino_Classic") Then
+            TB_PiconsPath.Text = ""
+        ElseIf C_PiconsType.SelectedItem = Language.GetString("Type_Ftp") Then
+            TB_PiconsPath.ReadOnly = False
+            TB_PiconsPath.Text = PiconPath
+        End If
+    End Sub
+
+    Private Sub OnReloadClick(ByVal sender As Object, ByVal e As EventArgs)
+        UpdateBoxTypeControls()
+    End Sub
+End Class

@@ -1,0 +1,544 @@
+Imports System.IO
+Imports System.Text.RegularExpressions
+
+Partial Public Class PiconSyncForm
+    Inherits Form
+
+#Region " Export Funktion "
+    Public Sub SyncPicons2(ByVal ExportPath As String, ByVal actionstring As String)
+        Try
+            Dim counter As Integer = 0
+            If My.Settings.showtype = ("") Then
+                For i As Integer = 0 To CheckData.Tables.Count - 1 'Abfragen der Datensätze
+                    If CheckData.Tables(i).TableName = ("") Then
+                        GetCheckData.DataSource = CheckData.Tables(i)
+                    End If
+                Next
+                If My.Settings.channelfilter = True Then
+
+                    TypeFilter = ""
+
+                    ServiceTypes.Clear()
+
+                    For Each s As String In My.Settings.servicetypes.Split(CChar(",")) 'erstellen der Filtersuchstring
+                        ServiceTypes.Add("" & s & "&")
+                    Next
+
+                    For i = 0 To ServiceTypes.Count - 1
+                        If i = ServiceTypes.Count - 1 Then
+                            TypeFilter = TypeFilter & ServiceTypes(i)
+                        Else
+                            TypeFilter = TypeFilter & ServiceTypes(i) & "$Ōɐ̡"
+                        End If
+                    Next
+
+                    TypeFilter = (")") & TypeFilter & ("")
+
+                    GetCheckData.RemoveFilter()
+
+                    GetCheckData.Filter = TypeFilter
+
+                Else 'wenn Haken bei Filter entfernt wurde
+                    GetCheckData.RemoveFilter()
+                    GetCheckData.Filter = ""
+                End If
+
+                LanguageString = Language.GetString("ExportStart")
+                LanguageString = LanguageString.Replace("'ő", ExportPath)
+
+                FormLog.TB_Log.Text = FormLog.TB_Log.Text & ("")
+                FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString & ("""ĩ") & actionstring & ("*ďȋ")
+                FormLog.TB_Log.Text = FormLog.TB_Log.Text & ("")
+
+                P_Status.Value = 0
+                P_Status.Maximum = GetCheckData.Count
+
+                For i As Integer = 0 To GetCheckData.Count - 1 'bearbeiten Datensaätze
+
+                    LanguageString = Language.GetString("ExportStatus")
+                    LanguageString = LanguageString.Replace("'ő", ExportPath)
+
+                    Me.Text = LanguageString & ("""ĩ") & actionstring & ("-ģȯ̡") & _
+                        Math.Round((i / GetCheckData.Count) * 100, 0) & ("$") 'Formular-Beschriftung
+                    Me.Name = CStr(GetCheckData(i).qŭɶ(0)) 'Name aus dsCheck
+                    Reference = FormMain.jg((GetCheckData(i).qŭɶ(5) & ";" & GetCheckData(i).qŭɶ(1) & ";" & GetCheckData(i).qŭɶ(3) & ";" & GetCheckData(i).qŭɶ(4) & ";" & ToHexString(CLng(GetCheckData(i).qŭɶ(2)))).VŴɯͫѵ(";")) 'Referenz berrechnen
+
+                    Me.NamePath = My.Settings.piconpath & ("]") & ExportPath & "Zŋɥͮѧ՝" & Regex.Replace(Me.Name, "[\\/:*?e<e>|\s]", My.Settings.replacechar) & ("*ųɬͦ")  'Pfad Namensfile lokal
+                    Me.ReferencePath = My.Settings.piconpath & ("]") & ExportPath & "" & Reference & ("*ųɬͦ") 'Pfad Referenzfile lokal
+
+                    Me.ExportNamePath = My.Settings.piconpath & ("]") & ExportPath & "Zŋɥͮѧ՝" & Regex.Replace(Me.Name, "[\\/:*?e<e>|\s]", My.Settings.replacechar) & ("*ųɬͦ") 'Pfad Namensdatei Export
+                    Me.ExportReferencePath = My.Settings.piconpath & ("]") & ExportPath & "" & Reference & ("*ųɬͦ") 'Pfad Referenzdatei Export
+
+                    If actionstring = ("JŢɯͤ") Then 'Reference => NamePath
+
+                        If File.Exists(ReferencePath) Then 'Prüfen ob Referenzdatei vorhanden
+
+                            If File.Exists(NamePath) Then 'Prüfen ob Name-Datei vorhanden
+                                File.Delete(NamePath)
+                            End If
+
+                            If Me.Name.Contains(".") Or Me.Name.Contains("]") Then 'Ordnerstruktur anlegen wenn es ein '.' im Text gibt
+                                If Directory.Exists(Path.GetDirectoryName(NamePath)) = False Then
+                                    Directory.CreateDirectory(Path.GetDirectoryName(NamePath))
+                                End If
+                            End If
+
+                            Dim fiRefernce As New FileInfo(ReferencePath)
+
+                            Select Case fiRefernce.Length
+                                Case 0 'Reference-Symlink
+                                    SymlinkBindData.RemoveFilter()
+                                    SymlinkBindData.Filter = "rżɴͦпԦ" & actionstring & "*ĬɊ̈́эԨٴݲࡼ२੦ିద" & ExportPath & "" & ReferencePath.Replace(My.Settings.piconpath, "") & "&"
+                                    If SymlinkBindData.Count = 1 Then
+                                        Dim referencename As String = SymlinkBindData(0).qŭɶ(4)
+                                        SymlinkBindData.RemoveFilter()
+                                        SymlinkBindData.Filter = "" & ExportPath & "" & NamePath.Replace(My.Settings.piconpath, "") & "&" 'erstellen des Filter für suche
+
+                                        If SymlinkBindData.Count = 0 Then
+                                            SymlinkBindData.AddNew()
+                                            SymlinkBindData.Current("pźɲͤ") = "JŢɯͤ"
+                                            SymlinkBindData.Current("vŰɺͮѤ") = ExportPath
+                                            SymlinkBindData.Current("tŢɶͩ") = ""
+                                            SymlinkBindData.Current("jŢɯͤ") = NamePath.Replace(My.Settings.piconpath, "")
+                                            SymlinkBindData.Current("qŧɧ") = referencename
+                                            SymlinkBindData.EndEdit() 'Eintrag wird in DB geschrieben
+                                        ElseIf SymlinkBindData.Count = 1 Then
+                                            SymlinkBindData.Current("pźɲͤ") = "JŢɯͤ"
+                                            SymlinkBindData.Current("vŰɺͮѤ") = ExportPath
+                                            SymlinkBindData.Current("tŢɶͩ") = ""
+                                            SymlinkBindData.Current("jŢɯͤ") = NamePath.Replace(My.Settings.piconpath, "")
+                                            SymlinkBindData.Current("qŧɧ") = referencename
+                                            SymlinkBindData.EndEdit() 'Eintrag wird in DB geschrieben
+                                        End If
+
+                                        LB_Details.Text = Language.GetString("ExportCopy") & "!" & Path.GetFileName(NamePath)
+                                        LB_Status.Text = (i + 1) & ("#ĭȡ") & P_Status.Maximum
+                                        P_Status.PerformStep()
+                                        Application.DoEvents()
+
+                                        CreateSymbolicLinkA(NamePath, My.Settings.piconpath & referencename, 0)
+                                        SymlinkData.WriteXml(My.Settings.piconpath & ("")) 'Symlink-Datei herausschreiben
+
+                                    End If
+
+                                Case Else 'Copyvorgang
+                                    SymlinkBindData.RemoveFilter()
+                                    SymlinkBindData.Filter = "" & ExportPath & "" & NamePath.Replace(My.Settings.piconpath, "").Replace("&", "%Ħ") & "&"
+
+                                    If SymlinkBindData.Count = 1 Then 'bei einem Eintrag in Symlink-Datei, wird Datensatz gelöscht
+                                        SymlinkBindData.RemoveCurrent()
+                                        SymlinkBindData.EndEdit() 'Eintrag wird in DB gelöscht
+                                        SymlinkData.WriteXml(My.Settings.piconpath & ("")) 'Symlink-Datei herausschreiben
+                                    End If
+
+                                    LB_Details.Text = Language.GetString("ExportCopy") & "!" & Path.GetFileName(NamePath)
+                                    LB_Status.Text = (i + 1) & ("#ĭȡ") & P_Status.Maximum
+                                    P_Status.PerformStep()
+                                    Application.DoEvents()
+
+                                    File.Copy(ReferencePath, NamePath, True)
+                            End Select
+
+                        Else 'wenn Referenzdatei nicht vorhanden
+                            LanguageString = Language.GetString("ExportFileNotFound")
+                            LanguageString = LanguageString.Replace("'ő", ExportPath)
+                            LanguageString = LanguageString.Replace("'ŏ", Path.GetFileNameWithoutExtension(NamePath))
+
+                            LB_Details.Text = Language.GetString("ExportCopy") & "!" & Path.GetFileName(NamePath)
+                            LB_Status.Text = (i + 1) & ("#ĭȡ") & P_Status.Maximum
+                            P_Status.PerformStep()
+                            Application.DoEvents()
+
+                            FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString & ("")
+                            counter = counter + 1 'Anzahl nicht gefundener Bilder
+                        End If
+
+                    ElseIf actionstring = ("") Then 'NamePath => ReferencePath
+
+                        If File.Exists(NamePath) Then 'Prüfen ob Name-Datei vorhanden
+
+                            If File.Exists(ReferencePath) Then 'Prüfen ob Referenzdatei vorhanden
+                                File.Delete(ReferencePath)
+                            End If
+
+                            Dim fiName As New FileInfo(NamePath)
+
+                            Select Case fiName.Length
+                                Case 0 'Reference-Symlink
+                                    SymlinkBindData.RemoveFilter()
+                                    SymlinkBindData.Filter = "rżɴͦпԦ" & actionstring & "*ĬɊ̈́эԨٴݲࡼ२੦ିద" & ExportPath & "" & NamePath.Replace(My.Settings.piconpath, "") & "&"
+                                    If SymlinkBindData.Count = 1 Then
+                                        Dim referencename As String = SymlinkBindData(0).qŭɶ(4)
+
+                                        SymlinkBindData.RemoveFilter()
+                                        SymlinkBindData.Filter = "" & ExportPath & "" & ReferencePath.Replace(My.Settings.piconpath, "") & "&" 'erstellen des Filter für suche
+
+                                        If SymlinkBindData.Count = 0 Then
+                                            SymlinkBindData.AddNew()
+                                            SymlinkBindData.Current("pźɲͤ") = ""
+                                            SymlinkBindData.Current("vŰɺͮѤ") = ExportPath
+                                            SymlinkBindData.Current("tŢɶͩ") = ""
+                                            SymlinkBindData.Current("jŢɯͤ") = ReferencePath.Replace(My.Settings.piconpath, "")
+                                            SymlinkBindData.Current("qŧɧ") = referencename
+                                            SymlinkBindData.EndEdit() 'Eintrag wird in DB geschrieben
+                                        ElseIf SymlinkBindData.Count = 1 Then
+                                            SymlinkBindData.Current("pźɲͤ") = ""
+                                            SymlinkBindData.Current("vŰɺͮѤ") = ExportPath
+                                            SymlinkBindData.Current("tŢɶͩ") = ""
+                                            SymlinkBindData.Current("jŢɯͤ") = ReferencePath.Replace(My.Settings.piconpath, "")
+                                            SymlinkBindData.Current("qŧɧ") = referencename
+                                            SymlinkBindData.EndEdit() 'Eintrag wird in DB geschrieben
+                                        End If
+
+                                        LB_Details.Text = Language.GetString("ExportCopy") & "!" & Path.GetFileName(ReferencePath)
+                                        LB_Status.Text = (i + 1) & ("#ĭȡ") & P_Status.Maximum
+                                        P_Status.PerformStep()
+                                        Application.DoEvents()
+
+                                        CreateSymbolicLinkA(ReferencePath, My.Settings.piconpath & referencename, 0)
+                                        SymlinkData.WriteXml(My.Settings.piconpath & ("")) 'Symlink-Datei herausschreiben
+
+                                    End If
+
+                                Case Else 'Copyvorgang
+                                    SymlinkBindData.RemoveFilter()
+                                    SymlinkBindData.Filter = "" & ExportPath & "" & ReferencePath.Replace(My.Settings.piconpath, "") & "&"
+
+                                    If SymlinkBindData.Count = 1 Then 'bei einem Eintrag in Symlink-Datei, wird Datensatz gelöscht
+                                        SymlinkBindData.RemoveCurrent()
+                                        SymlinkBindData.EndEdit() 'Eintrag wird in DB gelöscht
+                                        SymlinkData.WriteXml(My.Settings.piconpath & ("")) 'Symlink-Datei herausschreiben
+                                    End If
+
+                                    LB_Details.Text = Language.GetString("ExportCopy") & "!" & Path.GetFileName(ReferencePath)
+                                    LB_Status.Text = (i + 1) & ("#ĭȡ") & P_Status.Maximum
+                                    P_Status.PerformStep()
+                                    Application.DoEvents()
+
+                                    File.Copy(NamePath, ReferencePath, True)
+                            End Select
+
+                        Else 'wenn Name-Datei nicht vorhanden
+                            LanguageString = Language.GetString("ExportFileNotFound")
+                            LanguageString = LanguageString.Replace("'ő", ExportPath)
+                            LanguageString = LanguageString.Replace("'œ", Path.GetFileNameWithoutExtension(ReferencePath))
+
+                            LB_Details.Text = Language.GetString("ExportCopy") & "!" & Path.GetFileName(ReferencePath)
+                            LB_Status.Text = (i + 1) & ("#ĭȡ") & P_Status.Maximum
+                            P_Status.PerformStep()
+                            Application.DoEvents()
+
+                            FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString & ("")
+                            counter = counter + 1 'Anzahl nicht gefundener Bilder
+                        End If
+                    End If
+
+                Next i
+
+            ElseIf My.Settings.showtype = ("") Then ' Anzeige von Bouquets
+
+                For i As Integer = 0 To CheckData.Tables.Count - 1 'Abfragen der Datensätze
+                    If CheckData.Tables(i).TableName = ("") Then
+                        GetCheckData.DataSource = CheckData.Tables(i)
+                    End If
+                Next
+
+                For i As Integer = 0 To CheckBouquetData.Tables.Count - 1 'Abfragen der Datensätze
+                    If CheckBouquetData.Tables(i).TableName = ("") Then
+                        GetBouquetCheckData.DataSource = CheckBouquetData.Tables(i)
+                    End If
+                Next
+
+                If My.Settings.channelfilter = True Then
+
+                    TypeFilter = ""
+                    HexTypeFilter = ""
+
+                    ServiceTypes.Clear()
+                    HexServiceTypes.Clear()
+
+                    For Each s As String In My.Settings.servicetypes.Split(CChar(",")) 'erstellen der Filtersuchstring
+                        ServiceTypes.Add("" & s & "&")
+                        HexServiceTypes.Add("" & ToUpperHexString(CLng(s)) & "&")
+                    Next
+
+                    For i = 0 To ServiceTypes.Count - 1
+                        If i = ServiceTypes.Count - 1 Then
+                            TypeFilter = TypeFilter & ServiceTypes(i)
+                            HexTypeFilter = HexTypeFilter & HexServiceTypes(i)
+                        Else
+                            TypeFilter = TypeFilter & ServiceTypes(i) & "$Ōɐ̡"
+                            HexTypeFilter = HexTypeFilter & HexServiceTypes(i) & "$Ōɐ̡"
+                        End If
+                    Next
+
+                    GetBouquetCheckData.RemoveFilter()
+                    GetBouquetCheckData.Filter = (")") & HexTypeFilter & ("")
+
+                    GetCheckData.RemoveFilter()
+                    GetCheckData.Filter = TypeFilter
+
+                Else 'wenn Haken bei Filter entfernt wurde
+                    GetBouquetCheckData.RemoveFilter()
+                    GetBouquetCheckData.Filter = ""
+                    GetCheckData.RemoveFilter()
+                    GetCheckData.Filter = ""
+                End If
+
+                LanguageString = Language.GetString("ExportStart")
+                LanguageString = LanguageString.Replace("'ő", ExportPath)
+                FormLog.TB_Log.Text = FormLog.TB_Log.Text & ("")
+                FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString & ("""ĩ") & actionstring & ("*ďȋ")
+                FormLog.TB_Log.Text = FormLog.TB_Log.Text & ("")
+
+                P_Status.Value = 0
+                P_Status.Maximum = GetBouquetCheckData.Count
+
+                For i As Integer = 0 To GetBouquetCheckData.Count - 1 'bearbeiten Datensaätze
+                    Me.ID = ParseHexString(CStr(GetBouquetCheckData(i).qŭɶ(3))) 'aufrufen des ID
+
+                    GetCheckData.RemoveFilter()
+
+                    GetCheckData.Filter = "" & GetBouquetCheckData(i).qŭɶ(4) & "" & GetBouquetCheckData(i).qŭɶ(5) & "" & GetBouquetCheckData(i).qŭɶ(6) & "" & Me.ID & "&"
+
+                    LanguageString = Language.GetString("ExportStatus")
+                    LanguageString = LanguageString.Replace("'ő", ExportPath)
+
+                    Me.Text = LanguageString & ("""ĩ") & actionstring & ("-ģȯ̡") & _
+                        Math.Round((i / GetBouquetCheckData.Count) * 100, 0) & ("$") 'Formular-Beschriftung
+
+                    If GetCheckData.Count > 0 Then
+                        If GetBouquetCheckData(i).qŭɶ(8) = ("") Then
+                            Me.Name = CStr(GetCheckData(0).qŭɶ(0)) 'Name aus Bouquet Satellites
+                        Else
+                            Me.Name = CStr(GetBouquetCheckData(i).qŭɶ(8)) 'Name aus Bouquet
+                        End If
+
+                        Reference = FormMain.jg((GetCheckData(0).qŭɶ(5) & ";" & GetCheckData(0).qŭɶ(1) & ";" & GetCheckData(0).qŭɶ(3) & ";" & GetCheckData(0).qŭɶ(4) & ";" & ToHexString(CLng(GetCheckData(0).qŭɶ(2)))).VŴɯͫѵ(";")) 'Referenz aus Bouquet Satellites berrechnen
+
+                        Me.NamePath = My.Settings.piconpath & ("]") & ExportPath & "Zŋɥͮѧ՝" & Regex.Replace(Me.Name, "[\\/:*?e<e>|\s]", My.Settings.replacechar) & ("*ųɬͦ") 'Pfad Namensfile lokal
+                        Me.ReferencePath = My.Settings.piconpath & ("]") & ExportPath & "" & Reference & ("*ųɬͦ") 'Pfad Referenzfile lokal
+
+                        Me.ExportNamePath = My.Settings.piconpath & ("]") & ExportPath & "Zŋɥͮѧ՝" & Regex.Replace(Me.Name, "[\\/:*?e<e>|\s]", My.Settings.replacechar) & ("*ųɬͦ") 'Pfad Namensdatei Export
+                        Me.ExportReferencePath = My.Settings.piconpath & ("]") & ExportPath & "" & Reference & ("*ųɬͦ") 'Pfad Referenzdatei Export
+
+                    Else
+                        GetCheckData.RemoveFilter()
+
+                        GetCheckData.Filter = "" & GetBouquetCheckData(i).qŭɶ(4) & "" & GetBouquetCheckData(i).qŭɶ(5) & "" & GetBouquetCheckData(i).qŭɶ(6) & "&"
+
+                        If GetBouquetCheckData(i).qŭɶ(8) = ("") Then
+                            Me.Name = CStr(GetCheckData(0).qŭɶ(0)) 'Name aus Bouquet Satellites
+                        Else
+                            Me.Name = CStr(GetBouquetCheckData(i).qŭɶ(8)) 'Name aus Bouquet
+                        End If
+
+                        Reference = FormMain.jg((GetBouquetCheckData(i).qŭɶ(3) & ";" & GetCheckData(0).qŭɶ(1) & ";" & GetCheckData(0).qŭɶ(3) & ";" & GetCheckData(0).qŭɶ(4) & ";" & ToHexString(CLng(GetCheckData(0).qŭɶ(2)))).VŴɯͫѵ(";")) 'Referenz berrechnen
+
+                        Me.NamePath = My.Settings.piconpath & ("]") & ExportPath & "Zŋɥͮѧ՝" & Regex.Replace(Me.Name, "[\\/:*?e<e>|\s]", My.Settings.replacechar) & ("*ųɬͦ") 'Pfad Namensfile lokal
+                        Me.ReferencePath = My.Settings.piconpath & ("]") & ExportPath & "" & Reference & ("*ųɬͦ") 'Pfad Referenzfile lokal
+
+                        Me.ExportNamePath = My.Settings.piconpath & ("]") & ExportPath & "Zŋɥͮѧ՝" & Regex.Replace(Me.Name, "[\\/:*?e<e>|\s]", My.Settings.replacechar) & ("*ųɬͦ") 'Pfad Namensdatei Export
+                        Me.ExportReferencePath = My.Settings.piconpath & ("]") & ExportPath & "" & Reference & ("*ųɬͦ") 'Pfad Referenzdatei Export
+                    End If
+
+                    If actionstring = ("JŢɯͤ") Then 'Reference => NamePath
+
+                        If File.Exists(ReferencePath) Then 'Prüfen ob Referenzdatei vorhanden
+
+                            If File.Exists(NamePath) Then 'Prüfen ob Name-Datei vorhanden
+                                File.Delete(NamePath)
+                            End If
+
+                            If Me.Name.Contains(".") Or Me.Name.Contains("]") Then 'Ordnerstruktur anlegen wenn es ein '.' im Text gibt
+                                If Directory.Exists(Path.GetDirectoryName(NamePath)) = False Then
+                                    Directory.CreateDirectory(Path.GetDirectoryName(NamePath))
+                                End If
+                            End If
+
+                            Dim fiRefernce As New FileInfo(ReferencePath)
+
+                            Select Case fiRefernce.Length
+                                Case 0 'Reference-Symlink
+                                    SymlinkBindData.RemoveFilter()
+                                    SymlinkBindData.Filter = "rżɴͦпԦ" & actionstring & "*ĬɊ̈́эԨٴݲࡼ२੦ିద" & ExportPath & "" & ReferencePath.Replace(My.Settings.piconpath, "") & "&"
+                                    If SymlinkBindData.Count = 1 Then
+                                        Dim referencename As String = SymlinkBindData(0).qŭɶ(4)
+                                        SymlinkBindData.RemoveFilter()
+                                        SymlinkBindData.Filter = "" & ExportPath & "" & NamePath.Replace(My.Settings.piconpath, "") & "&" 'erstellen des Filter für suche
+
+                                        If SymlinkBindData.Count = 0 Then
+                                            SymlinkBindData.AddNew()
+                                            SymlinkBindData.Current("pźɲͤ") = "JŢɯͤ"
+                                            SymlinkBindData.Current("vŰɺͮѤ") = ExportPath
+                                            SymlinkBindData.Current("tŢɶͩ") = ""
+                                            SymlinkBindData.Current("jŢɯͤ") = NamePath.Replace(My.Settings.piconpath, "")
+                                            SymlinkBindData.Current("qŧɧ") = referencename
+                                            SymlinkBindData.EndEdit() 'Eintrag wird in DB geschrieben
+                                        ElseIf SymlinkBindData.Count = 1 Then
+                                            SymlinkBindData.Current("pźɲͤ") = "JŢɯͤ"
+                                            SymlinkBindData.Current("vŰɺͮѤ") = ExportPath
+                                            SymlinkBindData.Current("tŢɶͩ") = ""
+                                            SymlinkBindData.Current("jŢɯͤ") = NamePath.Replace(My.Settings.piconpath, "")
+                                            SymlinkBindData.Current("qŧɧ") = referencename
+                                            SymlinkBindData.EndEdit() 'Eintrag wird in DB geschrieben
+                                        End If
+
+                                        LB_Details.Text = Language.GetString("ExportCopy") & "!" & Path.GetFileName(NamePath)
+                                        LB_Status.Text = (i + 1) & ("#ĭȡ") & P_Status.Maximum
+                                        P_Status.PerformStep()
+                                        Application.DoEvents()
+
+                                        CreateSymbolicLinkA(NamePath, My.Settings.piconpath & referencename, 0)
+                                        SymlinkData.WriteXml(My.Settings.piconpath & ("")) 'Symlink-Datei herausschreiben
+
+                                    End If
+
+                                Case Else 'Copyvorgang
+                                    SymlinkBindData.RemoveFilter()
+                                    SymlinkBindData.Filter = "" & ExportPath & "" & NamePath.Replace(My.Settings.piconpath, "").Replace("&", "%Ħ") & "&"
+
+                                    If SymlinkBindData.Count = 1 Then 'bei einem Eintrag in Symlink-Datei, wird Datensatz gelöscht
+                                        SymlinkBindData.RemoveCurrent()
+                                        SymlinkBindData.EndEdit() 'Eintrag wird in DB gelöscht
+                                        SymlinkData.WriteXml(My.Settings.piconpath & ("")) 'Symlink-Datei herausschreiben
+                                    End If
+
+                                    LB_Details.Text = Language.GetString("ExportCopy") & "!" & Path.GetFileName(NamePath)
+                                    LB_Status.Text = (i + 1) & ("#ĭȡ") & P_Status.Maximum
+                                    P_Status.PerformStep()
+                                    Application.DoEvents()
+
+                                    File.Copy(ReferencePath, NamePath, True)
+                            End Select
+
+                        Else 'wenn Referenzdatei nicht vorhanden
+                            LanguageString = Language.GetString("ExportFileNotFound")
+                            LanguageString = LanguageString.Replace("'ő", ExportPath)
+                            LanguageString = LanguageString.Replace("'ŏ", Path.GetFileNameWithoutExtension(NamePath))
+
+                            LB_Details.Text = Language.GetString("ExportCopy") & "!" & Path.GetFileName(NamePath)
+                            LB_Status.Text = (i + 1) & ("#ĭȡ") & P_Status.Maximum
+                            P_Status.PerformStep()
+                            Application.DoEvents()
+
+                            FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString & ("")
+                            counter = counter + 1 'Anzahl nicht gefundener Bilder
+                        End If
+
+                    ElseIf actionstring = ("") Then 'NamePath => ReferencePath
+
+                        If File.Exists(NamePath) Then 'Prüfen ob Name-Datei vorhanden
+
+                            If File.Exists(ReferencePath) Then 'Prüfen ob Referenzdatei vorhanden
+                                File.Delete(ReferencePath)
+                            End If
+
+                            Dim fiName As New FileInfo(NamePath)
+
+                            Select Case fiName.Length
+                                Case 0 'Reference-Symlink
+                                    SymlinkBindData.RemoveFilter()
+                                    SymlinkBindData.Filter = "rżɴͦпԦ" & actionstring & "*ĬɊ̈́эԨٴݲࡼ२੦ିద" & ExportPath & "" & NamePath.Replace(My.Settings.piconpath, "") & "&"
+                                    If SymlinkBindData.Count = 1 Then
+                                        Dim referencename As String = SymlinkBindData(0).qŭɶ(4)
+
+                                        SymlinkBindData.RemoveFilter()
+                                        SymlinkBindData.Filter = "" & ExportPath & "" & ReferencePath.Replace(My.Settings.piconpath, "") & "&" 'erstellen des Filter für suche
+
+                                        If SymlinkBindData.Count = 0 Then
+                                            SymlinkBindData.AddNew()
+                                            SymlinkBindData.Current("pźɲͤ") = ""
+                                            SymlinkBindData.Current("vŰɺͮѤ") = ExportPath
+                                            SymlinkBindData.Current("tŢɶͩ") = ""
+                                            SymlinkBindData.Current("jŢɯͤ") = ReferencePath.Replace(My.Settings.piconpath, "")
+                                            SymlinkBindData.Current("qŧɧ") = referencename
+                                            SymlinkBindData.EndEdit() 'Eintrag wird in DB geschrieben
+                                        ElseIf SymlinkBindData.Count = 1 Then
+                                            SymlinkBindData.Current("pźɲͤ") = ""
+                                            SymlinkBindData.Current("vŰɺͮѤ") = ExportPath
+                                            SymlinkBindData.Current("tŢɶͩ") = ""
+                                            SymlinkBindData.Current("jŢɯͤ") = ReferencePath.Replace(My.Settings.piconpath, "")
+                                            SymlinkBindData.Current("qŧɧ") = referencename
+                                            SymlinkBindData.EndEdit() 'Eintrag wird in DB geschrieben
+                                        End If
+
+                                        LB_Details.Text = Language.GetString("ExportCopy") & "!" & Path.GetFileName(ReferencePath)
+                                        LB_Status.Text = (i + 1) & ("#ĭȡ") & P_Status.Maximum
+                                        P_Status.PerformStep()
+                                        Application.DoEvents()
+
+                                        CreateSymbolicLinkA(ReferencePath, My.Settings.piconpath & referencename, 0)
+                                        SymlinkData.WriteXml(My.Settings.piconpath & ("")) 'Symlink-Datei herausschreiben
+
+                                    End If
+
+                                Case Else 'Copyvorgang
+                                    SymlinkBindData.RemoveFilter()
+                                    SymlinkBindData.Filter = "" & ExportPath & "" & ReferencePath.Replace(My.Settings.piconpath, "") & "&"
+
+                                    If SymlinkBindData.Count = 1 Then 'bei einem Eintrag in Symlink-Datei, wird Datensatz gelöscht
+                                        SymlinkBindData.RemoveCurrent()
+                                        SymlinkBindData.EndEdit() 'Eintrag wird in DB gelöscht
+                                        SymlinkData.WriteXml(My.Settings.piconpath & ("")) 'Symlink-Datei herausschreiben
+                                    End If
+
+                                    LB_Details.Text = Language.GetString("ExportCopy") & "!" & Path.GetFileName(ReferencePath)
+                                    LB_Status.Text = (i + 1) & ("#ĭȡ") & P_Status.Maximum
+                                    P_Status.PerformStep()
+                                    Application.DoEvents()
+
+                                    File.Copy(NamePath, ReferencePath, True)
+                            End Select
+
+                        Else 'wenn Name-Datei nicht vorhanden
+                            LanguageString = Language.GetString("ExportFileNotFound")
+                            LanguageString = LanguageString.Replace("'ő", ExportPath)
+                            LanguageString = LanguageString.Replace("'œ", Path.GetFileNameWithoutExtension(ReferencePath))
+
+                            LB_Details.Text = Language.GetString("ExportCopy") & "!" & Path.GetFileName(ReferencePath)
+                            LB_Status.Text = (i + 1) & ("#ĭȡ") & P_Status.Maximum
+                            P_Status.PerformStep()
+                            Application.DoEvents()
+
+                            FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString & ("")
+                            counter = counter + 1 'Anzahl nicht gefundener Bilder
+                        End If
+                    End If
+                Next
+            End If
+
+            ' --- Meldungen ---
+
+            If counter > 0 Then
+                'Anzahl nicht gefundener Bilder gefunden
+                FormLog.TB_Log.Text = FormLog.TB_Log.Text & ("")
+
+                LanguageString = Language.GetString("ExportFileNotFoundCount") 'Anzahl der nicht gefundenen Bilder setzen
+                If My.Settings.showtype = ("") Then
+                    LanguageString = LanguageString.Replace("&ŇɆ", GetBouquetCheckData.Count) 'Anzahl Dateien
+                    LanguageString = LanguageString.Replace("'ń", GetBouquetCheckData.Count - counter) 'Anzahl gefundener Dateien
+                Else
+                    LanguageString = LanguageString.Replace("&ŇɆ", GetCheckData.Count) 'Anzahl Dateien
+                    LanguageString = LanguageString.Replace("'ń", GetCheckData.Count - counter) 'Anzahl gefundener Dateien
+                End If
+
+                FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString & ("")
+
+                FormLog.TB_Log.Text = FormLog.TB_Log.Text & ("")
+                Exit Sub
+            Else
+                FormLog.TB_Log.Text = FormLog.TB_Log.Text & Language.GetString("ExportDoneComplete").Replace("'ő", P_Status.Maximum) & ("")
+                FormLog.TB_Log.Text = FormLog.TB_Log.Text & ("")
+                Exit Sub
+            End If
+
+        Catch ex As Exception
+            FormMain.jk("", ex.ToString)
+            MsgBox(Language.GetString("ErrorUnknow"), MsgBoxStyle.Critical, Language.GetString("@Ŷɱͭѳ"))
+        End Try
+    End Sub
+
+#End Region
+
+End Class

@@ -1,0 +1,95 @@
+Imports System.IO
+Imports System.Text.RegularExpressions
+
+Partial Public Class PiconSyncForm
+    Inherits System.Windows.Forms.Form
+
+    Sub CopyPiconFile(ByVal BouquetFile As String, ByVal ServiceFile As String)
+        Try
+            Dim BouquetFileName As String = Configuration.SettingsAccess.Settings.piconpath & Regex.Replace(BouquetFile, StringDecoder.agl("CVn?"), Configuration.SettingsAccess.Settings.replacechar)
+            Dim ServiceFileName As String = Configuration.SettingsAccess.Settings.piconpath & Regex.Replace(ServiceFile, StringDecoder.agl("CVn?"), Configuration.SettingsAccess.Settings.replacechar)
+            If Not System.IO.Directory.Exists(System.IO.Path.GetDirectoryName(BouquetFileName)) Then
+                System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(BouquetFileName))
+            End If
+            If (System.IO.File.Exists(BouquetFileName)) Then
+                System.IO.File.Delete(BouquetFileName)
+            End If
+            If (System.IO.File.Exists(ServiceFileName)) Then
+                If Configuration.SettingsAccess.Settings.winsymlinks = True Then
+                    CreateSymbolicLinkA(BouquetFileName, ServiceFileName, 0)
+                Else
+                    System.IO.File.Copy(ServiceFileName, BouquetFileName, True)
+
+                End If
+            End If
+
+        Catch ex As Exception
+            App.Configuration.AppServices.Forms.FormMain.jk(StringDecoder.agl("CVnN\dIr"), ex.ToString)
+            MsgBox(Language.GetString(StringDecoder.agl("CUn.h[cN_NVn=TnCcNWdIr")), MsgBoxStyle.Critical, Language.GetString(StringDecoder.agl("@Ŷɱͭѳ")))
+        End Try
+    End Sub
+    Sub LoadBouquetFiles()
+        Try
+
+            App.Configuration.AppServices.Forms.FormMain.BouquetFileList.Clear()
+            Maximum = 0
+            For I = 0 To App.Configuration.AppServices.Forms.FormMain.ServiceData.Tables.Count - 1
+                Select Case App.Configuration.AppServices.Forms.FormMain.ServiceData.Tables(I).TableName
+                    Case StringDecoder.agl("fťɡͮѤ")
+                        App.Configuration.AppServices.Forms.FormMain.SortChannel.RemoveFilter()
+                        App.Configuration.AppServices.Forms.FormMain.SortChannel.DataSource = App.Configuration.AppServices.Forms.FormMain.ServiceData.Tables(I)
+                        App.Configuration.AppServices.Forms.FormMain.SortChannel.Filter = StringDecoder.agl("")
+                        Maximum += App.Configuration.AppServices.Forms.FormMain.SortChannel.Count
+                    Case StringDecoder.agl("pţɵ")
+                        App.Configuration.AppServices.Forms.FormMain.SortChannel.RemoveFilter()
+                        App.Configuration.AppServices.Forms.FormMain.SortChannel.DataSource = App.Configuration.AppServices.Forms.FormMain.ServiceData.Tables(I)
+                        App.Configuration.AppServices.Forms.FormMain.SortChannel.Filter = StringDecoder.agl("")
+                        Maximum += App.Configuration.AppServices.Forms.FormMain.SortChannel.Count
+                    Case StringDecoder.agl("dPG")
+                        App.Configuration.AppServices.Forms.FormMain.SortChannel.RemoveFilter()
+                        App.Configuration.AppServices.Forms.FormMain.SortChannel.DataSource = App.Configuration.AppServices.Forms.FormMain.ServiceData.Tables(I)
+                        App.Configuration.AppServices.Forms.FormMain.SortChannel.Filter = StringDecoder.agl("")
+                        Maximum += App.Configuration.AppServices.Forms.FormMain.SortChannel.Count
+                    Case StringDecoder.agl("nPG")
+                        App.Configuration.AppServices.Forms.FormMain.SortChannel.RemoveFilter()
+                        App.Configuration.AppServices.Forms.FormMain.SortChannel.DataSource = App.Configuration.AppServices.Forms.FormMain.ServiceData.Tables(I)
+                        App.Configuration.AppServices.Forms.FormMain.SortChannel.Filter = StringDecoder.agl("")
+                        Maximum += App.Configuration.AppServices.Forms.FormMain.SortChannel.Count
+                End Select
+            Next
+            App.Configuration.AppServices.Forms.FormMain.BouquetSort.RemoveFilter()
+            For j = 0 To App.Configuration.AppServices.Forms.FormMain.BouquetData.Tables.Count - 1
+
+
+                Select Case App.Configuration.AppServices.Forms.FormMain.BouquetData.Tables(j).TableName
+                    Case StringDecoder.agl("-SjǮPGp")
+                        App.Configuration.AppServices.Forms.FormMain.BouquetSort.DataSource = App.Configuration.AppServices.Forms.FormMain.BouquetData.Tables(j)
+                        App.Configuration.AppServices.Forms.FormMain.BouquetSort.RemoveFilter()
+                        Maximum += App.Configuration.AppServices.Forms.FormMain.BouquetSort.Count
+                        For i = 0 To App.Configuration.AppServices.Forms.FormMain.BouquetSort.Count - 1
+                            Dim BouquetFileName As String = CStr(CallByName(App.Configuration.AppServices.Forms.FormMain.BouquetSort.Item(i), StringDecoder.agl("qŭɶ"), CallType.Get, 9))
+                            If Not App.Configuration.AppServices.Forms.FormMain.BouquetFileList.Contains(BouquetFileName) Then
+                                App.Configuration.AppServices.Forms.FormMain.BouquetFileList.Add(BouquetFileName)
+
+                            End If
+                        Next
+                End Select
+            Next
+            P_Status.Value = 0
+            P_Status.Maximum = Maximum + 2
+        Catch ex As Exception
+            App.Configuration.AppServices.Forms.FormMain.jk(StringDecoder.agl("CVnN\dIr"), ex.ToString)
+            MsgBox(Language.GetString(StringDecoder.agl("CUn.h[cN_NVn=TnCcNWdIr")), MsgBoxStyle.Critical, Language.GetString(StringDecoder.agl("@Ŷɱͭѳ")))
+        End Try
+    End Sub
+    Sub ResetProgress()
+        Try
+            P_Status.Value = 0
+            P_Status.Maximum = App.Configuration.AppServices.Forms.FormMain.BouquetFileList.Count + 2
+        Catch ex As Exception
+            App.Configuration.AppServices.Forms.FormMain.jk(StringDecoder.agl("CVnN\dIr"), ex.ToString)
+            MsgBox(Language.GetString(StringDecoder.agl("CUn.h[cN_NVn=TnCcNWdIr")), MsgBoxStyle.Critical, Language.GetString(StringDecoder.agl("@Ŷɱͭѳ")))
+        End Try
+    End Sub
+
+End Class

@@ -1,0 +1,325 @@
+Imports System.Text.RegularExpressions
+
+Partial Public Class PiconSyncForm
+    Inherits Form
+
+    Public Sub UpdatePicons(ByVal Data As String, ByVal Type As String)
+        Try
+            Dim Log_Counter As Integer = 0
+            Picon = 0
+            Dim actFile As Integer = 0
+            Select Case My.Settings.showtype
+                Case StringDecoder.agl("")
+                    For TablePointer As Integer = 0 To CheckData.Tables.Count - 1
+                        If CheckData.Tables(TablePointer).TableName <> StringDecoder.agl("") Then
+                            GetCheckData.DataSource = CheckData.Tables(TablePointer)
+                        End If
+                    Next
+
+                    If My.Settings.channelfilter = True Then
+                        TypeFilter = StringDecoder.agl("")
+                        ServiceTypes.Clear()
+
+                        Dim typeslist() As String = My.Settings.servicetypes.Split(CChar(","))
+                        For servicetype As Integer = 0 To typeslist.Length - 1
+                            ServiceTypes.Add(StringDecoder.agl("") & typeslist(servicetype) & StringDecoder.agl("&"))
+                        Next
+
+                        For servicetype As Integer = 0 To ServiceTypes.Count - 1
+                            If servicetype = ServiceTypes.Count - 1 Then
+                                TypeFilter = TypeFilter & ServiceTypes(servicetype)
+                            Else
+                                TypeFilter = TypeFilter & ServiceTypes(servicetype) & StringDecoder.agl("$Ōɐ̡")
+                            End If
+                        Next
+                        TypeFilter = TypeFilter & StringDecoder.agl("")
+
+                        GetCheckData.RemoveFilter()
+                        GetCheckData.Filter = TypeFilter
+                    Else
+                        GetCheckData.RemoveFilter()
+                        GetCheckData.Filter = StringDecoder.agl("")
+                    End If
+                    LanguageString = Language.GetString(StringDecoder.agl(""))
+                    LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Data)
+                    FormLog.TB_Log.Text = FormLog.TB_Log.Text + StringDecoder.agl("")
+                    FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString & StringDecoder.agl("""ĩ") & Type & StringDecoder.agl("*ďȋ")
+                    FormLog.TB_Log.Text = FormLog.TB_Log.Text + StringDecoder.agl("")
+
+                    P_Status.Value = 0
+                    P_Status.Maximum = GetCheckData.Count
+
+                    For Service As Integer = 0 To GetCheckData.Count - 1
+                        LanguageString = Language.GetString(StringDecoder.agl(""))
+                        LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Data)
+                        Me.Text = LanguageString & StringDecoder.agl("""ĩ") & Type & StringDecoder.agl("-ģȯ̡") & Math.Round(((Service / GetCheckData.Count) * 100), 0) & StringDecoder.agl("$")
+
+                        If Type = StringDecoder.agl("JŢɯͤ") Then
+                            Dim ServiceName As String = CStr(CallByName(GetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
+                            Dim PiconPath As String = My.Settings.piconpath & StringDecoder.agl("]") & Data & StringDecoder.agl("]") & Type & StringDecoder.agl("]") & Regex.Replace(ServiceName, StringDecoder.agl(""), My.Settings.replacechar) & StringDecoder.agl("*ųɬͦ")
+
+                            LB_Details.Text = CStr(Language.GetString(StringDecoder.agl("")) & StringDecoder.agl("!") & CallByName(GetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
+                            LB_Status.Text = Service + 1 & StringDecoder.agl("#ĭȡ") & P_Status.Maximum
+
+                            If IO.File.Exists(PiconPath) = True Then
+                                Dim FileData As IO.FileInfo = New IO.FileInfo(PiconPath)
+                                If FileData.Length > 0 Then
+                                    SymlinkBindData.RemoveFilter()
+                                    SymlinkBindData.Filter = StringDecoder.agl("rżɴͦпԦ") & Type & StringDecoder.agl("*ĬɊ̈́эԨٴݲࡼ२੦ିద") & Data & StringDecoder.agl("") & PiconPath.Replace(My.Settings.piconpath, StringDecoder.agl("")).Replace(StringDecoder.agl("&"), StringDecoder.agl("%Ħ")) & StringDecoder.agl("&")
+                                    If SymlinkBindData.Count = 1 Then
+                                        actFile += 1
+                                    Else
+                                        Picon += 1
+                                    End If
+                                Else
+                                    actFile += 1
+                                End If
+                            Else
+                                LanguageString = Language.GetString(StringDecoder.agl(""))
+                                LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Data)
+                                LanguageString = LanguageString.Replace(StringDecoder.agl("'ŏ"), ServiceName)
+                                FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString + StringDecoder.agl("")
+                                Log_Counter = Log_Counter + 1
+                            End If
+                        ElseIf Type = StringDecoder.agl("") Then
+                            Dim ServiceName As String = CStr(CallByName(GetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
+                            Dim PiconName As String = FormMain.jg(DirectCast(CallByName(
+                                CallByName(GetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 5) & StringDecoder.agl(";") &
+                                CallByName(GetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 1) & StringDecoder.agl(";") &
+                                CallByName(GetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 3) & StringDecoder.agl(";") &
+                                CallByName(GetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl(";") &
+                                ToHexString(CLng(CallByName(GetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 2))),
+                                StringDecoder.agl("VŴɯͫѵ"), CallType.Get, StringDecoder.agl(";")), String()))
+                            Dim PiconPath As String = My.Settings.piconpath & StringDecoder.agl("]") & Data & StringDecoder.agl("]") & Type & StringDecoder.agl("]") & PiconName & StringDecoder.agl("*ųɬͦ")
+                            LB_Details.Text = Language.GetString(StringDecoder.agl("")) & StringDecoder.agl("!") & PiconName
+                            LB_Status.Text = Service + 1 & StringDecoder.agl("#ĭȡ") & P_Status.Maximum
+
+                            If IO.File.Exists(PiconPath) = True Then
+                                Dim FileData As IO.FileInfo = New IO.FileInfo(PiconPath)
+                                If FileData.Length > 0 Then
+                                    SymlinkBindData.RemoveFilter()
+                                    SymlinkBindData.Filter = StringDecoder.agl("rżɴͦпԦ") & Type & StringDecoder.agl("*ĬɊ̈́эԨٴݲࡼ२੦ିద") & Data & StringDecoder.agl("") & PiconPath.Replace(My.Settings.piconpath, StringDecoder.agl("")) & StringDecoder.agl("&")
+                                    If SymlinkBindData.Count = 1 Then
+                                        actFile += 1
+                                    Else
+                                        Picon += 1
+                                    End If
+                                Else
+                                    actFile += 1
+                                End If
+                            Else
+                                LanguageString = Language.GetString(StringDecoder.agl(""))
+                                LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Data)
+                                LanguageString = LanguageString.Replace(StringDecoder.agl("'œ"), PiconName)
+                                LanguageString = LanguageString.Replace(StringDecoder.agl("'ŏ"), ServiceName)
+                                FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString + StringDecoder.agl("")
+                                Log_Counter = Log_Counter + 1
+                            End If
+                        End If
+                        P_Status.PerformStep()
+                        Application.DoEvents()
+                    Next
+
+                Case StringDecoder.agl("")
+
+                    For TablePointer As Integer = 0 To CheckData.Tables.Count - 1
+                        If CheckData.Tables(TablePointer).TableName <> StringDecoder.agl("") Then
+                            GetCheckData.DataSource = CheckData.Tables(TablePointer)
+                        End If
+                    Next
+
+                    For TablePointer As Integer = 0 To CheckBouquetData.Tables.Count - 1
+                        If CheckBouquetData.Tables(TablePointer).TableName <> StringDecoder.agl("") Then
+                            Me.GetBouquetCheckData.DataSource = CheckBouquetData.Tables(TablePointer)
+                        End If
+                    Next
+                    If My.Settings.channelfilter = True Then
+                        TypeFilter = StringDecoder.agl("")
+                        HexTypeFilter = StringDecoder.agl("")
+
+                        ServiceTypes.Clear()
+                        HexServiceTypes.Clear()
+
+                        Dim typeslist() As String = My.Settings.servicetypes.Split(CChar(","))
+                        For servicetype As Integer = 0 To typeslist.Length - 1
+                            ServiceTypes.Add(StringDecoder.agl("") & typeslist(servicetype) & StringDecoder.agl("&"))
+                            HexServiceTypes.Add(StringDecoder.agl("") & ToUpperHexString(CLng(typeslist(servicetype))) & StringDecoder.agl("&"))
+                        Next
+
+                        For servicetype As Integer = 0 To ServiceTypes.Count - 1
+                            If servicetype = ServiceTypes.Count - 1 Then
+                                TypeFilter = TypeFilter & ServiceTypes(servicetype)
+                                HexTypeFilter = HexTypeFilter & HexServiceTypes(servicetype)
+                            Else
+                                TypeFilter = TypeFilter & ServiceTypes(servicetype) & StringDecoder.agl("$Ōɐ̡")
+                                HexTypeFilter = HexTypeFilter & HexServiceTypes(servicetype) & StringDecoder.agl("$Ōɐ̡")
+                            End If
+                        Next
+                    End If
+
+                    If My.Settings.channelfilter = True Then
+                        GetBouquetCheckData.RemoveFilter()
+                        GetBouquetCheckData.Filter = StringDecoder.agl(")") & HexTypeFilter & StringDecoder.agl("")
+                        GetCheckData.RemoveFilter()
+                        GetCheckData.Filter = TypeFilter
+                    Else
+                        GetBouquetCheckData.RemoveFilter()
+                        GetBouquetCheckData.Filter = StringDecoder.agl("")
+                        GetCheckData.RemoveFilter()
+                        GetCheckData.Filter = StringDecoder.agl("")
+                    End If
+
+                    LanguageString = Language.GetString(StringDecoder.agl(""))
+                    LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Data)
+                    FormLog.TB_Log.Text = FormLog.TB_Log.Text + StringDecoder.agl("")
+                    FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString & StringDecoder.agl("""ĩ") & Type & StringDecoder.agl("*ďȋ")
+                    FormLog.TB_Log.Text = FormLog.TB_Log.Text + StringDecoder.agl("")
+
+                    P_Status.Value = 0
+                    P_Status.Maximum = Me.GetBouquetCheckData.Count
+                    For Service As Integer = 0 To GetBouquetCheckData.Count - 1
+                        Me.ID = CStr(ParseHexString(CStr(CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 3))))
+                        LanguageString = Language.GetString(StringDecoder.agl(""))
+                        LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Data)
+                        Me.Text = LanguageString & StringDecoder.agl("""ĩ") & Type & StringDecoder.agl("-ģȯ̡") & Math.Round(((Service / GetBouquetCheckData.Count) * 100), 0) & StringDecoder.agl("$")
+                        If Type = StringDecoder.agl("JŢɯͤ") Then
+                            Dim EventName As String = String.Empty
+                            Dim PiconPath As String = String.Empty
+                            GetCheckData.RemoveFilter()
+                            GetCheckData.Filter = CStr(StringDecoder.agl("") & CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl("") & CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 5) & StringDecoder.agl("") & CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 6) & StringDecoder.agl("") & ID & StringDecoder.agl("&"))
+                            If GetCheckData.Count > 0 Then
+                                If CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8) <> StringDecoder.agl("") Then
+                                    EventName = CStr(CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8))
+                                Else
+                                    EventName = CStr(CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
+                                End If
+                                PiconPath = My.Settings.piconpath & StringDecoder.agl("]") & Data & StringDecoder.agl("]") & Type & StringDecoder.agl("]") & Regex.Replace(EventName, StringDecoder.agl(""), My.Settings.replacechar) & StringDecoder.agl("*ųɬͦ")
+                            Else
+                                GetCheckData.RemoveFilter()
+                                GetCheckData.Filter = CStr(StringDecoder.agl("") & CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl("") & CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 5) & StringDecoder.agl("") & CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 6) & StringDecoder.agl("&"))
+                                If GetCheckData.Count > 0 Then
+                                    EventName = CStr(CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
+                                    PiconPath = My.Settings.piconpath & StringDecoder.agl("]") & Data & StringDecoder.agl("]") & Type & StringDecoder.agl("]") & Regex.Replace(EventName, StringDecoder.agl(""), My.Settings.replacechar) & StringDecoder.agl("*ųɬͦ")
+                                End If
+                            End If
+                            LB_Details.Text = Language.GetString(StringDecoder.agl("")) & StringDecoder.agl("!") & EventName
+                            LB_Status.Text = Service + 1 & StringDecoder.agl("#ĭȡ") & P_Status.Maximum
+
+                            If IO.File.Exists(PiconPath) = True Then
+                                Dim FileData As IO.FileInfo = New IO.FileInfo(PiconPath)
+                                If FileData.Length > 0 Then
+                                    SymlinkBindData.RemoveFilter()
+                                    SymlinkBindData.Filter = StringDecoder.agl("rżɴͦпԦ") & Type & StringDecoder.agl("*ĬɊ̈́эԨٴݲࡼ२੦ିద") & Data & StringDecoder.agl("") & PiconPath.Replace(My.Settings.piconpath, StringDecoder.agl("")).Replace(StringDecoder.agl("&"), StringDecoder.agl("%Ħ")) & StringDecoder.agl("&")
+                                    If SymlinkBindData.Count = 1 Then
+                                        actFile += 1
+                                    Else
+                                        Picon += 1
+                                    End If
+                                Else
+                                    actFile += 1
+                                End If
+                            Else
+                                LanguageString = Language.GetString(StringDecoder.agl(""))
+                                LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Data)
+                                LanguageString = LanguageString.Replace(StringDecoder.agl("'ŏ"), EventName)
+                                FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString + StringDecoder.agl("")
+                                Log_Counter = Log_Counter + 1
+                            End If
+                        ElseIf Type = StringDecoder.agl("") Then
+                            Dim EventName As String = String.Empty
+                            Dim PiconPath As String = String.Empty
+                            Dim Picondata As String = String.Empty
+
+                            GetCheckData.RemoveFilter()
+                            GetCheckData.Filter = CStr(StringDecoder.agl("") & CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl("") & CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 5) & StringDecoder.agl("") & CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 6) & StringDecoder.agl("") & ID & StringDecoder.agl("&"))
+                            If GetCheckData.Count > 0 Then
+                                If CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8) <> StringDecoder.agl("") Then
+                                    EventName = CStr(CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8))
+                                Else
+                                    EventName = CStr(CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
+                                End If
+                                Picondata = FormMain.jg(DirectCast(CallByName(
+                                    CStr(ParseHexString(CStr(CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 3)))) & StringDecoder.agl(";") &
+                                    CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 1) & StringDecoder.agl(";") &
+                                    CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 3) & StringDecoder.agl(";") &
+                                    CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl(";") &
+                                    ToHexString(CLng(CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 2))),
+                                    StringDecoder.agl("VŴɯͫѵ"), CallType.Get, StringDecoder.agl(";")), String()))
+                                PiconPath = My.Settings.piconpath & StringDecoder.agl("]") & Data & StringDecoder.agl("]") & Type & StringDecoder.agl("]") & Picondata & StringDecoder.agl("*ųɬͦ")
+                            Else
+                                GetCheckData.RemoveFilter()
+                                GetCheckData.Filter = CStr(StringDecoder.agl("") & CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl("") & CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 5) & StringDecoder.agl("") & CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 6) & StringDecoder.agl("&"))
+                                If GetCheckData.Count > 0 Then
+                                    If CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8) <> StringDecoder.agl("") Then
+                                        EventName = CStr(CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8))
+                                    Else
+                                        EventName = CStr(CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
+                                    End If
+                                    Picondata = FormMain.jg(DirectCast(CallByName(
+                                        CStr(ParseHexString(CStr(CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 3)))) & StringDecoder.agl(";") &
+                                        CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 1) & StringDecoder.agl(";") &
+                                        CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 3) & StringDecoder.agl(";") &
+                                        CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl(";") &
+                                        ToHexString(CLng(CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 2))),
+                                        StringDecoder.agl("VŴɯͫѵ"), CallType.Get, StringDecoder.agl(";")), String()))
+                                    PiconPath = My.Settings.piconpath & StringDecoder.agl("]") & Data & StringDecoder.agl("]") & Type & StringDecoder.agl("]") & Picondata & StringDecoder.agl("*ųɬͦ")
+                                End If
+                            End If
+                            LB_Details.Text = Language.GetString(StringDecoder.agl("")) & StringDecoder.agl("!") & Picondata
+                            LB_Status.Text = Service + 1 & StringDecoder.agl("#ĭȡ") & P_Status.Maximum
+
+                            If IO.File.Exists(PiconPath) = True Then
+                                Dim FileData As IO.FileInfo = New IO.FileInfo(PiconPath)
+                                If FileData.Length > 0 Then
+                                    SymlinkBindData.RemoveFilter()
+                                    SymlinkBindData.Filter = StringDecoder.agl("rżɴͦпԦ") & Type & StringDecoder.agl("*ĬɊ̈́эԨٴݲࡼ२੦ିద") & Data & StringDecoder.agl("") & PiconPath.Replace(My.Settings.piconpath, StringDecoder.agl("")) & StringDecoder.agl("&")
+                                    If SymlinkBindData.Count = 1 Then
+                                        actFile += 1
+                                    Else
+                                        Picon += 1
+                                    End If
+                                Else
+                                    actFile += 1
+                                End If
+                            Else
+                                LanguageString = Language.GetString(StringDecoder.agl(""))
+                                LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Data)
+                                LanguageString = LanguageString.Replace(StringDecoder.agl("'œ"), Picondata)
+                                LanguageString = LanguageString.Replace(StringDecoder.agl("'ŏ"), EventName)
+                                FormLog.TB_Log.Text = FormLog.TB_Log.Text + LanguageString + StringDecoder.agl("")
+                                Log_Counter = Log_Counter + 1
+                            End If
+                        End If
+                        P_Status.PerformStep()
+                        Application.DoEvents()
+                    Next
+            End Select
+            If Log_Counter > 0 Then
+                FormLog.TB_Log.Text = FormLog.TB_Log.Text + StringDecoder.agl("")
+                LanguageString = Language.GetString(StringDecoder.agl(""))
+                LanguageString = LanguageString.Replace(StringDecoder.agl("'ń"), CStr(Log_Counter))
+                FormLog.TB_Log.Text = FormLog.TB_Log.Text + LanguageString + StringDecoder.agl("")
+                FormLog.TB_Log.Text = FormLog.TB_Log.Text + StringDecoder.agl("")
+            Else
+                If actFile > 0 Then
+                    LanguageString = Language.GetString(StringDecoder.agl(""))
+                    LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), CStr(Picon))
+                    LanguageString = LanguageString.Replace(StringDecoder.agl("'Œ"), CStr(actFile))
+                    FormLog.TB_Log.Text = FormLog.TB_Log.Text + LanguageString + StringDecoder.agl("")
+                    FormLog.TB_Log.Text = FormLog.TB_Log.Text + StringDecoder.agl("")
+                Else
+                    LanguageString = Language.GetString(StringDecoder.agl(""))
+                    LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), CStr(Picon))
+                    FormLog.TB_Log.Text = FormLog.TB_Log.Text + LanguageString + StringDecoder.agl("")
+                    FormLog.TB_Log.Text = FormLog.TB_Log.Text + StringDecoder.agl("")
+                End If
+
+            End If
+        Catch ex As Exception
+            FormMain.jk(StringDecoder.agl(""), ex.ToString)
+
+            MsgBox(Language.GetString(StringDecoder.agl("")), MsgBoxStyle.Critical, Language.GetString(StringDecoder.agl("@Ŷɱͭѳ")))
+        End Try
+    End Sub
+
+End Class

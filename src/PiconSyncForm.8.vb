@@ -1,0 +1,286 @@
+Imports System.Text.RegularExpressions
+Imports System.IO
+Imports App.Configuration
+
+Partial Public Class PiconSyncForm
+    Inherits Form
+
+    Public Sub ExportPicons(ByVal type As String, ByVal by As String)
+
+        Try
+            Dim fehler As Integer = 0
+            Dim copy As Integer = 0
+            PiconCount = 0
+            PiconFiles = 0
+            If SettingsAccess.Settings.showtype = "" Then
+                For i As Integer = 0 To CheckData.Tables.Count - 1
+
+                    If CheckData.Tables(i).TableName = "" Then
+                        GetCheckData.DataSource = CheckData.Tables(i)
+                    End If
+
+                Next i
+                If SettingsAccess.Settings.channelfilter = True Then
+                    TypeFilter = ""
+                    ServiceTypes.Clear()
+                    For Each servicetype As String In SettingsAccess.Settings.servicetypes.Split(",")
+                        ServiceTypes.Add("'" + servicetype + "*")
+                    Next
+
+                    For type_index As Integer = 0 To ServiceTypes.Count - 1
+                        If type_index = ServiceTypes.Count - 1 Then
+                            TypeFilter += ServiceTypes(type_index)
+                        Else
+                            TypeFilter += ServiceTypes(type_index) + "-or-"
+                        End If
+                    Next
+                    TypeFilter += "'"
+
+                    GetCheckData.RemoveFilter()
+                    GetCheckData.Filter = TypeFilter
+                Else
+                    GetCheckData.RemoveFilter()
+                    GetCheckData.Filter = ""
+                End If
+                LanguageString = Language.GetString("U_TB_Log_ExportPicons")
+                LanguageString = LanguageString.Replace("$AnzahlSender", type)
+                AppServices.Forms.FormLog.TB_Log.Text &= Environment.NewLine
+                AppServices.Forms.FormLog.TB_Log.Text &= LanguageString & " " + by & "- " & Language.GetString("Iūɠͣѭ") & ""
+                AppServices.Forms.FormLog.TB_Log.Text &= Environment.NewLine
+                P_Status.Value = 0
+                P_Status.Maximum = GetCheckData.Count
+                Dim was() As String = SettingsAccess.Settings.lastservicefile.Split("\")
+                Dim folderse As String = was(was.Length - 2)
+                Dim ExportPath As String = SettingsAccess.Settings.exportpath & "]" & Date.Today & "]" & folderse & "]" & type & "]" & by & "]"
+                If Directory.Exists(ExportPath) Then
+                    Directory.Delete(ExportPath, True)
+                    Directory.CreateDirectory(Path.GetDirectoryName(ExportPath))
+                Else
+                    Directory.CreateDirectory(Path.GetDirectoryName(ExportPath))
+                End If
+                For i As Integer = 0 To GetCheckData.Count - 1
+                    LanguageString = Language.GetString("U_TB_Log_ExportPicons")
+                    LanguageString = LanguageString.Replace("$AnzahlSender", type)
+                    Me.Text = LanguageString & " " + by & "- " + CStr(Math.Round((i / GetCheckData.Count * 100), 0)) + "%"
+                    PiconFiles += 1
+                    Select Case by
+                        Case "Servicename"
+                            Dim picon As String = GetCheckData.Item(i).Item(0)
+                            Dim piconrg As String = SettingsAccess.Settings.piconpath & "]" & type & "]" & by & "]" & picon & ".png"
+                            LB_Details.Text = Language.GetString("C_ExportCreatingPicon") & "! " & GetCheckData.Item(i).Item(0)
+                            LB_Status.Text = CStr(i + 1) + " von " + CStr(P_Status.Maximum)
+                            If File.Exists(piconrg) Then
+                                Dim CopyPath As String = SettingsAccess.Settings.exportpath & "]" & Date.Today & "]" & folderse & "]" & type & "]" & by & "]" & picon & ".png"
+                                If Not Directory.Exists(Path.GetDirectoryName(CopyPath)) Then
+                                    Directory.CreateDirectory(Path.GetDirectoryName(CopyPath))
+                                End If
+                                If File.Exists(CopyPath) Then
+                                    copy += 1
+                                End If
+                                File.Copy(piconrg, CopyPath, True)
+                                PiconCount += 1
+                            Else
+                                LanguageString = Language.GetString("C_PiconNotExisting")
+                                LanguageString = LanguageString.Replace("$ServiceString", type)
+                                LanguageString = LanguageString.Replace("$anylonganddatasting", picon)
+                                AppServices.Forms.FormLog.TB_Log.Text &= LanguageString & Environment.NewLine
+                                fehler += 1
+                            End If
+                        Case "SNR_NS_ON_ES_TS"
+                            Dim piconname As String = GetCheckData.Item(i).Item(0)
+                            Dim serviceList() As String = (GetCheckData.Item(i).Item(5) & ";" & GetCheckData.Item(i).Item(1) & ";" & GetCheckData.Item(i).Item(3) & ";" & GetCheckData.Item(i).Item(4) & ";" & ToHexString(GetCheckData.Item(i).Item(2))).Split(";")
+                            Dim picon As String = AppServices.Forms.FormMain.SnrGetServices(serviceList)
+                            Dim piconrg As String = SettingsAccess.Settings.piconpath & "]" & type & "]" & by & "]" & picon & ".png"
+
+                            LB_Details.Text = Language.GetString("C_ExportCreatingPicon") & "! " & picon
+                            LB_Status.Text = CStr(i + 1) + " von " + CStr(P_Status.Maximum)
+
+                            If File.Exists(piconrg) Then
+                                Dim CopyPath As String = SettingsAccess.Settings.exportpath & "]" & Date.Today & "]" & folderse & "]" & type & "]" & by & "]" & picon & ".png"
+                                If Not Directory.Exists(Path.GetDirectoryName(CopyPath)) Then
+                                    Directory.CreateDirectory(Path.GetDirectoryName(CopyPath))
+                                End If
+                                If File.Exists(CopyPath) Then
+                                    copy += 1
+                                End If
+                                File.Copy(piconrg, CopyPath, True)
+                                PiconCount += 1
+                            Else
+                                LanguageString = Language.GetString("C_PiconNotExisting")
+                                LanguageString = LanguageString.Replace("$ServiceString", type)
+                                LanguageString = LanguageString.Replace("$anylonganddatasting", piconname)
+                                LanguageString = LanguageString.Replace("($PiconrepoZugriff)", picon)
+                                AppServices.Forms.FormLog.TB_Log.Text &= LanguageString & Environment.NewLine
+                                fehler += 1
+                            End If
+                    End Select
+                    P_Status.PerformStep()
+                    System.Windows.Forms.Application.DoEvents()
+                Next
+            Else
+                For i As Integer = 0 To CheckData.Tables.Count - 1
+                    If CheckData.Tables(i).TableName = "" Then
+                        GetCheckData.DataSource = CheckData.Tables(i)
+                    End If
+                Next i
+                For i As Integer = 0 To CheckBouquetData.Tables.Count - 1
+                    If CheckBouquetData.Tables(i).TableName = "" Then
+                        GetBouquetCheckData.DataSource = CheckBouquetData.Tables(i)
+                    End If
+                Next i
+                If SettingsAccess.Settings.channelfilter = True Then
+                    TypeFilter = ""
+                    HexTypeFilter = ""
+                    ServiceTypes.Clear()
+                    HexServiceTypes.Clear()
+                    For Each servicetype As String In SettingsAccess.Settings.servicetypes.Split(",")
+                        ServiceTypes.Add("'" + servicetype + "*")
+                        HexServiceTypes.Add("'" + ToUpperHexString(servicetype) + "*")
+                    Next
+                    For type_index As Integer = 0 To ServiceTypes.Count - 1
+                        If type_index = ServiceTypes.Count - 1 Then
+                            TypeFilter += ServiceTypes(type_index)
+                            HexTypeFilter += HexServiceTypes(type_index)
+                        Else
+                            TypeFilter += ServiceTypes(type_index) + "-or-"
+                            HexTypeFilter += HexServiceTypes(type_index) + "-or-"
+                        End If
+                    Next
+
+                    GetBouquetCheckData.RemoveFilter()
+                    GetBouquetCheckData.Filter = "(" & HexTypeFilter & "'"
+
+                    GetCheckData.RemoveFilter()
+                    GetCheckData.Filter = TypeFilter
+                Else
+                    GetBouquetCheckData.RemoveFilter()
+                    GetCheckData.RemoveFilter()
+                    GetCheckData.Filter = ""
+                End If
+                LanguageString = Language.GetString("U_TB_Log_ExportPicons")
+                LanguageString = LanguageString.Replace("$AnzahlSender", type)
+                AppServices.Forms.FormLog.TB_Log.Text &= Environment.NewLine
+                AppServices.Forms.FormLog.TB_Log.Text &= LanguageString & " " + by & "- " & Language.GetString("Iūɠͣѭ") & ""
+                AppServices.Forms.FormLog.TB_Log.Text &= Environment.NewLine
+                P_Status.Value = 0
+                P_Status.Maximum = GetBouquetCheckData.Count
+                Dim was() As String = SettingsAccess.Settings.lastservicefile.Split("\")
+                Dim folderse As String = was(was.Length - 2)
+                For counter As Integer = 0 To GetBouquetCheckData.Count - 1
+                    ID = ParseHexString(GetBouquetCheckData.Item(counter).Item(3))
+                    PiconFiles += 1
+                    LanguageString = Language.GetString("U_TB_Log_ExportPicons")
+                    LanguageString = LanguageString.Replace("$AnzahlSender", type)
+                    Me.Text = LanguageString & " " + by & "- " + CStr(Math.Round((counter / GetBouquetCheckData.Count * 100), 0)) + "%"
+                    Select Case by
+                        Case "Servicename"
+                            GetCheckData.RemoveFilter()
+                            GetCheckData.Filter = "" & GetBouquetCheckData.Item(counter).Item(4) & "" & GetBouquetCheckData.Item(counter).Item(5) & "" & GetBouquetCheckData.Item(counter).Item(6) & "" & ID & "&"
+
+                            Dim piconname As String = String.Empty
+                            Dim piconrg As String = String.Empty
+                            If GetCheckData.Count > 0 Then
+                                If GetBouquetCheckData.Item(counter).Item(8) = "" Then
+                                    piconname = GetCheckData.Item(0).Item(0)
+                                Else
+                                    piconname = GetBouquetCheckData.Item(counter).Item(8)
+                                End If
+                                piconrg = SettingsAccess.Settings.piconpath & "]" & type & "]" & by & "]" & Regex.Replace(piconname, "[\\\:\*\?""<>\|]", SettingsAccess.Settings.replacechar) & ".png"
+
+                            Else
+                                GetCheckData.RemoveFilter()
+                                GetCheckData.Filter = "" & GetBouquetCheckData.Item(counter).Item(4) & "" & GetBouquetCheckData.Item(counter).Item(5) & "" & GetBouquetCheckData.Item(counter).Item(6) & "&"
+                                If GetCheckData.Count > 0 Then
+                                    If GetBouquetCheckData.Item(counter).Item(8) = "" Then
+                                        piconname = GetCheckData.Item(0).Item(0)
+                                    Else
+                                        piconname = GetBouquetCheckData.Item(counter).Item(8)
+                                    End If
+                                    piconrg = SettingsAccess.Settings.piconpath & "]" & type & "]" & by & "]" & Regex.Replace(piconname, "[\\\:\*\?""<>\|]", SettingsAccess.Settings.replacechar) & ".png"
+
+                                End If
+                            End If
+                            LB_Details.Text = Language.GetString("C_ExportCreatingPicon") & "! " & piconname
+                            LB_Status.Text = CStr(counter + 1) + " von " + CStr(P_Status.Maximum)
+                            If File.Exists(piconrg) Then
+                                Dim CopyPath As String = SettingsAccess.Settings.exportpath & "]" & Date.Today & "]" & folderse & "]" & type & "]" & by & "]" & piconname & ".png"
+                                If Not Directory.Exists(Path.GetDirectoryName(CopyPath)) Then
+                                    Directory.CreateDirectory(Path.GetDirectoryName(CopyPath))
+                                End If
+                                If File.Exists(CopyPath) Then
+                                    copy += 1
+                                End If
+                                File.Copy(piconrg, CopyPath, True)
+                                PiconCount += 1
+                            Else
+                                LanguageString = Language.GetString("C_PiconNotExisting")
+                                LanguageString = LanguageString.Replace("$ServiceString", type)
+                                LanguageString = LanguageString.Replace("$anylonganddatasting", piconname)
+                                AppServices.Forms.FormLog.TB_Log.Text &= LanguageString & Environment.NewLine
+                                fehler += 1
+                            End If
+                        Case "SNR_NS_ON_ES_TS"
+                            GetCheckData.RemoveFilter()
+                            GetCheckData.Filter = "" & GetBouquetCheckData.Item(counter).Item(4) & "" & GetBouquetCheckData.Item(counter).Item(5) & "" & GetBouquetCheckData.Item(counter).Item(6) & "" & ID & "&"
+                            Dim piconname As String = String.Empty
+                            Dim piconsrg As String = String.Empty
+                            Dim piconrg As String = String.Empty
+                            If GetCheckData.Count > 0 Then
+                                piconname = GetCheckData.Item(0).Item(0)
+                                Dim serviceList() As String = (GetCheckData.Item(0).Item(5) & ";" & GetCheckData.Item(0).Item(1) & ";" & GetCheckData.Item(0).Item(3) & ";" & GetCheckData.Item(0).Item(4) & ";" & ToHexString(GetCheckData.Item(0).Item(2))).Split(";")
+                                piconsrg = AppServices.Forms.FormMain.SnrGetServices(serviceList)
+                                piconrg = SettingsAccess.Settings.piconpath & "]" & type & "]" & by & "]" & piconsrg & ".png"
+                            Else
+                                GetCheckData.RemoveFilter()
+                                GetCheckData.Filter = "" & GetBouquetCheckData.Item(counter).Item(4) & "" & GetBouquetCheckData.Item(counter).Item(5) & "" & GetBouquetCheckData.Item(counter).Item(6) & "&"
+                                If GetCheckData.Count > 0 Then
+                                    piconname = GetCheckData.Item(0).Item(0)
+                                    Dim serviceList() As String = (GetCheckData.Item(0).Item(5) & ";" & GetCheckData.Item(0).Item(1) & ";" & GetCheckData.Item(0).Item(3) & ";" & GetCheckData.Item(0).Item(4) & ";" & ToHexString(GetCheckData.Item(0).Item(2))).Split(";")
+                                    piconsrg = AppServices.Forms.FormMain.SnrGetServices(serviceList)
+                                    piconrg = SettingsAccess.Settings.piconpath & "]" & type & "]" & by & "]" & piconsrg & ".png"
+                                End If
+                            End If
+                            LB_Details.Text = Language.GetString("C_ExportCreatingPicon") & "! " & piconsrg
+                            LB_Status.Text = CStr(counter + 1) + " von " + CStr(P_Status.Maximum)
+                            If File.Exists(piconrg) Then
+                                Dim CopyPath As String = SettingsAccess.Settings.exportpath & "]" & Date.Today & "]" & folderse & "]" & type & "]" & by & "]" & piconsrg & ".png"
+                                If Not Directory.Exists(Path.GetDirectoryName(CopyPath)) Then
+                                    Directory.CreateDirectory(Path.GetDirectoryName(CopyPath))
+                                End If
+                                If File.Exists(CopyPath) Then
+                                    copy += 1
+                                End If
+                                File.Copy(piconrg, CopyPath, True)
+                                PiconCount += 1
+                            Else
+                                LanguageString = Language.GetString("C_PiconNotExisting")
+                                LanguageString = LanguageString.Replace("$ServiceString", type)
+                                LanguageString = LanguageString.Replace("$anylonganddatasting", piconname)
+                                LanguageString = LanguageString.Replace("($PiconrepoZugriff)", piconsrg)
+                                AppServices.Forms.FormLog.TB_Log.Text &= LanguageString & Environment.NewLine
+                                fehler += 1
+                            End If
+                    End Select
+                    P_Status.PerformStep()
+                    System.Windows.Forms.Application.DoEvents()
+                Next
+            End If
+
+            If fehler > 0 Then
+                AppServices.Forms.FormLog.TB_Log.Text &= Environment.NewLine
+                LanguageString = Language.GetString("U_TB_Log_ExportPiconsOK")
+                LanguageString = LanguageString.Replace("&ŇɆ", PiconFiles)
+                LanguageString = LanguageString.Replace("'ń", PiconFiles - copy - fehler)
+                AppServices.Forms.FormLog.TB_Log.Text += LanguageString & Environment.NewLine
+                AppServices.Forms.FormLog.TB_Log.Text &= Environment.NewLine
+            Else
+                AppServices.Forms.FormLog.TB_Log.Text &= Language.GetString("U_TB_Log_ExportPiconsNOTOK").Replace("$Anzahl", PiconFiles) & Environment.NewLine
+                AppServices.Forms.FormLog.TB_Log.Text &= Environment.NewLine
+            End If
+
+        Catch ex As Exception
+            AppServices.Forms.FormMain.TB_log("C_Error", ex.ToString())
+            MsgBox(Language.GetString("U_ExportPiconError"), MsgBoxStyle.Critical, Language.GetString("C_Error"))
+        End Try
+    End Sub
+End Class
