@@ -1,6 +1,6 @@
 Imports System.Resources
 Imports System.ComponentModel
-Public Class AboutForm
+Public Class FormAbout
     Dim Language As ResourceManager
 
     Private Sub FormAbout_Load(ByVal sender As Object, ByVal e As System.EventArgs) _
@@ -9,12 +9,12 @@ Public Class AboutForm
         Call ApplyLanguage()
 
         ' Ecriture Credit(s)
-        RTB_Credits.Rtf = My.Resources.about
+        RTB_Credits.Rtf = Imaging.Cache.AppResources.about
     End Sub
 
 
     Public Sub ApplyLanguage()
-        Language = MainForm.Language
+        Language = FormMain.Language
 
         ' Nom des controles:
         Me.Text = Language.GetString("FormAbout_Title")
@@ -24,12 +24,12 @@ Public Class AboutForm
 
     Private Sub FormAbout_Closing(ByVal sender As Object, ByVal e As _
         CancelEventArgs) Handles MyBase.Closing
-        MainForm.FormList.Remove(Me)
-        Select Case MainForm.FormList.Count
+        FormMain.FormList.Remove(Me)
+        Select Case FormMain.FormList.Count
             Case 0
-                MainForm.TI_FadeIn.Enabled = True
+                FormMain.TI_FadeIn.Enabled = True
             Case Else
-                MainForm.FormList(0).WindowState = FormWindowState.Normal
+                FormMain.FormList(0).WindowState = FormWindowState.Normal
         End Select
     End Sub
 

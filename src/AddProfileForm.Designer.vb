@@ -1,7 +1,7 @@
 Imports System.ComponentModel
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class AddProfileForm
+Partial Class FormProfil
     Inherits System.Windows.Forms.Form
 
     'Form remplace la méthode Dispose pour nettoyer la liste des composants.
@@ -24,7 +24,7 @@ Partial Class AddProfileForm
     'Ne la modifiez pas à l'aide de l'éditeur de code.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(AddProfileForm))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FormProfil))
         Me.B_AddProfil = New System.Windows.Forms.Button()
         Me.TB_AddProfil = New System.Windows.Forms.TextBox()
         Me.LB_AddProfil = New System.Windows.Forms.Label()

@@ -1,4 +1,4 @@
-Public Class AddProfileForm
+Public Class FormProfil
 
     Private Sub AddProfileForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         ApplyLanguage()

@@ -1,4 +1,4 @@
-Public Class BouquetEditForm
+Public Class FormBouquet
     Dim Language As Resources.ResourceManager
     Dim nIndex As Integer = -1
 
@@ -66,7 +66,7 @@ Public Class BouquetEditForm
                 End If
             Next n
         Catch ex As Exception
-            FormMain.LogWriterline("", ex.ToString)
+            FormMain.WriteErrorLog("", ex.ToString)
             MsgBox(Language.GetString(""), MsgBoxStyle.Critical, Language.GetString("Error Loading Data"))
         End Try
     End Sub
@@ -109,7 +109,7 @@ Public Class BouquetEditForm
             Next
 
         Catch ex As Exception
-            FormMain.LogWriterline("", ex.ToString)
+            FormMain.WriteErrorLog("", ex.ToString)
             MsgBox(Language.GetString(""), MsgBoxStyle.Critical, Language.GetString("Error Loading Data"))
         End Try
     End Sub
@@ -124,7 +124,7 @@ Public Class BouquetEditForm
 
             FormMain.BouquetData.AcceptChanges()
         Catch ex As Exception
-            FormMain.LogWriterline("", ex.ToString)
+            FormMain.WriteErrorLog("", ex.ToString)
             MsgBox(Language.GetString(""), MsgBoxStyle.Critical, Language.GetString("Error Loading Data"))
         End Try
     End Sub

@@ -55,3 +55,21 @@ Public Class ImageComboBox
     End Sub
 
 End Class
+
+' An entry of ImageComboBox: its text and the index of its image in the ImageList.
+Public Class ImageItem
+    Public Text As String
+    Public ImageIndex As Integer = -1
+
+    Public Sub New()
+    End Sub
+
+    Public Sub New(ByVal Text As String, ByVal ImageIndex As Integer)
+        Me.Text = Text
+        Me.ImageIndex = ImageIndex
+    End Sub
+
+    Public Overrides Function ToString() As String
+        Return Text
+    End Function
+End Class

@@ -1,4 +1,4 @@
-Public Class LogViewForm
+Public Class FormLog
     Dim Language As System.Resources.ResourceManager
 
     Private Sub LogViewForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -2,7 +2,7 @@ Imports System.IO
 Imports App.Configuration
 Imports App.Imaging.Cache
 
-Partial Public Class MainForm
+Partial Public Class FormMain
     Inherits Form
 
     Private Sub LoadChannelDetails(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LV_Channel.SelectedIndexChanged

@@ -4,11 +4,11 @@ Imports System.Runtime.InteropServices
 Imports App.Configuration
 Imports App.Imaging.Cache
 
-Partial Public Class MainForm
+Partial Public Class FormMain
     Inherits System.Windows.Forms.Form
 
     ''' <summary>A list containing the forms shown by the user</summary>
-    Public FormList As List(Of Form)
+    Public FormList As New List(Of Form)
     ''' <summary>The form the user which clicked the show button</summary>
     Private ShowForm As String
 

@@ -1,4 +1,4 @@
-Partial Class MainForm
+Partial Class FormMain
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents IL_MiniPicons As System.Windows.Forms.ImageList

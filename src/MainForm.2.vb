@@ -7,7 +7,7 @@ Imports System.Reflection
 Imports App.Configuration
 Imports App.Imaging.Cache
 
-Partial Public Class MainForm
+Partial Public Class FormMain
     Inherits System.Windows.Forms.Form
 
     Dim T_TransponderType As String
@@ -32,6 +32,7 @@ Partial Public Class MainForm
     Dim T_TransmissionMode As String
     Dim T_GuardInterval As String
     Dim T_Hierarchy As String
+    Dim T_Other As String
     Dim S_ServiceID As String
     Dim S_Namespace As String
     Dim S_TransponderID As String
@@ -50,8 +51,8 @@ Partial Public Class MainForm
     Public F_Hide As Integer
     Public F_PMT As Integer
     Public F_Other As String
-    Dim tmpBonquetList As List(Of String)
-    Dim tmpBonquetIndexList As List(Of String)
+    Dim tmpBonquetList As New List(Of String)
+    Dim tmpBonquetIndexList As New List(Of String)
     Dim B_Name As String
     Dim B_ServiceIndex As String
     Dim B_Flags As String
@@ -64,10 +65,10 @@ Partial Public Class MainForm
     Dim B_FileName As String
     Dim BI_FileName As String
     Dim BI_Path As String
-    Public ChannelData As DataSet
-    Public ServiceData As DataSet
-    Public BouquetData As DataSet
-    Public ServiceInfo As DataSet
+    Public ChannelData As New DataSet
+    Public ServiceData As New DataSet
+    Public BouquetData As New DataSet
+    Public ServiceInfo As New DataSet
     Dim LineNumber As Integer
     Dim Save As String
     Dim TVIndex As Integer
@@ -241,6 +242,123 @@ Partial Public Class MainForm
             MsgBox(Language.GetString("bouquetserror"), MsgBoxStyle.Critical, Language.GetString("error"))
             File.Delete(myfile)
             Environment.Exit(0)
+        End Try
+    End Sub
+
+    Private Sub ImportTransponder(ByVal parts() As String)
+        Dim Fields() As String = String.Join(":", parts).Replace(vbTab, "").Replace(" ", ":").Split(":"c)
+        T_Namespace = HexToLong(Fields(0))
+        T_TransponderID = HexToLong(Fields(1))
+        T_NetworkID = HexToLong(Fields(2).Split(";"c)(0))
+        T_TransponderType = Fields(2).Split(";"c)(1)
+        T_Frequency = Fields(3)
+        Select Case T_TransponderType
+            Case "s"
+                T_Symbolrate = Fields(4)
+                T_Polarisation = Fields(5)
+                T_Fec = Fields(6)
+                T_OrbitalPosition = Fields(7)
+                T_Inversion = Fields(8)
+                T_Flags = Fields(9)
+                T_DVBS2 = Fields.Length > 13
+                If T_DVBS2 = True Then
+                    T_System = Fields(10)
+                    T_Modulation = Fields(11)
+                    T_Rolloff = Fields(12)
+                    T_Pilot = Fields(13)
+                End If
+            Case "c"
+                T_Symbolrate = Fields(4)
+                T_Inversion = Fields(5)
+                T_Modulation = Fields(6)
+                T_Fec = Fields(7)
+                T_Flags = If(Fields.Length > 8, Fields(8), "0")
+            Case "t"
+                T_Bandwidth = Fields(4)
+                T_CodeRateHP = Fields(5)
+                T_CodeRateLP = Fields(6)
+                T_Modulation = Fields(7)
+                T_TransmissionMode = Fields(8)
+                T_GuardInterval = Fields(9)
+                T_Hierarchy = Fields(10)
+                T_Inversion = Fields(11)
+                T_Flags = If(Fields.Length > 12, Fields(12), "0")
+        End Select
+    End Sub
+
+    Private Sub ImportService(ByVal parts() As String)
+        S_ServiceID = HexToLong(parts(0))
+        S_Namespace = HexToLong(parts(1))
+        S_TransponderID = HexToLong(parts(2))
+        S_NetworkID = HexToLong(parts(3))
+        S_ServiceType = parts(4)
+        S_ServiceIndex = parts(5)
+    End Sub
+
+    Private Sub ImportServiceFlags(ByVal parts() As String)
+        Dim Flags As Integer = 0
+        S_Provider = ""
+        P_Video = -1 : P_Audio = -1 : P_Teletext = -1 : P_PCR = -1 : P_AC3 = -1 : P_Bitstream = -1 : P_PCMDelay = -1
+        For Each Part As String In parts
+            If Part.StartsWith("p:") Then S_Provider = Part.Substring(2)
+            If Part.StartsWith("f:") Then Flags = HexToLong(Part.Substring(2))
+            If Part.StartsWith("c:") Then
+                Select Case Part.Substring(2, 2)
+                    Case "00" : P_Video = HexToLong(Part.Substring(4))
+                    Case "01" : P_Audio = HexToLong(Part.Substring(4))
+                    Case "02" : P_Teletext = HexToLong(Part.Substring(4))
+                    Case "03" : P_PCR = HexToLong(Part.Substring(4))
+                    Case "04" : P_AC3 = HexToLong(Part.Substring(4))
+                    Case "07" : P_Bitstream = HexToLong(Part.Substring(4))
+                    Case "08" : P_PCMDelay = HexToLong(Part.Substring(4))
+                End Select
+            End If
+        Next
+        F_Keep = If((Flags And 1) <> 0, 0, 1)
+        F_Hide = If((Flags And 2) <> 0, 0, 1)
+        F_PMT = If((Flags And 4) <> 0, 0, 1)
+        F_Other = LongToHex(Flags And Not 7)
+    End Sub
+
+    Private Sub ImportBouquetIndex(ByVal parts() As String)
+        Dim Target As String = parts(10).TrimEnd(";"c)
+        If Target.Contains("""") Then Target = Target.Split(""""c)(1)
+        BI_FileName = Target.Substring(Target.LastIndexOf("/") + 1)
+        BI_Path = Target.Substring(0, Target.LastIndexOf("/") + 1)
+    End Sub
+
+    Private Sub ImportBouquetChannel(ByVal parts() As String)
+        B_Name = parts(0)
+        B_FileName = parts(1)
+        B_ServiceIndex = parts(2)
+        B_Flags = parts(3)
+        B_ServiceType = parts(4)
+        B_ServiceID = HexToLong(parts(5))
+        B_TransponderID = HexToLong(parts(6))
+        B_NetworkID = HexToLong(parts(7))
+        B_Namespace = HexToLong(parts(8))
+        B_ChannelName = If(parts.Length > 12, String.Join(":", parts, 12, parts.Length - 12), "")
+    End Sub
+
+    Private Sub ImportBouquetFile(ByVal myfile As String)
+        Try
+            Dim Name As String = ""
+            Dim FileName As String = Path.GetFileName(myfile)
+            Dim Channel As Boolean = False
+            Dim Start As Integer = tmpBonquetList.Count
+            Dim Index As Integer = tmpBonquetIndexList.Count
+            For Each Line As String In File.ReadAllLines(myfile, Encoding.UTF8)
+                Dim Value As String = Line.Substring(Line.IndexOf(" ") + 1)
+                If Line.StartsWith("#NAME") Then Name = Value
+                If Line.StartsWith("#DESCRIPTION") AndAlso Channel = True Then tmpBonquetList(tmpBonquetList.Count - 1) &= Value
+                Channel = Line.StartsWith("#SERVICE") AndAlso Value.Split(":"c)(1) <> "7"
+                If Channel = True Then tmpBonquetList.Add(Name & ":" & FileName & ":" & Value)
+                If Line.StartsWith("#SERVICE") AndAlso Channel = False Then tmpBonquetIndexList.Add(Value & ";")
+            Next
+            If tmpBonquetList.Count > Start OrElse tmpBonquetIndexList.Count = Index Then tmpBonquetIndexList.Insert(Index, FileName)
+        Catch ex As Exception
+            WriteErrorLog("Error: ", ex.ToString)
+            MsgBox(Language.GetString("bouquetserror"), MsgBoxStyle.Critical, Language.GetString("error"))
         End Try
     End Sub
 

@@ -1,4 +1,4 @@
-Partial Class MainForm
+Partial Class FormMain
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents LB_PCR As System.Windows.Forms.Label

@@ -1,15 +1,22 @@
 Imports System.IO
 Imports App.Configuration
 
-Partial Class MainForm
+Partial Class FormMain
     Inherits Form
 
-    Public SortSource As BindingSource
-    Public BouquetSort As BindingSource
-    Public SortInfo As BindingSource
+    Public SortSource As New BindingSource
+    Public BouquetSort As New BindingSource
+    Public SortInfo As New BindingSource
+    Public SortChannel As New BindingSource
+
+    Private MaxChannels As Integer
+    Private WorkingUpdate As Boolean
+    Private ComboSelect As Integer
+    Private NewProvider As String
+    Public Profile As String
 
     Private ChannelCount As Integer
-    Private ServiceTypes As List(Of String)
+    Private ServiceTypes As New List(Of String)
     Private TypeFilter As String
     Private FileType As String
 

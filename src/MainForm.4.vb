@@ -2,7 +2,7 @@ Imports System.Text.RegularExpressions
 Imports App.Configuration
 Imports App.Imaging.Cache
 
-Partial Public Class MainForm
+Partial Public Class FormMain
     Inherits System.Windows.Forms.Form
 
     Public Sub RefreshChannels(ByVal SelectedData As String)

@@ -1,7 +1,7 @@
 Imports App.Configuration
 Imports System.Text
 Imports System.Drawing.Drawing2D
-Partial Public Class MainForm
+Partial Public Class FormMain
     Inherits Form
 
     Public Sub LoadChannel(ByVal Na As String, ByVal Ref As String)

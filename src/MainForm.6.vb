@@ -1,4 +1,4 @@
-Partial Public Class MainForm
+Partial Public Class FormMain
     Inherits Form
 
     Public ProfilName As String

@@ -1,6 +1,6 @@
 Imports App.Configuration
 
-Partial Public Class MainForm
+Partial Public Class FormMain
     Inherits Form
 
     Public Sub ApplyChannelEdit(ByVal newname As String, ByVal services As String)

@@ -4,7 +4,7 @@ Imports App.Configuration
 Imports App.Imaging.Cache
 Imports App.Parsing
 
-Partial Public Class MainForm
+Partial Public Class FormMain
     Inherits System.Windows.Forms.Form
 
 #Region " Vars "
@@ -12,7 +12,7 @@ Partial Public Class MainForm
     Private ImagePath As String
     Public S_Name As String
     Public S_Reference As String
-    Public SymlinkBindData As BindingSource
+    Public SymlinkBindData As New BindingSource
     Private PiconStyles As String
     Private NewReference As String
     Private Servicefile As String
@@ -90,6 +90,90 @@ Partial Public Class MainForm
         Catch ex As Exception
             WriteErrorLog(g.x(1105), ex.ToString)
             MsgBox(Language.GetString(g.x(1122)), MsgBoxStyle.Critical, Language.GetString(g.x(1121)))
+        End Try
+    End Sub
+
+    ''' <summary>Loads an image without keeping its file open.</summary>
+    Public Function LoadImageFromFile(ByVal path As String) As Image
+        Return Image.FromStream(New MemoryStream(IO.File.ReadAllBytes(path)))
+    End Function
+
+    ''' <summary>The picon file of the channel shown, in a style and kind folder.</summary>
+    Private Function ChannelPiconFile(ByVal style As String, ByVal kind As String) As String
+        Dim Item As String = If(kind = AppResources.NAMETYPE, S_Name, S_Reference)
+        Return IO.Path.Combine(SettingsAccess.Settings.piconpath, style, kind, Item & ".png")
+    End Function
+
+    ''' <summary>Marks each style by name and by reference as present in its size, present in another size, or missing; then shows the main style.</summary>
+    Public Sub RefreshPiconSizes()
+        Try
+            Dim Styles As String() = {AppResources.TRANSPARENT, AppResources.BLACK, AppResources.WHITEALPHA}
+            Dim Sizes As Size() = {SettingsAccess.Settings.hdpiconsize, SettingsAccess.Settings.sdpiconsize, SettingsAccess.Settings.d3piconsize}
+            For index As Integer = 0 To Styles.Length - 1
+                For Each kind As String In New String() {AppResources.NAMETYPE, ""}
+                    Dim Check As Control = Me.Controls.Find("P_" & New String() {"HD", "SD", "3D"}(index) & If(kind = "", "Reference", "Name") & "Check", True)(0)
+                    Dim PiconFile As String = ChannelPiconFile(Styles(index), kind)
+                    If Not IO.File.Exists(PiconFile) Then
+                        CType(Check, PictureBox).Image = AppResources.None
+                    Else
+                        Using Picon As Image = LoadImageFromFile(PiconFile)
+                            CType(Check, PictureBox).Image = If(Picon.Size = Sizes(index), AppResources.Check, AppResources._Error)
+                        End Using
+                    End If
+                Next
+            Next
+            UpdatePiconDisplay(SettingsAccess.Settings.mainpiconstyle, AppResources.NAMETYPE, S_Name)
+            UpdatePiconDisplay(SettingsAccess.Settings.mainpiconstyle, "", S_Reference)
+        Catch ex As Exception
+            WriteErrorLog("RefreshPiconSizes", ex.ToString)
+        End Try
+    End Sub
+
+    ''' <summary>Stores a PNG as the channel's picon of a style and kind; as a link, the symlink list also records the file it stands for.</summary>
+    Public Sub ImportPicture(ByVal source As String, ByVal style As String, ByVal kind As String, ByVal asLink As Boolean)
+        Try
+            Dim Target As String = ChannelPiconFile(style, kind)
+            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(Target))
+            IO.File.Copy(source, Target, True)
+            If asLink Then
+                SymlinkBindData.AddNew()
+                SymlinkBindData.Current("pźɲͤ") = kind
+                SymlinkBindData.Current("vŰɺͮѤ") = style
+                SymlinkBindData.Current("jŢɯͤ") = Target.Replace(SettingsAccess.Settings.piconpath, "")
+                SymlinkBindData.Current("qŧɧ") = source.Replace(SettingsAccess.Settings.piconpath, "")
+                SymlinkBindData.EndEdit()
+                SymlinkData.WriteXml(SettingsAccess.Settings.piconpath & "\symlink.xml")
+            End If
+            RefreshPiconSizes()
+        Catch ex As Exception
+            WriteErrorLog("ImportPicture", ex.ToString)
+            MsgBox(Language.GetString("pngformaterror"), MsgBoxStyle.Critical, Language.GetString("error"))
+        End Try
+    End Sub
+
+    ''' <summary>Deletes the channel's picon of a style and kind.</summary>
+    Public Sub RemovePicture(ByVal item As String, ByVal style As String, ByVal kind As String)
+        Try
+            Dim Target As String = IO.Path.Combine(SettingsAccess.Settings.piconpath, style, kind, item & ".png")
+            If IO.File.Exists(Target) Then IO.File.Delete(Target)
+            RefreshPiconSizes()
+        Catch ex As Exception
+            WriteErrorLog("RemovePicture", ex.ToString)
+        End Try
+    End Sub
+
+    ''' <summary>Copies the picon of a style from one kind to the other: by name to by reference, or back.</summary>
+    Public Sub ProcessPiconFile(ByVal style As String, ByVal kind As String)
+        Try
+            Dim Source As String = ChannelPiconFile(style, kind)
+            Dim Target As String = ChannelPiconFile(style, If(kind = AppResources.NAMETYPE, "", AppResources.NAMETYPE))
+            If IO.File.Exists(Source) Then
+                IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(Target))
+                IO.File.Copy(Source, Target, True)
+            End If
+            RefreshPiconSizes()
+        Catch ex As Exception
+            WriteErrorLog("ProcessPiconFile", ex.ToString)
         End Try
     End Sub
 
@@ -180,24 +264,24 @@ Partial Public Class MainForm
             Dim FTP As New FtpClient : Application.DoEvents()
             LoadNetworkProfile(profile) : FTP.PassiveMode = Mode
             FTP.Connect(SettingsAccess.Settings.ftptimeout, HostAddress, Port)
-            FTP.acx(SettingsAccess.Settings.ftptimeout, UserName, Password)
+            FTP.Login(SettingsAccess.Settings.ftptimeout, UserName, Password)
             If FTP.IsConnected Then
                 Dim TempFile As String = IO.Path.GetTempFileName()
                 Select Case BoxType
                     Case g.x(1129) : Servicefile = g.x(1112)
                     Case g.x(1130) : Servicefile = g.x(1112)
                 End Select
-                FTP.adn(SettingsAccess.Settings.ftptimeout, TempFile, ServicePath & Servicefile)
+                FTP.DownloadImageFile(SettingsAccess.Settings.ftptimeout, TempFile, ServicePath & Servicefile)
                 Dim TargetData As String = SettingsAccess.Settings.servicepath & g.x(1107) & ComputeFileMd5(TempFile) & g.x(1107)
                 If IO.Directory.Exists(TargetData) = False Then
                     IO.Directory.CreateDirectory(TargetData) : IO.File.Move(TempFile, TargetData & Servicefile) : IO.File.Delete(TempFile)
-                    For Each entry As FtpFileEntry In FTP.adh(SettingsAccess.Settings.ftptimeout, BouquetPath)
-                        If (entry.Name.Contains(g.x(1132)) Or entry.Name.Contains(g.x(1131))) AndAlso IsInsideFolder(TargetData, TargetData & entry.Name) Then FTP.adn(SettingsAccess.Settings.ftptimeout, TargetData & entry.Name, BouquetPath & entry.Name)
+                    For Each entry As FtpFileEntry In FTP.GetSubContent(SettingsAccess.Settings.ftptimeout, BouquetPath)
+                        If (entry.Name.Contains(g.x(1132)) Or entry.Name.Contains(g.x(1131))) AndAlso IsInsideFolder(TargetData, TargetData & entry.Name) Then FTP.DownloadImageFile(SettingsAccess.Settings.ftptimeout, TargetData & entry.Name, BouquetPath & entry.Name)
                     Next
                 End If 'directory exist
                 SettingsAccess.Settings.lastsourcefile = TargetData & Servicefile
                 SettingsAccess.Settings.lastprofil = ProfilName : OpenProfile(SettingsAccess.Settings.lastsourcefile, False) : Text = g.x(1128) & ProfilName
-                FTP.aez(SettingsAccess.Settings.ftptimeout)
+                FTP.Close(SettingsAccess.Settings.ftptimeout)
             End If
         Catch ex As Exception
             ST_Status.Text = Language.GetString(g.x(1133)).Replace(g.x(1134), SettingsAccess.Settings.lastprofil)

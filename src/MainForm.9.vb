@@ -3,13 +3,13 @@ Imports System.IO
 Imports System.Xml
 Imports App.Parsing
 
-Partial Public Class MainForm
+Partial Public Class FormMain
     Inherits System.Windows.Forms.Form
 
     'Variables
-    Public BouquetFileList As List(Of String)
+    Public BouquetFileList As New List(Of String)
 
-    Public SymlinkData As Data.DataSet
+    Public SymlinkData As New Data.DataSet
 
     Private BouquetFile As String
     Private MaxIndex As Integer
@@ -249,7 +249,7 @@ Partial Public Class MainForm
 
     'Event
 
-    Private Sub MainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         P_PiconName.AllowDrop = True
         P_PiconReference.AllowDrop = True
 
@@ -276,7 +276,7 @@ Partial Public Class MainForm
         TP_Details.TabPages.Remove(PidsTab)
 
         'Load language
-        LoadLanguage(My.Settings.languagefile, "Form_Main", 16)
+        LoadLanguage(My.Settings.languagefile, StringDecoder.Decode("vŬɤͭ"), 16)
         ApplyMenuTexts()
 
         'update old config files
@@ -286,7 +286,7 @@ Partial Public Class MainForm
             My.Settings.Save()
             If Not My.Settings.firststart Then
                 'Change language
-                LoadLanguage(My.Settings.languagefile, "Form_Main", 16)
+                LoadLanguage(My.Settings.languagefile, StringDecoder.Decode("vŬɤͭ"), 16)
                 ApplyMenuTexts()
 
                 MsgBox(Language.GetString("frmMainMsg27"), MsgBoxStyle.Information, Language.GetString("frmMainMsg28"))
@@ -318,7 +318,7 @@ Partial Public Class MainForm
             With OpenItem
                 .Name = "OPT_#" & i.ToString
                 .Text = profilitem(0)
-                .Image = My.Resources.Box
+                .Image = Imaging.Cache.AppResources.Box
             End With
             If MI_Open.DropDownItems.Contains(OpenItem) = False Then
                 MI_Open.DropDownItems.Add(OpenItem)
@@ -329,7 +329,7 @@ Partial Public Class MainForm
             With ExportItem
                 .Name = "OPT_#" & i.ToString
                 .Text = profilitem(0)
-                .Image = My.Resources.Box
+                .Image = Imaging.Cache.AppResources.Box
             End With
             If MI_ExportPicons.DropDownItems.Contains(ExportItem) = False Then
                 MI_ExportPicons.DropDownItems.Add(ExportItem)
@@ -340,7 +340,7 @@ Partial Public Class MainForm
             With ImportItem
                 .Name = "OPT_#" & i.ToString
                 .Text = profilitem(0)
-                .Image = My.Resources.Box
+                .Image = Imaging.Cache.AppResources.Box
             End With
             If MI_ImportPicons.DropDownItems.Contains(ImportItem) = False Then
                 MI_ImportPicons.DropDownItems.Add(ImportItem)
@@ -351,7 +351,7 @@ Partial Public Class MainForm
             With SaveAsItem
                 .Name = "OPT_#" & i.ToString
                 .Text = profilitem(0)
-                .Image = My.Resources.Box
+                .Image = Imaging.Cache.AppResources.Box
             End With
             If MI_SaveAs.DropDownItems.Contains(SaveAsItem) = False Then
                 MI_SaveAs.DropDownItems.Add(SaveAsItem)
@@ -377,18 +377,18 @@ Partial Public Class MainForm
         P_LinkName.Location = New Point(0, P_PiconName.Height - 16)
 
         If File.Exists(My.Settings.piconpath & "\symlink.xml") Then
-            SymlinkData.ReadXmlSchema(New System.IO.StringReader(My.Resources.symlinkschema))
+            SymlinkData.ReadXmlSchema(New System.IO.StringReader(Imaging.Cache.AppResources.symlinkschema))
             SymlinkData.ReadXml(My.Settings.piconpath & "\symlink.xml")
             SymlinkBindData.DataSource = SymlinkData.Tables(0)
         Else
-            SymlinkData.ReadXmlSchema(New System.IO.StringReader(My.Resources.symlinkschema))
+            SymlinkData.ReadXmlSchema(New System.IO.StringReader(Imaging.Cache.AppResources.symlinkschema))
             SymlinkBindData.DataSource = SymlinkData.Tables(0)
         End If
 
     End Sub
 
 
-    Private Sub RestoreLastSession(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub RestoreLastSession(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Shown
         If (My.Settings.autoload Or CBool(My.Settings.restart)) Then
             'Load file when autoloadsetting is true
             My.Settings.restart = False
@@ -406,7 +406,7 @@ Partial Public Class MainForm
         End If
     End Sub
     'Beim Close des Programmes sicherstellen das Icon aus Systray verschwindet
-    Private Sub DisposeTray(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub DisposeTray(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.FormClosing
         NI_Tray.Dispose()
     End Sub
 

@@ -1,6 +1,6 @@
 Imports System.IO
 Imports System.Text
-Partial Public Class MainForm
+Partial Public Class FormMain
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents MI_Delete As System.Windows.Forms.ToolStripMenuItem
@@ -37,9 +37,9 @@ Partial Public Class MainForm
 
     Dim tmpType As String
 
-    Dim tmpTransponderList As List(Of String)
-    Dim tmpServiceList As List(Of String)
-    Dim tmpSubServiceList As List(Of String)
+    Dim tmpTransponderList As New List(Of String)
+    Dim tmpServiceList As New List(Of String)
+    Dim tmpSubServiceList As New List(Of String)
     Public Language As System.Resources.ResourceManager
 #End Region
 

@@ -1,4 +1,4 @@
-Partial Class OptionsForm
+Partial Class FormOptions
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents GB_ServiceTypes As System.Windows.Forms.GroupBox

@@ -1,5 +1,5 @@
 Imports System.ComponentModel
-Partial Public Class OptionsForm
+Partial Public Class FormOptions
     Inherits System.Windows.Forms.Form
 
 #Region "Variables & constants"

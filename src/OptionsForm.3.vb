@@ -2,7 +2,7 @@ Option Strict On
 Option Explicit On
 Imports App.Configuration
 
-Partial Public Class OptionsForm
+Partial Public Class FormOptions
     Inherits System.Windows.Forms.Form
 
     '#Region "Read Resource"
@@ -194,7 +194,7 @@ Partial Public Class OptionsForm
             TB_TemplatePath.SelectionStart = TB_TemplatePath.Text.Length - 1
             Exit Try
         Catch ex As Exception
-            AppServices.Forms.FormMain.LOG_Write("Masterbox_Error", ex.ToString)
+            AppServices.Forms.FormMain.WriteErrorLog("Masterbox_Error", ex.ToString)
             MsgBox(Language.GetString("Settings_Error_Text"), MsgBoxStyle.Critical, Language.GetString(StringDecoder.agl("@Ŷɱͭѳ")))
         End Try
     End Sub

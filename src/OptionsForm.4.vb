@@ -5,7 +5,7 @@ Imports System.Reflection
 Imports System.Resources
 Imports App.Configuration
 
-Partial Public Class OptionsForm
+Partial Public Class FormOptions
     Inherits Form
 
 #Region "Save"
@@ -139,7 +139,7 @@ Partial Public Class OptionsForm
                 End If
             End If
         Catch ex As Exception
-            AppServices.Forms.FormMain.Log(StringDecoder.Decode(""), ex.ToString)
+            AppServices.Forms.FormMain.WriteErrorLog(StringDecoder.Decode(""), ex.ToString)
             MsgBox(Language.GetString(StringDecoder.Decode("")), MsgBoxStyle.Critical, Language.GetString(StringDecoder.Decode("@Ŷɱͭѳ")))
         End Try
     End Sub
@@ -186,11 +186,11 @@ Partial Public Class OptionsForm
             For i As Integer = 0 To Languages.Count - 1
                 DecryptLanguageFile(Languages.Item(i), StringDecoder.Decode("vŬɤͭ"), 16)
                 CallByName(C_Language.ImageList.Images, StringDecoder.Decode("BŦɥ"), CallType.Method, StringDecoder.Decode(""), tmpLanguage.GetObject(tmpLanguage.GetString(StringDecoder.Decode(""))))
-                C_Language.Items.Add(New LanguageItem(tmpLanguage.GetString(StringDecoder.Decode("")), i))
+                C_Language.Items.Add(New ImageItem(tmpLanguage.GetString(StringDecoder.Decode("")), i))
             Next
             C_Language.SelectedIndex = C_Language.FindString(Language.GetString(StringDecoder.Decode("")))
         Catch ex As Exception
-            AppServices.Forms.FormMain.Log(StringDecoder.Decode(""), ex.ToString)
+            AppServices.Forms.FormMain.WriteErrorLog(StringDecoder.Decode(""), ex.ToString)
             MsgBox(Language.GetString(StringDecoder.Decode("")), MsgBoxStyle.Critical, Language.GetString(StringDecoder.Decode("@Ŷɱͭѳ")))
         End Try
     End Sub

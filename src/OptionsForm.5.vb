@@ -4,18 +4,18 @@ Imports System.Text.RegularExpressions
 Imports App.Configuration
 Imports App.Parsing
 
-Partial Public Class OptionsForm
+Partial Public Class FormOptions
     Inherits System.Windows.Forms.Form
 
 #Region "Function and Subs"
     Public Sub OpenLanguageFile(ByVal LanguageFile As String)
-        AppServices.Forms.FormMain.SetLanguage(LanguageFile, StringDecoder.Decode("vŬɤͭ"), 16)
+        AppServices.Forms.FormMain.LoadLanguage(LanguageFile, StringDecoder.Decode("vŬɤͭ"), 16)
         LocalizeUi()
         LoadSettings()
 
-        If AppServices.Forms.FormMain.Visible = True Then AppServices.Forms.FormMain.RefreshForm()
+        If AppServices.Forms.FormMain.Visible = True Then AppServices.Forms.FormMain.ApplyMenuTexts()
         If AppServices.Forms.FormLog.Visible = True Then AppServices.Forms.FormLog.ApplyLanguageText()
-        If AppServices.Forms.FormSelect.Visible = True Then AppServices.Forms.FormSelect.RaportTabSelect()
+        If AppServices.Forms.FormSelect.Visible = True Then AppServices.Forms.FormSelect.ApplyLanguage()
     End Sub
     Public Sub LoadNetworkProfile(ByVal Name As String)
         Try
@@ -44,7 +44,7 @@ Partial Public Class OptionsForm
                 End If
             Next
         Catch ex As Exception
-            AppServices.Forms.FormMain.LogAdd("", ex.ToString())
+            AppServices.Forms.FormMain.WriteErrorLog("", ex.ToString())
             MsgBox(Language.GetString(""), MsgBoxStyle.Critical, Language.GetString(StringDecoder.Decode("@Ŷɱͭѳ")))
         End Try
     End Sub
@@ -90,7 +90,7 @@ Partial Public Class OptionsForm
             Next
 
         Catch ex As Exception
-            AppServices.Forms.FormMain.LogAdd("", ex.ToString())
+            AppServices.Forms.FormMain.WriteErrorLog("", ex.ToString())
             MsgBox(Language.GetString(""), MsgBoxStyle.Critical, Language.GetString(StringDecoder.Decode("@Ŷɱͭѳ")))
         End Try
     End Sub

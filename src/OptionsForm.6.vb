@@ -1,6 +1,6 @@
 Imports App.Configuration
 
-Partial Public Class OptionsForm
+Partial Public Class FormOptions
     Inherits System.Windows.Forms.Form
 
 #Region "Declarations"

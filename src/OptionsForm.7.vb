@@ -1,6 +1,6 @@
 Imports App.Configuration
 
-Partial Public Class OptionsForm
+Partial Public Class FormOptions
     Inherits Form
 
     Private Sub OnProfileChanged(ByVal sender As Object, ByVal e As EventArgs) Handles C_Profil.SelectedIndexChanged
@@ -136,7 +136,7 @@ Partial Public Class OptionsForm
                     Next
             End Select
         Catch ex As Exception
-            AppServices.Forms.FormMain.Log("P_RemoveProfil_Click: ", ex.ToString)
+            AppServices.Forms.FormMain.WriteErrorLog("P_RemoveProfil_Click: ", ex.ToString)
             MsgBox(Language.GetString("Default network profile removal failed."), vbCritical, Language.GetString(StringDecoder.Decode("@Ŷɱͭѳ")))
         End Try
     End Sub

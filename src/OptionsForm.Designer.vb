@@ -1,4 +1,4 @@
-Partial Class OptionsForm
+Partial Class FormOptions
     Inherits System.Windows.Forms.Form
 
     'REMARQUE : la procédure suivante est requise par le Concepteur Windows Form
@@ -7,7 +7,7 @@ Partial Class OptionsForm
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(OptionsForm))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FormOptions))
         Me.GB_ServiceTypes = New System.Windows.Forms.GroupBox()
         Me.LB_ServiceTypes = New System.Windows.Forms.Label()
         Me.TB_ServiceTypes = New System.Windows.Forms.TextBox()

@@ -2,7 +2,7 @@ Imports System.ComponentModel
 Imports System.Resources
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Public Class OptionsForm
+Partial Public Class FormOptions
     Inherits System.Windows.Forms.Form
 
     'Wird vom Windows Form-Designer benötigt.

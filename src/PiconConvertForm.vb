@@ -1,7 +1,7 @@
 Imports App.Configuration
 Imports App.Imaging.Cache
 
-Public Class PiconConvertForm
+Public Class FormConvert
 #Region "Public Variables"
     Public ColorDepth As Integer
     Public Format As System.Drawing.Imaging.ImageFormat
@@ -130,7 +130,7 @@ Public Class PiconConvertForm
             End If
             Me.ThumbnailFile = ""
         Catch ex As Exception
-            AppServices.Forms.FormMain.Message("NextPicon", ex.ToString)
+            AppServices.Forms.FormMain.WriteErrorLog("NextPicon", ex.ToString)
             MsgBox(Language.GetString("NextPiconFail"), MsgBoxStyle.Critical, Language.GetString("Error"))
         End Try
     End Sub
@@ -139,14 +139,14 @@ Public Class PiconConvertForm
     Public Sub RenderPreview(ByVal Imagename As String, ByVal templateName As String, ByVal Preview As Boolean)
         Try
             If System.IO.File.Exists(Imagename) Then
-                Me.Picon = AppServices.Forms.FormMain.Load_Image(Imagename)
+                Me.Picon = AppServices.Forms.FormMain.LoadImageFromFile(Imagename)
             Else
                 Me.Picon = AppResources.None
             End If
             If System.IO.File.Exists(SettingsAccess.Settings.templatepath & "." & templateName) Then
-                Me.Template = AppServices.Forms.FormMain.Load_Image(SettingsAccess.Settings.templatepath & "." & templateName)
+                Me.Template = AppServices.Forms.FormMain.LoadImageFromFile(SettingsAccess.Settings.templatepath & "." & templateName)
             Else
-                Me.Template = AppServices.Forms.FormMain.Load_Image(SettingsAccess.Settings.templatepath)
+                Me.Template = AppServices.Forms.FormMain.LoadImageFromFile(SettingsAccess.Settings.templatepath)
             End If
             Dim t() As String = Me.TB_Size.Text.Split(";"c)
             Dim previewSize As New Size(CInt(t(0)), CInt(t(1)))
@@ -178,10 +178,10 @@ Public Class PiconConvertForm
             End If
             myProcess.WaitForExit()
             If myProcess.HasExited Then
-                Me.P_Edited.Image = AppServices.Forms.FormMain.Load_Image(Me.tmpPath & ".png")
+                Me.P_Edited.Image = AppServices.Forms.FormMain.LoadImageFromFile(Me.tmpPath & ".png")
             End If
         Catch ex As Exception
-            AppServices.Forms.FormMain.Message("ConvertPicon", ex.ToString)
+            AppServices.Forms.FormMain.WriteErrorLog("ConvertPicon", ex.ToString)
             MsgBox(Language.GetString("GetimageFail"), MsgBoxStyle.Critical, Language.GetString("Error"))
         End Try
     End Sub

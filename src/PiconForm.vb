@@ -1,6 +1,6 @@
 Imports System.Resources
 
-Public Class PiconForm
+Public Class FormSelect
 
     Private Language As ResourceManager
 

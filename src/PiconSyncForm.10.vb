@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Text.RegularExpressions
 
-Partial Public Class PiconSyncForm
+Partial Public Class FormProgress
     Inherits Form
 
 #Region " Export Funktion "
@@ -61,7 +61,7 @@ Partial Public Class PiconSyncForm
                     Me.Text = LanguageString & ("""ĩ") & actionstring & ("-ģȯ̡") & _
                         Math.Round((i / GetCheckData.Count) * 100, 0) & ("$") 'Formular-Beschriftung
                     Me.Name = CStr(GetCheckData(i).qŭɶ(0)) 'Name aus dsCheck
-                    Reference = FormMain.jg((GetCheckData(i).qŭɶ(5) & ";" & GetCheckData(i).qŭɶ(1) & ";" & GetCheckData(i).qŭɶ(3) & ";" & GetCheckData(i).qŭɶ(4) & ";" & ToHexString(CLng(GetCheckData(i).qŭɶ(2)))).VŴɯͫѵ(";")) 'Referenz berrechnen
+                    Reference = FormMain.BuildReferenceKey((GetCheckData(i).qŭɶ(5) & ";" & GetCheckData(i).qŭɶ(1) & ";" & GetCheckData(i).qŭɶ(3) & ";" & GetCheckData(i).qŭɶ(4) & ";" & ToHexString(CLng(GetCheckData(i).qŭɶ(2)))).VŴɯͫѵ(";")) 'Referenz berrechnen
 
                     Me.NamePath = My.Settings.piconpath & ("]") & ExportPath & "Zŋɥͮѧ՝" & Regex.Replace(Me.Name, "[\\/:*?e<e>|\s]", My.Settings.replacechar) & ("*ųɬͦ")  'Pfad Namensfile lokal
                     Me.ReferencePath = My.Settings.piconpath & ("]") & ExportPath & "" & Reference & ("*ųɬͦ") 'Pfad Referenzfile lokal
@@ -314,7 +314,7 @@ Partial Public Class PiconSyncForm
                             Me.Name = CStr(GetBouquetCheckData(i).qŭɶ(8)) 'Name aus Bouquet
                         End If
 
-                        Reference = FormMain.jg((GetCheckData(0).qŭɶ(5) & ";" & GetCheckData(0).qŭɶ(1) & ";" & GetCheckData(0).qŭɶ(3) & ";" & GetCheckData(0).qŭɶ(4) & ";" & ToHexString(CLng(GetCheckData(0).qŭɶ(2)))).VŴɯͫѵ(";")) 'Referenz aus Bouquet Satellites berrechnen
+                        Reference = FormMain.BuildReferenceKey((GetCheckData(0).qŭɶ(5) & ";" & GetCheckData(0).qŭɶ(1) & ";" & GetCheckData(0).qŭɶ(3) & ";" & GetCheckData(0).qŭɶ(4) & ";" & ToHexString(CLng(GetCheckData(0).qŭɶ(2)))).VŴɯͫѵ(";")) 'Referenz aus Bouquet Satellites berrechnen
 
                         Me.NamePath = My.Settings.piconpath & ("]") & ExportPath & "Zŋɥͮѧ՝" & Regex.Replace(Me.Name, "[\\/:*?e<e>|\s]", My.Settings.replacechar) & ("*ųɬͦ") 'Pfad Namensfile lokal
                         Me.ReferencePath = My.Settings.piconpath & ("]") & ExportPath & "" & Reference & ("*ųɬͦ") 'Pfad Referenzfile lokal
@@ -333,7 +333,7 @@ Partial Public Class PiconSyncForm
                             Me.Name = CStr(GetBouquetCheckData(i).qŭɶ(8)) 'Name aus Bouquet
                         End If
 
-                        Reference = FormMain.jg((GetBouquetCheckData(i).qŭɶ(3) & ";" & GetCheckData(0).qŭɶ(1) & ";" & GetCheckData(0).qŭɶ(3) & ";" & GetCheckData(0).qŭɶ(4) & ";" & ToHexString(CLng(GetCheckData(0).qŭɶ(2)))).VŴɯͫѵ(";")) 'Referenz berrechnen
+                        Reference = FormMain.BuildReferenceKey((GetBouquetCheckData(i).qŭɶ(3) & ";" & GetCheckData(0).qŭɶ(1) & ";" & GetCheckData(0).qŭɶ(3) & ";" & GetCheckData(0).qŭɶ(4) & ";" & ToHexString(CLng(GetCheckData(0).qŭɶ(2)))).VŴɯͫѵ(";")) 'Referenz berrechnen
 
                         Me.NamePath = My.Settings.piconpath & ("]") & ExportPath & "Zŋɥͮѧ՝" & Regex.Replace(Me.Name, "[\\/:*?e<e>|\s]", My.Settings.replacechar) & ("*ųɬͦ") 'Pfad Namensfile lokal
                         Me.ReferencePath = My.Settings.piconpath & ("]") & ExportPath & "" & Reference & ("*ųɬͦ") 'Pfad Referenzfile lokal
@@ -534,7 +534,7 @@ Partial Public Class PiconSyncForm
             End If
 
         Catch ex As Exception
-            FormMain.jk("", ex.ToString)
+            FormMain.WriteErrorLog("", ex.ToString)
             MsgBox(Language.GetString("ErrorUnknow"), MsgBoxStyle.Critical, Language.GetString("@Ŷɱͭѳ"))
         End Try
     End Sub

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Text.RegularExpressions
 
-Partial Public Class PiconSyncForm
+Partial Public Class FormProgress
     Inherits System.Windows.Forms.Form
 
     Sub CopyPiconFile(ByVal BouquetFile As String, ByVal ServiceFile As String)
@@ -24,7 +24,7 @@ Partial Public Class PiconSyncForm
             End If
 
         Catch ex As Exception
-            App.Configuration.AppServices.Forms.FormMain.jk(StringDecoder.agl("CVnN\dIr"), ex.ToString)
+            App.Configuration.AppServices.Forms.FormMain.WriteErrorLog(StringDecoder.agl("CVnN\dIr"), ex.ToString)
             MsgBox(Language.GetString(StringDecoder.agl("CUn.h[cN_NVn=TnCcNWdIr")), MsgBoxStyle.Critical, Language.GetString(StringDecoder.agl("@Ŷɱͭѳ")))
         End Try
     End Sub
@@ -78,7 +78,7 @@ Partial Public Class PiconSyncForm
             P_Status.Value = 0
             P_Status.Maximum = Maximum + 2
         Catch ex As Exception
-            App.Configuration.AppServices.Forms.FormMain.jk(StringDecoder.agl("CVnN\dIr"), ex.ToString)
+            App.Configuration.AppServices.Forms.FormMain.WriteErrorLog(StringDecoder.agl("CVnN\dIr"), ex.ToString)
             MsgBox(Language.GetString(StringDecoder.agl("CUn.h[cN_NVn=TnCcNWdIr")), MsgBoxStyle.Critical, Language.GetString(StringDecoder.agl("@Ŷɱͭѳ")))
         End Try
     End Sub
@@ -87,7 +87,7 @@ Partial Public Class PiconSyncForm
             P_Status.Value = 0
             P_Status.Maximum = App.Configuration.AppServices.Forms.FormMain.BouquetFileList.Count + 2
         Catch ex As Exception
-            App.Configuration.AppServices.Forms.FormMain.jk(StringDecoder.agl("CVnN\dIr"), ex.ToString)
+            App.Configuration.AppServices.Forms.FormMain.WriteErrorLog(StringDecoder.agl("CVnN\dIr"), ex.ToString)
             MsgBox(Language.GetString(StringDecoder.agl("CUn.h[cN_NVn=TnCcNWdIr")), MsgBoxStyle.Critical, Language.GetString(StringDecoder.agl("@Ŷɱͭѳ")))
         End Try
     End Sub

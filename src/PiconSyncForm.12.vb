@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Resources
 
-Partial Public Class PiconSyncForm
+Partial Public Class FormProgress
     Inherits System.Windows.Forms.Form
 
     Public Sub ExportBouquet(ByVal fileName As String)
@@ -215,7 +215,7 @@ Partial Public Class PiconSyncForm
             End If
 
         Catch xe As Exception
-            FormMain.jk(StringDecoder.agl(""), xe.ToString)
+            FormMain.WriteErrorLog(StringDecoder.agl(""), xe.ToString)
             MsgBox(Language.GetString(StringDecoder.agl("")), MsgBoxStyle.Critical, Language.GetString(StringDecoder.agl("@Ŷɱͭѳ")))
         End Try
     End Sub

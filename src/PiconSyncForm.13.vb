@@ -1,4 +1,4 @@
-Partial Public Class PiconSyncForm
+Partial Public Class FormProgress
     Inherits System.Windows.Forms.Form
 
     Public Sub ExportBouquets(ByVal FileName As String)
@@ -48,7 +48,7 @@ Partial Public Class PiconSyncForm
                 sw.Close()
             Next
         Catch ex As Exception
-            My.Forms.FormMain.AppendLogFile("", ex.ToString)
+            My.Forms.FormMain.WriteErrorLog("", ex.ToString)
             MsgBox(Language.GetString("Message_Upload_Fehler"), MsgBoxStyle.Critical, Language.GetString("Error"))
         End Try
     End Sub
@@ -60,7 +60,7 @@ Partial Public Class PiconSyncForm
             Telnet.Connect(endPoint)
             System.Threading.Thread.Sleep(My.Settings.telnetconnect)
         Catch ex As Exception
-            My.Forms.FormMain.AppendLogFile("", ex.ToString)
+            My.Forms.FormMain.WriteErrorLog("", ex.ToString)
             MsgBox(Language.GetString("Error_TCP_Connect"), MsgBoxStyle.Critical, Language.GetString("Error"))
         End Try
     End Sub
@@ -73,7 +73,7 @@ Partial Public Class PiconSyncForm
                 System.Threading.Thread.Sleep(My.Settings.telnetcommand)
             End If
         Catch ex As Exception
-            My.Forms.FormMain.AppendLogFile("", ex.ToString)
+            My.Forms.FormMain.WriteErrorLog("", ex.ToString)
             MsgBox(Language.GetString("Error_TCP_Command"), MsgBoxStyle.Critical, Language.GetString("Error"))
         End Try
     End Sub

@@ -1,6 +1,6 @@
 Imports System.Text.RegularExpressions
 
-Partial Public Class PiconSyncForm
+Partial Public Class FormProgress
     Inherits Form
 
     Public Sub UpdatePicons(ByVal Data As String, ByVal Type As String)
@@ -83,7 +83,7 @@ Partial Public Class PiconSyncForm
                             End If
                         ElseIf Type = StringDecoder.agl("") Then
                             Dim ServiceName As String = CStr(CallByName(GetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
-                            Dim PiconName As String = FormMain.jg(DirectCast(CallByName(
+                            Dim PiconName As String = FormMain.BuildReferenceKey(DirectCast(CallByName(
                                 CallByName(GetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 5) & StringDecoder.agl(";") &
                                 CallByName(GetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 1) & StringDecoder.agl(";") &
                                 CallByName(GetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 3) & StringDecoder.agl(";") &
@@ -238,7 +238,7 @@ Partial Public Class PiconSyncForm
                                 Else
                                     EventName = CStr(CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
                                 End If
-                                Picondata = FormMain.jg(DirectCast(CallByName(
+                                Picondata = FormMain.BuildReferenceKey(DirectCast(CallByName(
                                     CStr(ParseHexString(CStr(CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 3)))) & StringDecoder.agl(";") &
                                     CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 1) & StringDecoder.agl(";") &
                                     CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 3) & StringDecoder.agl(";") &
@@ -255,7 +255,7 @@ Partial Public Class PiconSyncForm
                                     Else
                                         EventName = CStr(CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
                                     End If
-                                    Picondata = FormMain.jg(DirectCast(CallByName(
+                                    Picondata = FormMain.BuildReferenceKey(DirectCast(CallByName(
                                         CStr(ParseHexString(CStr(CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 3)))) & StringDecoder.agl(";") &
                                         CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 1) & StringDecoder.agl(";") &
                                         CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 3) & StringDecoder.agl(";") &
@@ -316,7 +316,7 @@ Partial Public Class PiconSyncForm
 
             End If
         Catch ex As Exception
-            FormMain.jk(StringDecoder.agl(""), ex.ToString)
+            FormMain.WriteErrorLog(StringDecoder.agl(""), ex.ToString)
 
             MsgBox(Language.GetString(StringDecoder.agl("")), MsgBoxStyle.Critical, Language.GetString(StringDecoder.agl("@Ŷɱͭѳ")))
         End Try

@@ -1,4 +1,4 @@
-Partial Public Class PiconSyncForm
+Partial Public Class FormProgress
     Inherits System.Windows.Forms.Form
 
 #Region "Deklarationen"
@@ -249,7 +249,7 @@ Partial Public Class PiconSyncForm
                 FormLog.TB_Log.Text &= vbCrLf
             End If
         Catch ex As Exception
-            FormMain.ErrorMsg("Sub SlimCopy", ex.ToString)
+            FormMain.WriteErrorLog("Sub SlimCopy", ex.ToString)
             MsgBox(Language.GetString("Copy_Error"), MsgBoxStyle.Critical, Language.GetString("Warning_Error"))
         End Try
     End Sub

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports App.Configuration
 
-Partial Public Class PiconSyncForm
+Partial Public Class FormProgress
     Inherits System.Windows.Forms.Form
 
     Public Sub RelocatePictures(ByVal ticket As String, ByVal category As String)
@@ -101,7 +101,7 @@ Partial Public Class PiconSyncForm
                 AppServices.Forms.FormLog.TB_Log.Text += "" + vbCrLf
             End If
         Catch ex As Exception
-            AppServices.Forms.FormMain.jk("Error", ex.ToString)
+            AppServices.Forms.FormMain.WriteErrorLog("Error", ex.ToString)
             MsgBox(Language.GetString("740_MSG2"), MsgBoxStyle.Critical, Language.GetString("5ERROR_NAME"))
         End Try
     End Sub
@@ -156,7 +156,7 @@ Partial Public Class PiconSyncForm
                 AppServices.Forms.FormLog.TB_Log.Text += "" + vbCrLf
             End If
         Catch ex As Exception
-            AppServices.Forms.FormMain.jk("Error", ex.ToString)
+            AppServices.Forms.FormMain.WriteErrorLog("Error", ex.ToString)
             MsgBox(Language.GetString("740_MSG2"), MsgBoxStyle.Critical, Language.GetString("5ERROR_NAME"))
         End Try
     End Sub

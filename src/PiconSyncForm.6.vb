@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Resources
 Imports App.Configuration
 
-Partial Public Class PiconSyncForm
+Partial Public Class FormProgress
     Inherits System.Windows.Forms.Form
 
     Public Sub GeneratePicons()
@@ -65,12 +65,12 @@ Partial Public Class PiconSyncForm
                         If File.Exists(tmpnewfile) = True Then
                             newfinfo = New FileInfo(tmpnewfile)
                             If newfinfo.Length > 0 Then
-                                Dim tmppicon As Image = AppServices.Forms.FormMain.LoadImage(newfile)
+                                Dim tmppicon As Image = AppServices.Forms.FormMain.LoadImageFromFile(newfile)
 
                                 If File.Exists(SettingsAccess.Settings.templatepath & "." & AppServices.Forms.FormConvert.C_Template.SelectedItem & ".png") = True Then
-                                    Template = AppServices.Forms.FormMain.LoadImage(SettingsAccess.Settings.templatepath & "." & AppServices.Forms.FormConvert.C_Template.SelectedItem & ".png")
+                                    Template = AppServices.Forms.FormMain.LoadImageFromFile(SettingsAccess.Settings.templatepath & "." & AppServices.Forms.FormConvert.C_Template.SelectedItem & ".png")
                                 Else
-                                    Template = AppServices.Forms.FormMain.LoadImage(SettingsAccess.Settings.templatepath & "")
+                                    Template = AppServices.Forms.FormMain.LoadImageFromFile(SettingsAccess.Settings.templatepath & "")
                                 End If
 
                                 Dim sizeparts() As String = AppServices.Forms.FormConvert.TB_Size.Text.Split(";")
@@ -119,12 +119,12 @@ Partial Public Class PiconSyncForm
                                 count += 1
                             End If
                         Else
-                            Dim tmppicon As Image = AppServices.Forms.FormMain.LoadImage(newfile)
+                            Dim tmppicon As Image = AppServices.Forms.FormMain.LoadImageFromFile(newfile)
 
                             If File.Exists(SettingsAccess.Settings.templatepath & "." & AppServices.Forms.FormConvert.C_Template.SelectedItem & ".png") = True Then
-                                Template = AppServices.Forms.FormMain.LoadImage(SettingsAccess.Settings.templatepath & "." & AppServices.Forms.FormConvert.C_Template.SelectedItem & ".png")
+                                Template = AppServices.Forms.FormMain.LoadImageFromFile(SettingsAccess.Settings.templatepath & "." & AppServices.Forms.FormConvert.C_Template.SelectedItem & ".png")
                             Else
-                                Template = AppServices.Forms.FormMain.LoadImage(SettingsAccess.Settings.templatepath & "")
+                                Template = AppServices.Forms.FormMain.LoadImageFromFile(SettingsAccess.Settings.templatepath & "")
                             End If
 
                             Dim sizeparts() As String = AppServices.Forms.FormConvert.TB_Size.Text.Split(";")
@@ -193,9 +193,9 @@ Partial Public Class PiconSyncForm
                 AppServices.Forms.FormLog.TB_Log.Text &= vbCrLf
             End If
 
-            AppServices.Forms.FormMain.RefreshView()
+            AppServices.Forms.FormMain.RefreshPiconSizes()
         Catch ex As Exception
-            AppServices.Forms.FormMain.LogError(My.Application.Info.ProductName, ex.ToString)
+            AppServices.Forms.FormMain.WriteErrorLog(My.Application.Info.ProductName, ex.ToString)
             MsgBox(Language.GetString("WorkerError"), MsgBoxStyle.Critical, Language.GetString("Error"))
         End Try
 

@@ -6,7 +6,7 @@ Imports System.IO
 Imports System.Runtime.InteropServices
 Imports App.Configuration
 
-Partial Public Class PiconSyncForm
+Partial Public Class FormProgress
     Inherits System.Windows.Forms.Form
 
     Sub CopyPictures(ByVal Folder As String, ByVal art As String)
@@ -80,7 +80,7 @@ Partial Public Class PiconSyncForm
             AppServices.Forms.FormLog.TB_Log.Text &= vbNewLine
 
         Catch ex As Exception
-            AppServices.Forms.FormMain.jk(vbNewLine & "Error while restoring Cover(s):" & vbNewLine, ex.ToString)
+            AppServices.Forms.FormMain.WriteErrorLog(vbNewLine & "Error while restoring Cover(s):" & vbNewLine, ex.ToString)
             MsgBox(Language.GetString("En"), MsgBoxStyle.Critical, Language.GetString(StringDecoder.agl("@Ŷɱͭѳ")))
         End Try
 

@@ -2,7 +2,7 @@ Imports System.Text.RegularExpressions
 Imports System.IO
 Imports App.Configuration
 
-Partial Public Class PiconSyncForm
+Partial Public Class FormProgress
     Inherits Form
 
     Public Sub ExportPicons(ByVal type As String, ByVal by As String)
@@ -89,7 +89,7 @@ Partial Public Class PiconSyncForm
                         Case "SNR_NS_ON_ES_TS"
                             Dim piconname As String = GetCheckData.Item(i).Item(0)
                             Dim serviceList() As String = (GetCheckData.Item(i).Item(5) & ";" & GetCheckData.Item(i).Item(1) & ";" & GetCheckData.Item(i).Item(3) & ";" & GetCheckData.Item(i).Item(4) & ";" & ToHexString(GetCheckData.Item(i).Item(2))).Split(";")
-                            Dim picon As String = AppServices.Forms.FormMain.SnrGetServices(serviceList)
+                            Dim picon As String = AppServices.Forms.FormMain.BuildReferenceKey(serviceList)
                             Dim piconrg As String = SettingsAccess.Settings.piconpath & "]" & type & "]" & by & "]" & picon & ".png"
 
                             LB_Details.Text = Language.GetString("C_ExportCreatingPicon") & "! " & picon
@@ -228,7 +228,7 @@ Partial Public Class PiconSyncForm
                             If GetCheckData.Count > 0 Then
                                 piconname = GetCheckData.Item(0).Item(0)
                                 Dim serviceList() As String = (GetCheckData.Item(0).Item(5) & ";" & GetCheckData.Item(0).Item(1) & ";" & GetCheckData.Item(0).Item(3) & ";" & GetCheckData.Item(0).Item(4) & ";" & ToHexString(GetCheckData.Item(0).Item(2))).Split(";")
-                                piconsrg = AppServices.Forms.FormMain.SnrGetServices(serviceList)
+                                piconsrg = AppServices.Forms.FormMain.BuildReferenceKey(serviceList)
                                 piconrg = SettingsAccess.Settings.piconpath & "]" & type & "]" & by & "]" & piconsrg & ".png"
                             Else
                                 GetCheckData.RemoveFilter()
@@ -236,7 +236,7 @@ Partial Public Class PiconSyncForm
                                 If GetCheckData.Count > 0 Then
                                     piconname = GetCheckData.Item(0).Item(0)
                                     Dim serviceList() As String = (GetCheckData.Item(0).Item(5) & ";" & GetCheckData.Item(0).Item(1) & ";" & GetCheckData.Item(0).Item(3) & ";" & GetCheckData.Item(0).Item(4) & ";" & ToHexString(GetCheckData.Item(0).Item(2))).Split(";")
-                                    piconsrg = AppServices.Forms.FormMain.SnrGetServices(serviceList)
+                                    piconsrg = AppServices.Forms.FormMain.BuildReferenceKey(serviceList)
                                     piconrg = SettingsAccess.Settings.piconpath & "]" & type & "]" & by & "]" & piconsrg & ".png"
                                 End If
                             End If
@@ -279,7 +279,7 @@ Partial Public Class PiconSyncForm
             End If
 
         Catch ex As Exception
-            AppServices.Forms.FormMain.TB_log("C_Error", ex.ToString())
+            AppServices.Forms.FormMain.WriteErrorLog("C_Error", ex.ToString())
             MsgBox(Language.GetString("U_ExportPiconError"), MsgBoxStyle.Critical, Language.GetString("C_Error"))
         End Try
     End Sub

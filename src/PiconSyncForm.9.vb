@@ -5,7 +5,7 @@ Imports App.Configuration.AppServices.Forms
 Imports System.Text.RegularExpressions
 Imports System.IO
 
-Partial Public Class PiconSyncForm
+Partial Public Class FormProgress
     Inherits System.Windows.Forms.Form
 
     Private ftpclient As FtpClient
@@ -192,7 +192,7 @@ Partial Public Class PiconSyncForm
             subimagepath = subimagepath.Replace(ItemInfo.Name & ".", "")
 
         Catch ex As Exception
-            FormMain.WriteLog("Function Download_Picons: ", ex.ToString)
+            FormMain.WriteErrorLog("Function Download_Picons: ", ex.ToString)
 
             MsgBox(Language.GetString("DownloadError"), vbCritical, Language.GetString("@Ŷɱͭѳ"))
         End Try
@@ -245,7 +245,7 @@ Partial Public Class PiconSyncForm
             CheckPath = CheckPath.Replace(ItemInfo.Name & ".", "")
 
         Catch ex As Exception
-            FormMain.WriteLog("Function Check: ", ex.ToString)
+            FormMain.WriteErrorLog("Function Check: ", ex.ToString)
 
             MsgBox(Language.GetString("DownloadError"), vbCritical, Language.GetString("@Ŷɱͭѳ"))
         End Try

@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Public Class PiconSyncForm
+Partial Public Class FormProgress
     Inherits System.Windows.Forms.Form
 
     'Das Formular überschreibt den Löschvorgang, um die Komponentenliste zu bereinigen.
@@ -103,7 +103,7 @@ Partial Public Class PiconSyncForm
     Public SelectType As String
     Dim NamePath, ReferencePath As String
     Dim ExportNamePath, ExportReferencePath As String
-    Dim Reference, Path, RefPath As String
+    Dim Reference, RefPath As String
     Dim Maximum As String
     Dim Picon As Integer = 0
     Dim Links As Integer = 0

@@ -1,6 +1,6 @@
 Imports System.IO
 
-Public Class ServiceSaveForm
+Public Class FormFormat
     Dim Language As System.Resources.ResourceManager
     Private Sub ServiceSaveForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call LoadFormatOptions()
@@ -37,7 +37,7 @@ Public Class ServiceSaveForm
             'ComoBox auf aktuelles Format einstellen
             C_Format.SelectedIndex = C_Format.FindString(CStr(FormMain.SortChannel(0).Item(2)))
         Catch ex As Exception
-            FormMain.jk("LoadFormatOptions", ex.ToString)
+            FormMain.WriteErrorLog("LoadFormatOptions", ex.ToString)
             MsgBox(Language.GetString("_ErrorDetermineFileVers"), MsgBoxStyle.Critical, Language.GetString("@Error"))
         End Try
     End Sub
@@ -67,7 +67,7 @@ Public Class ServiceSaveForm
             fs.Close()
 
         Catch ex As Exception
-            FormMain.jk("SaveServiceData", ex.ToString)
+            FormMain.WriteErrorLog("SaveServiceData", ex.ToString)
             MsgBox(Language.GetString("_ErrorSaveServiceFileAs"), MsgBoxStyle.Critical, Language.GetString("@Error"))
         End Try
     End Sub

@@ -53,7 +53,7 @@ Namespace Parsing
                     Dim current As Byte = content(3)
                     ' Byte 45 is an ASCII hyphen.
                     If (current = 45) Then
-                        _type = LineKind.Hyphenated
+                        _type = LineKind.First
                     Else
                         _type = LineKind.Single
                     End If

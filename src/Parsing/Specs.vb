@@ -23,8 +23,8 @@ End Enum
 
 Public Enum FileKind
     Unresolved
-    Directory
-    Link
+    Folder
+    SymbolicLink
     File
 End Enum
 

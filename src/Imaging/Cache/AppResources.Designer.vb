@@ -65,12 +65,7 @@ Namespace Imaging.Cache
         '''</summary>
         Friend ReadOnly Property about() As String
             Get
-                Return ResourceManager.GetString("<?php
-
-// Get version from the server and convert it to float (1.23)
-$url_update = ""http://piconm"& _ 
-                        "anager.uk.to/versioncheck_PiconManager.php"";
-$versionaktuell = file_get_co [Rest der Zeichenfolge wurde abgeschnitten]", resourceCulture)
+                Return ResourceManager.GetString("about", resourceCulture)
             End Get
         End Property
         
@@ -127,10 +122,18 @@ $versionaktuell = file_get_co [Rest der Zeichenfolge wurde abgeschnitten]", reso
         '''<summary>
         '''  Sucht eine lokalisierte Zeichenfolge.
         '''</summary>
+        Friend ReadOnly Property BLACK() As String
+            Get
+                Return ResourceManager.GetString("BLACK", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Sucht eine lokalisierte Zeichenfolge.
+        '''</summary>
         Friend ReadOnly Property bouquetschema() As String
             Get
-                Return ResourceManager.GetString("<ns0:TV_Service ns0:name=""Service Name"" ns0:reference=""1:0:1:03E:102:FFFF:FFFF0000:0"& _ 
-                        ":0:0:"" xmlns:ns0=""http://www.piconmanager.uk.to/schema"" />", resourceCulture)
+                Return ResourceManager.GetString("bouquetschema", resourceCulture)
             End Get
         End Property
         
@@ -345,6 +348,15 @@ $versionaktuell = file_get_co [Rest der Zeichenfolge wurde abgeschnitten]", reso
         End Property
         
         '''<summary>
+        '''  Sucht eine lokalisierte Zeichenfolge.
+        '''</summary>
+        Friend ReadOnly Property NAMETYPE() As String
+            Get
+                Return ResourceManager.GetString("NAMETYPE", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
         '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
         '''</summary>
         Friend ReadOnly Property None() As System.Drawing.Bitmap
@@ -549,10 +561,16 @@ $versionaktuell = file_get_co [Rest der Zeichenfolge wurde abgeschnitten]", reso
         '''</summary>
         Friend ReadOnly Property symlinkschema() As String
             Get
-                Return ResourceManager.GetString("<ns0:TV_Service ns0:name=""Service Name"" ns0:reference=""127:0:1:080:168:1:100:0:0:0:"" x"& _ 
-                        "mlns:ns0=""http://www.piconmanager.uk.to/schema"" >"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)&"  <ns0:TV_Settings ns0:enigma=""EPG_ENIGMA2"" ns0:multivix=""EPG_MULTIVIX"" ns0:url="& _ 
-                        """http://epg.sat-prog.net/site.php"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)&"</"& _ 
-                        "ns0:TV_Service>", resourceCulture)
+                Return ResourceManager.GetString("symlinkschema", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Sucht eine lokalisierte Zeichenfolge.
+        '''</summary>
+        Friend ReadOnly Property TRANSPARENT() As String
+            Get
+                Return ResourceManager.GetString("TRANSPARENT", resourceCulture)
             End Get
         End Property
         
@@ -563,6 +581,15 @@ $versionaktuell = file_get_co [Rest der Zeichenfolge wurde abgeschnitten]", reso
             Get
                 Dim obj As Object = ResourceManager.GetObject("  Update", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Sucht eine lokalisierte Zeichenfolge.
+        '''</summary>
+        Friend ReadOnly Property WHITEALPHA() As String
+            Get
+                Return ResourceManager.GetString("WHITEALPHA", resourceCulture)
             End Get
         End Property
     End Module
