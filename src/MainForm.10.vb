@@ -250,7 +250,7 @@ Partial Public Class FormMain
     End Sub
 
     Private Sub HideWindowFadeOut(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_SettingEdit.Click
-        ShowForm = "Settings"
+        ShowForm = "FormOptions"
         TI_FadeOut.Enabled = True
     End Sub
 
@@ -303,7 +303,7 @@ Partial Public Class FormMain
     End Sub
 
     Private Sub HideWindowFadeOutOnClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_About.Click
-        ShowForm = "About"
+        ShowForm = "FormAbout"
         TI_FadeOut.Enabled = True
     End Sub
 
@@ -356,7 +356,7 @@ Partial Public Class FormMain
     End Sub
 
     Private Sub StartFadeOutOnDeactivate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CM_Options.Click
-        ShowForm = "Main"
+        ShowForm = "FormOptions"
         TI_FadeOut.Enabled = True
     End Sub
 

@@ -31,38 +31,10 @@ Partial Public Class FormMain
                     Else
                         Me.Mode = False
                     End If
-                    If Text(6) = "Enigma2" Then
-                        Me.BoxType = "Enigma2"
-                    ElseIf Text(6) = "Neutrino" Then
-                        Me.BoxType = "Neutrino"
-                    End If
-                    If Text(7) = "E2-upd" Then
-                        Me.ServicePath = ""
-                        Me.BouquetPath = ""
-                    ElseIf Text(7) = "E2" Then
-                        Me.ServicePath = ""
-                        Me.BouquetPath = ""
-                    ElseIf Text(7) = "E2m" Then
-                        Me.ServicePath = ""
-                        Me.BouquetPath = ""
-                    ElseIf Text(7) = "NHD-upd" Then
-                        Me.ServicePath = ""
-                        Me.BouquetPath = ""
-                    ElseIf Text(7) = "NHD" Then
-                        Me.ServicePath = Text(8)
-                        Me.BouquetPath = Text(9)
-                    End If
-                    If Text(10) = "Gemini" Then
-                        Me.PiconPath = ""
-                    ElseIf Text(10) = "Tuxbox" Then
-                        Me.PiconPath = ""
-                    ElseIf Text(10) = "Blindscan" Then
-                        Me.PiconPath = ""
-                    ElseIf Text(10) = "Inihdp" Then
-                        Me.PiconPath = ""
-                    ElseIf Text(10) = "None" Then
-                        Me.PiconPath = Text(11)
-                    End If
+                    Me.BoxType = Text(7)
+                    Me.ServicePath = Text(8)
+                    Me.BouquetPath = Text(9)
+                    Me.PiconPath = Text(11)
                     Return True
                 End If
             Next

@@ -228,8 +228,7 @@ Partial Public Class FormMain
 
             'Decryption of data
             Dim stOutput(CInt(inStream.Length - length)) As Byte
-            DecStream.Read(stOutput, 0, stOutput.Length)
-            outfile.Write(stOutput, 0, stOutput.Length)
+            outfile.Write(stOutput, 0, DecStream.Read(stOutput, 0, stOutput.Length))
             outfile.Close()
             inStream.Close()
             DecStream.Close()

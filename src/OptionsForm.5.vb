@@ -29,7 +29,7 @@ Partial Public Class FormOptions
                         Port = StringSplit(2)
                         UserName = StringSplit(3)
                         Password = StringSplit(4)
-                        If StringSplit(5) = "0" Then
+                        If StringSplit(5) = "False" Then
                             Mode = False
                         Else
                             Mode = True
@@ -200,14 +200,14 @@ Partial Public Class FormOptions
 #End Region
 
 #Region "Buttons"
-    Private Sub OnLanguageChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnLanguageChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles C_Language.SelectedIndexChanged
         OpenLanguageFile(Application.StartupPath + "" + Path.GetFileName(Languages(C_Language.SelectedIndex)))
     End Sub
-    Private Sub OnExitClicked(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnExitClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_Save.Click
         ApplySettings()
         Me.Close()
     End Sub
-    Private Sub OnBrowseExportPath(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnBrowseExportPath(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_ExportPath.Click
         Dim Answer As New DialogResult
         Answer = F_Folder.ShowDialog()
         If Answer = DialogResult.OK Then
@@ -218,7 +218,7 @@ Partial Public Class FormOptions
             End If
         End If
     End Sub
-    Private Sub OnBrowseServicePath(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnBrowseServicePath(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_ServicePath.Click
         Dim Answer As New DialogResult
         Answer = F_Folder.ShowDialog()
         If Answer = DialogResult.OK Then
@@ -229,7 +229,7 @@ Partial Public Class FormOptions
             End If
         End If
     End Sub
-    Private Sub OnBrowsePiconPath(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnBrowsePiconPath(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_PiconPath.Click
         Dim Answer As New DialogResult
         Answer = F_Folder.ShowDialog()
         If Answer = DialogResult.OK Then
@@ -276,21 +276,21 @@ Partial Public Class FormOptions
 #End Region
 
 #Region "Changes"
-    Private Sub OnExportPathChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnExportPathChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_ExportPath.TextChanged
         If TB_ExportPath.Text <> SettingsAccess.Settings.exportpath Then
             Restart = True
         Else
             Restart = False
         End If
     End Sub
-    Private Sub OnPiconPathChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnPiconPathChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_PiconPath.TextChanged
         If TB_PiconPath.Text <> SettingsAccess.Settings.piconpath Then
             Restart = True
         Else
             Restart = False
         End If
     End Sub
-    Private Sub OnServicePathChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnServicePathChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_ServicePath.TextChanged
         If TB_ServicePath.Text <> SettingsAccess.Settings.servicepath Then
             Restart = True
         Else

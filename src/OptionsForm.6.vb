@@ -30,7 +30,7 @@ Partial Public Class FormOptions
         End If
     End Sub
 
-    Private Sub ValidateTabOneField(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ValidateTabOneField(ByVal sender As Object, ByVal e As EventArgs) Handles TB_UserName.LostFocus, TB_Password.LostFocus
         Dim isError As Boolean = Not IsValidPathText(DirectCast(sender, TextBox).Text)
         If isError Then
             DirectCast(sender, TextBox).BackColor = Color.Red
@@ -74,7 +74,7 @@ Partial Public Class FormOptions
         End If
     End Sub
 
-    Private Sub ValidateTabOneAltField(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ValidateTabOneAltField(ByVal sender As Object, ByVal e As EventArgs) Handles TB_Port.LostFocus
         Dim isError As Boolean = Not IsValidNumber(DirectCast(sender, TextBox).Text)
         If isError Then
             DirectCast(sender, TextBox).BackColor = Color.Red
@@ -96,7 +96,7 @@ Partial Public Class FormOptions
         End If
     End Sub
 
-    Private Sub ValidateTabZeroAltField(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ValidateTabZeroAltField(ByVal sender As Object, ByVal e As EventArgs) Handles TB_ListDelete.LostFocus
         Dim isError As Boolean = Not IsValidNumber(DirectCast(sender, TextBox).Text)
         If isError Then
             DirectCast(sender, TextBox).BackColor = Color.Red
@@ -188,19 +188,19 @@ Partial Public Class FormOptions
     End Sub
 #End Region
 
-    Private Sub PiconStyleChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PiconStyleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles C_PiconStyle.SelectedIndexChanged
         Restart = If(C_PiconStyle.SelectedItem <> SettingsAccess.Settings.mainpiconstyle, True, False)
     End Sub
 
-    Private Sub ThumbnailStyleChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ThumbnailStyleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles C_ThumbnailStyle.SelectedIndexChanged
         Restart = If(C_ThumbnailStyle.SelectedItem <> SettingsAccess.Settings.thumbnailstyle, True, False)
     End Sub
 
-    Private Sub PiconTypeChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PiconTypeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles C_PiconType.SelectedIndexChanged
         Restart = If(C_PiconType.SelectedItem <> SettingsAccess.Settings.mainpicontype, True, False)
     End Sub
 
-    Private Sub OnRefreshClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnRefreshClick(ByVal sender As Object, ByVal e As EventArgs) Handles C_BoxType.SelectedIndexChanged
         UpdateBoxTypeControls()
     End Sub
 
@@ -208,11 +208,11 @@ Partial Public Class FormOptions
         Restart = If(C_Sorting.SelectedItem <> SettingsAccess.Settings.sorting, True, False)
     End Sub
 
-    Private Sub ShowTypeChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ShowTypeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles C_ShowType.SelectedIndexChanged
         Restart = If(C_ShowType.SelectedItem <> SettingsAccess.Settings.showtype, True, False)
     End Sub
 
-    Private Sub PiconsTypeChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PiconsTypeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles C_PiconsType.SelectedIndexChanged
         TB_PiconsPath.ReadOnly = True
         If (C_PiconsType.SelectedItem = Language.GetString("Type_Local")) Then
             TB_PiconsPath.Text = ""
@@ -228,7 +228,7 @@ Partial Public Class FormOptions
         End If
     End Sub
 
-    Private Sub OnReloadClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnReloadClick(ByVal sender As Object, ByVal e As EventArgs) Handles C_BoxTypeSoftware.SelectedIndexChanged
         UpdateBoxTypeControls()
     End Sub
 End Class

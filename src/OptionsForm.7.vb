@@ -11,9 +11,9 @@ Partial Public Class FormOptions
         TB_Password.Text = Password
         Select Case Mode
             Case "True"
-                RB_Active.Checked = True
-            Case Else
                 RB_Passive.Checked = True
+            Case Else
+                RB_Active.Checked = True
         End Select
         Select Case BoxType
             Case StringDecoder.Decode("Fĳɒ")
@@ -43,7 +43,7 @@ Partial Public Class FormOptions
         End Select
     End Sub
 
-    Private Sub OnServiceFilterChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnServiceFilterChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CB_ServiceFilter.CheckedChanged
         If CB_ServiceFilter.Checked <> SettingsAccess.Settings.channelfilter Then
             Restart = True
         Else
@@ -58,7 +58,7 @@ Partial Public Class FormOptions
         End If
     End Sub
 
-    Private Sub OnReloadClick2(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnReloadClick2(ByVal sender As Object, ByVal e As EventArgs) Handles TAB_Profil.Enter
         UpdateBoxTypeControls()
     End Sub
 

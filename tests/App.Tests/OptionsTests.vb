@@ -1,0 +1,62 @@
+Imports App.Configuration
+
+' Profiles, the settings backup and About, through the forms the program opens.
+Public Class OptionsTests
+    <Fact>
+    Public Sub AddedProfileReachesMenusAndItsLineIsReadAsWritten()
+        Dim Main As FormMain = AppServices.Forms.FormMain
+        Dim Profil As FormProfil = AppServices.Forms.FormProfil
+        Profil.Show()
+        Profil.TB_AddProfil.Text = "Receiver"
+        Profil.B_AddProfil.PerformClick()
+        Assert.Contains("Receiver", Main.MI_SaveAs.DropDownItems.Cast(Of Windows.Forms.ToolStripItem)().Select(Function(Item) Item.Text))
+        Assert.Contains("Receiver", AppServices.Forms.FormOptions.C_Profil.Items.Cast(Of String)())
+
+        ' The line as SaveNetworkProfile lays it out: name, address, port, user, password, passive, software, box type, paths, storage, picon path.
+        Dim Profiles As Specialized.StringCollection = SettingsAccess.Settings.networkprofiles
+        Profiles(Profiles.IndexOf("Receiver" & New String(","c, 11))) = "Receiver,localhost,2121,receiver,secret,False,Gİ,Fĳɒ,/etc/enigma2/,/etc/bouquets/,G,/picon/"
+        Main.LoadNetworkProfile("Receiver")
+        Assert.Equal({"localhost", "2121", "receiver", "secret", "Fĳɒ", "/etc/enigma2/", "/etc/bouquets/", "/picon/"},
+                     {Main.HostAddress, Main.Port, Main.UserName, Main.Password, Main.BoxType, Main.ServicePath, Main.BouquetPath, Main.PiconPath})
+        Assert.False(Main.Mode)
+        AppServices.Forms.FormOptions.LoadNetworkProfile("Receiver")
+        Assert.False(AppServices.Forms.FormOptions.Mode)
+    End Sub
+
+    <Fact>
+    Public Sub SettingsBackupRestoresTheStoredSettings()
+        Dim Main As FormMain = AppServices.Forms.FormMain
+        SettingsAccess.Settings.telnetuser = "backup"
+        SettingsAccess.Settings.Save()
+        ' The file that OpenExeConfiguration names when the program itself asks (under Mono, named after the asking assembly).
+        Dim UserConfig As String = IO.Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "user.config", IO.SearchOption.AllDirectories).Single(Function(File) File.Contains("App_"))
+        Dim Backup As String = Main.EncryptFile(UserConfig, "SETTINGS_BACKUP_KEY", 16)
+        SettingsAccess.Settings.telnetuser = "changed"
+        SettingsAccess.Settings.Save()
+        IO.File.Copy(Main.DecryptFileToXml(Backup, "SETTINGS_BACKUP_KEY", 16), UserConfig, True)
+        SettingsAccess.Settings.Reload()
+        Assert.Equal("backup", SettingsAccess.Settings.telnetuser)
+    End Sub
+
+    <Fact>
+    Public Sub AboutOpensOnceTheMainWindowHasFadedOut()
+        IO.Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory)
+        IO.Directory.CreateDirectory(SettingsAccess.Settings.servicepath)
+        SettingsAccess.Settings.firststart = False
+        SettingsAccess.Settings.formeffect = False
+        Dim Main As FormMain = AppServices.Forms.FormMain
+        Main.Show()
+        Dim Shown As Boolean = False
+        AddHandler AppServices.Forms.FormAbout.Shown, Sub()
+                                                          Shown = True
+                                                          AppServices.Forms.FormAbout.Close()
+                                                      End Sub
+        Main.MI_About.PerformClick()
+        Dim Until As Date = Date.Now.AddSeconds(10)
+        While Not Shown AndAlso Date.Now < Until
+            Windows.Forms.Application.DoEvents()
+        End While
+        Main.Close()
+        Assert.True(Shown)
+    End Sub
+End Class
