@@ -26,17 +26,17 @@ Public Class FormBouquet
 
             FormMain.BouquetSort.RemoveFilter()
             For i = 0 To FormMain.BouquetData.Tables.Count - 1
-                If FormMain.BouquetData.Tables.Item(i).TableName = "bouquetdata" Then
+                If FormMain.BouquetData.Tables.Item(i).TableName = "lŪɧͧѹ" Then
                     FormMain.BouquetSort.DataSource = FormMain.BouquetData.Tables(i)
                     FormMain.BouquetSort.RemoveFilter()
                 End If
             Next i
 
-            FormMain.BouquetSort.Filter = "tvfile like '" & FileType & "&'"
+            FormMain.BouquetSort.Filter = "sourcetype like '" & FileType & "&'"
 
             For n = 0 To FormMain.BouquetSort.Count - 1
                 FormMain.BouquetSort.RemoveFilter()
-                FormMain.BouquetSort.Filter = "tvfile like '" & FileType & "" & n & "&'"
+                FormMain.BouquetSort.Filter = "sourcetype like '" & FileType & "' AND index like '" & n & "&'"
                 If FormMain.BouquetSort.Count > 0 Then
                     Dim TempBouquetName As String = FormMain.BouquetSort.Item(0).Item(0)
                     Dim TempBouquetType As String = FormMain.BouquetSort.Item(0).Item(2)
@@ -50,7 +50,7 @@ Public Class FormBouquet
 
             FormMain.BouquetSort.RemoveFilter()
             For i = 0 To FormMain.BouquetData.Tables.Count - 1
-                If FormMain.BouquetData.Tables.Item(i).TableName = "" Then
+                If FormMain.BouquetData.Tables.Item(i).TableName = "-SjǮPGp" Then
                     FormMain.BouquetSort.DataSource = FormMain.BouquetData.Tables(i)
                     FormMain.BouquetSort.RemoveFilter()
                 End If
@@ -59,7 +59,7 @@ Public Class FormBouquet
             For n = 0 To FormMain.BouquetFileList.Count - 1
 
                 FormMain.BouquetSort.RemoveFilter()
-                FormMain.BouquetSort.Filter = "" & FormMain.BouquetFileList(n) & "&'"
+                FormMain.BouquetSort.Filter = "filename like '" & FormMain.BouquetFileList(n) & "&'"
 
                 If FormMain.BouquetSort.Count > 0 Then
                     LB_Bouquet.Items.Add(FormMain.BouquetSort.Item(0).Item(0))
@@ -78,7 +78,7 @@ Public Class FormBouquet
 
             FormMain.BouquetSort.RemoveFilter()
             For i = 0 To FormMain.BouquetData.Tables.Count - 1
-                If FormMain.BouquetData.Tables.Item(i).TableName = "bouquetdata" Then
+                If FormMain.BouquetData.Tables.Item(i).TableName = "-SjǮPGp" Then
                     FormMain.BouquetSort.DataSource = FormMain.BouquetData.Tables(i)
                     FormMain.BouquetSort.RemoveFilter()
                 End If
@@ -86,7 +86,7 @@ Public Class FormBouquet
 
             For i = 0 To LB_Bouquet.Items.Count - 1
                 FormMain.BouquetSort.RemoveFilter()
-                FormMain.BouquetSort.Filter = "" & LB_Bouquet.Items.Item(i) & "&'"
+                FormMain.BouquetSort.Filter = "key like '" & LB_Bouquet.Items.Item(i) & "&'"
                 Dim TempBouquetName As String = FormMain.BouquetSort.Item(0).Item(9)
 
                 If Not FormMain.BouquetFileList.Contains(TempBouquetName) Then
@@ -95,7 +95,7 @@ Public Class FormBouquet
             Next
 
             For i = 0 To FormMain.BouquetData.Tables.Count - 1
-                If FormMain.BouquetData.Tables.Item(i).TableName = "bouquetdata" Then
+                If FormMain.BouquetData.Tables.Item(i).TableName = "lŪɧͧѹ" Then
                     FormMain.BouquetSort.DataSource = FormMain.BouquetData.Tables(i)
                     FormMain.BouquetSort.RemoveFilter()
                 End If
@@ -103,7 +103,7 @@ Public Class FormBouquet
 
             For i = 0 To FormMain.BouquetFileList.Count - 1
                 FormMain.BouquetSort.RemoveFilter()
-                FormMain.BouquetSort.Filter = "" & FormMain.BouquetFileList.Item(i) & "&'"
+                FormMain.BouquetSort.Filter = "key like '" & FormMain.BouquetFileList.Item(i) & "&'"
 
                 FormMain.BouquetSort.Item(0).Item(1) = i
             Next

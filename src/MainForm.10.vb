@@ -122,14 +122,14 @@ Partial Public Class FormMain
             .Filter = "Bouquets TV|*.tv|Bouquets Radio|*.radio"
             .FileName = ""
             Select Case SettingsAccess.Settings.mainservice
-                Case "TV" : .FilterIndex = 1
-                Case "Radio" : .FilterIndex = 2
+                Case "Gİ" : .FilterIndex = 1
+                Case "Gĳ" : .FilterIndex = 2
             End Select
             Select Case .ShowDialog()
                 Case Windows.Forms.DialogResult.OK
                     Select Case .FilterIndex
-                        Case 1 : BoxType = "TV"
-                        Case 2 : BoxType = "Radio"
+                        Case 1 : BoxType = "Gİ"
+                        Case 2 : BoxType = "Gĳ"
                     End Select
                     SettingsAccess.Settings.lastsourcefile = .FileName
                     SettingsAccess.Settings.lastprofil = "local"
@@ -145,10 +145,10 @@ Partial Public Class FormMain
 
     Private Sub RunProgressForLastProfile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_Save.Click
         If SettingsAccess.Settings.lastprofil = "local" Then
-            AppServices.Forms.FormProgress.SelectType = ""
+            AppServices.Forms.FormProgress.SelectType = "TSRestore"
             AppServices.Forms.FormProgress.ShowDialog()
         Else
-            AppServices.Forms.FormProgress.SelectType = ""
+            AppServices.Forms.FormProgress.SelectType = "SymLink"
             AppServices.Forms.FormProgress.ShowDialog()
         End If
     End Sub
@@ -159,8 +159,8 @@ Partial Public Class FormMain
             .InitialDirectory = Application.StartupPath
             .Filter = "Bouquets TV|*.tv|Bouquets Radio|*.radio"
             Select Case SettingsAccess.Settings.mainservice
-                Case "TV" : .FilterIndex = 1
-                Case "Radio" : .FilterIndex = 2
+                Case "Gİ" : .FilterIndex = 1
+                Case "Gĳ" : .FilterIndex = 2
             End Select
             Select Case .FilterIndex
                 Case 1 : .FileName = ""
@@ -169,33 +169,33 @@ Partial Public Class FormMain
             Select Case .ShowDialog()
                 Case Windows.Forms.DialogResult.OK
                     Profile = SettingsAccess.Settings.profile
-                    AppServices.Forms.FormProgress.SelectType = ""
+                    AppServices.Forms.FormProgress.SelectType = "TSRestore"
                     AppServices.Forms.FormProgress.ShowDialog()
             End Select
         End With
     End Sub
 
     Public Sub SelectProfileFromMenu(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        AppServices.Forms.FormProgress.SelectType = ""
+        AppServices.Forms.FormProgress.SelectType = "SymLink"
         Profile = DirectCast(sender, ToolStripMenuItem).Text
         AppServices.Forms.FormProgress.ShowDialog()
     End Sub
 
     Private Sub ShowSelectForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_ExportLocal.Click
-        AppServices.Forms.FormSelect.SelectType = ""
+        AppServices.Forms.FormSelect.SelectType = "TCLBackup"
         AppServices.Forms.FormSelect.ShowDialog()
     End Sub
 
     Public Sub SelectMenuItemAndShowForm(ByVal sender As System.Object, ByVal e As System.EventArgs)
         LoadNetworkProfile(DirectCast(sender, ToolStripMenuItem).Text)
-        AppServices.Forms.FormSelect.SelectType = ""
+        AppServices.Forms.FormSelect.SelectType = "TCLBilder"
         AppServices.Forms.FormSelect.ShowDialog()
     End Sub
 
     Private Sub ImportAndSelect(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_ImportLocal.Click
         Select Case F_Import.ShowDialog()
             Case Windows.Forms.DialogResult.OK
-                AppServices.Forms.FormSelect.SelectType = ""
+                AppServices.Forms.FormSelect.SelectType = "TCLIcons"
                 Select Case AppServices.Forms.FormSelect.ShowDialog
                 End Select
         End Select
@@ -203,37 +203,37 @@ Partial Public Class FormMain
 
     Public Sub OpenSelectFromMenu(ByVal sender As System.Object, ByVal e As System.EventArgs)
         LoadNetworkProfile(DirectCast(sender, ToolStripMenuItem).Text)
-        AppServices.Forms.FormSelect.SelectType = ""
+        AppServices.Forms.FormSelect.SelectType = "TCLLogos"
         AppServices.Forms.FormSelect.ShowDialog()
     End Sub
 
     Private Sub ShowSelectFormSatellite(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_CheckPicons.Click
-        AppServices.Forms.FormSelect.SelectType = ""
+        AppServices.Forms.FormSelect.SelectType = "Check"
         AppServices.Forms.FormSelect.ShowDialog()
     End Sub
 
     Private Sub ShowSelectFormCable(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_CheckUnusedPicons.Click
-        AppServices.Forms.FormSelect.SelectType = ""
+        AppServices.Forms.FormSelect.SelectType = "ImportE1"
         AppServices.Forms.FormSelect.ShowDialog()
     End Sub
 
     Private Sub ShowSelectFormTerrestrial(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_RestoreUnusedPicons.Click
-        AppServices.Forms.FormSelect.SelectType = ""
+        AppServices.Forms.FormSelect.SelectType = "ImportFTP"
         AppServices.Forms.FormSelect.ShowDialog()
     End Sub
 
     Private Sub ShowSelectFormRadio(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_DeleteUnusedPicons.Click
-        AppServices.Forms.FormSelect.SelectType = ""
+        AppServices.Forms.FormSelect.SelectType = "ImportClean"
         AppServices.Forms.FormSelect.ShowDialog()
     End Sub
 
     Private Sub ShowSelectFormData(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_CheckSymlinks.Click
-        AppServices.Forms.FormSelect.SelectType = ""
+        AppServices.Forms.FormSelect.SelectType = "ImportTCL"
         AppServices.Forms.FormSelect.ShowDialog()
     End Sub
 
     Private Sub ShowSelectFormOther(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_CreatePicons.Click
-        AppServices.Forms.FormSelect.SelectType = ""
+        AppServices.Forms.FormSelect.SelectType = "ImportTuxbox"
         AppServices.Forms.FormSelect.ShowDialog()
     End Sub
 

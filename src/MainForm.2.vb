@@ -173,7 +173,6 @@ Partial Public Class FormMain
                     S_XMLWriter.WriteAttributeString("bitstream", P_Bitstream)
                     S_XMLWriter.WriteAttributeString("pcmdelay", P_PCMDelay)
                     S_XMLWriter.WriteAttributeString("otherflags", F_Other)
-                    S_XMLWriter.WriteAttributeString("provider", "1")
                     S_XMLWriter.WriteEndElement()
                 End If
             Next
@@ -207,22 +206,22 @@ Partial Public Class FormMain
                 Else
                     BI_FileName = tmpBonquetIndexList(i)
                 End If
-                B_XMLWriter.WriteStartElement("index")
+                B_XMLWriter.WriteStartElement(XmlConvert.EncodeLocalName("lŪɧͧѹ"))
                 B_XMLWriter.WriteAttributeString("key", BI_FileName)
                 If tmpBonquetIndexList(i).Contains("userbouquet") = True Then
                     B_XMLWriter.WriteAttributeString("index", TVIndex)
-                    B_XMLWriter.WriteAttributeString("sourcetype", "tv")
+                    B_XMLWriter.WriteAttributeString("sourcetype", "TV")
                     TVIndex = TVIndex + 1
                 ElseIf tmpBonquetIndexList(i).Contains("radiobouquet") = True Then
                     B_XMLWriter.WriteAttributeString("index", RadioIndex)
-                    B_XMLWriter.WriteAttributeString("sourcetype", "radio")
+                    B_XMLWriter.WriteAttributeString("sourcetype", "Radio")
                     RadioIndex = RadioIndex + 1
                 End If
                 B_XMLWriter.WriteEndElement()
             Next
             For i = 0 To tmpBonquetList.Count - 1
                 ImportBouquetChannel(tmpBonquetList(i).Split(":"))
-                B_XMLWriter.WriteStartElement("newchannel")
+                B_XMLWriter.WriteStartElement(XmlConvert.EncodeLocalName("-SjǮPGp"))
                 B_XMLWriter.WriteAttributeString("key", B_Name)
                 B_XMLWriter.WriteAttributeString("path", B_ServiceIndex)
                 B_XMLWriter.WriteAttributeString("flags", B_Flags)
@@ -422,6 +421,7 @@ Partial Public Class FormMain
 
     Public Sub OpenProfile(ByVal myfile As String, Optional ByVal showcall As Boolean = False)
         Me.tmpBonquetList.Clear()
+        Me.tmpBonquetIndexList.Clear()
         Me.LineNumber = 0
 
         Me.ST_Status.Text = Language.GetString("StartConfig")
@@ -434,15 +434,15 @@ Partial Public Class FormMain
         If SettingsAccess.Settings.lastprofil = "doNothing" Then
             File.Copy(myfile, savepath & Path.GetFileName(myfile), True)
         End If
-        Dim file0 As Boolean = File.Exists(savepath & "lastchannel")
+        Dim file0 As Boolean = File.Exists(savepath & "lamedb.xml")
         If file0 = False Then
             ParseServiceFile(myfile)
-            WriteChannelFile(savepath & "lastchannel")
+            WriteChannelFile(savepath & "lamedb.xml")
         End If
-        Dim front As Boolean = File.Exists(savepath & "lamedb.xml")
+        Dim front As Boolean = File.Exists(savepath & "bougetsdata.xml")
         If front = False Then
             For Each bouquetFile As String In Directory.GetFiles(Path.GetDirectoryName(myfile))
-                If bouquetFile.EndsWith("userbouquet") Or bouquetFile.EndsWith("radiobouquet.") And Not bouquetFile.EndsWith("readme.txt") Then
+                If bouquetFile.Contains("userbouquet") Or bouquetFile.Contains("radiobouquet.") And Not bouquetFile.EndsWith("readme.txt") Then
                     If (Path.GetDirectoryName(bouquetFile) & "\") = savepath Then
                     Else
                         File.Copy(bouquetFile, savepath & Path.GetFileName(bouquetFile), True)

@@ -113,19 +113,19 @@ Partial Class FormMain
             ChannelCount = 0
             ServiceTypes.Clear()
             For i = 0 To ServiceInfo.Tables.Count - 1
-                If ServiceInfo.Tables(i).TableName = "Current" Then SortInfo.DataSource = ServiceInfo.Tables(i)
+                If ServiceInfo.Tables(i).TableName = "pop" Then SortInfo.DataSource = ServiceInfo.Tables(i)
             Next
             FileType = CStr(CallByName(SortInfo(0), StringDecoder.agl("qŭɶ"), CallType.Get, 2))
             Select Case SettingsAccess.Settings.showtype
-                Case "Transponder"
+                Case ""
                     For i = 0 To ServiceData.Tables.Count - 1
-                        If ServiceData.Tables(i).TableName = "Current" Then SortSource.DataSource = ServiceData.Tables(i)
+                        If ServiceData.Tables(i).TableName = "service" Then SortSource.DataSource = ServiceData.Tables(i)
                     Next
                     If SettingsAccess.Settings.channelfilter Then
-                        TypeFilter = "Current"
+                        TypeFilter = "("
                         Dim FilterStrings() As String = SettingsAccess.Settings.servicetypes.Split(","c)
                         For i = 0 To FilterStrings.Length - 1
-                            ServiceTypes.Add("Current" & FilterStrings(i) & StringDecoder.agl("&"))
+                            ServiceTypes.Add("service_type='" & FilterStrings(i) & StringDecoder.agl("&"))
                         Next
                         For i = 0 To ServiceTypes.Count - 1
                             If i = ServiceTypes.Count - 1 Then
@@ -134,7 +134,7 @@ Partial Class FormMain
                                 TypeFilter = TypeFilter & ServiceTypes(i) & StringDecoder.agl("$Ōɐ̡")
                             End If
                         Next
-                        TypeFilter = TypeFilter & ""
+                        TypeFilter = TypeFilter & ")"
                         SortSource.RemoveFilter()
                         SortSource.Filter = TypeFilter
                     Else
@@ -152,13 +152,13 @@ Partial Class FormMain
                     Next
                 Case Else
                     For i = 0 To BouquetData.Tables.Count - 1
-                        If BouquetData.Tables(i).TableName = "Current" Then BouquetSort.DataSource = BouquetData.Tables(i)
+                        If BouquetData.Tables(i).TableName = "-SjǮPGp" Then BouquetSort.DataSource = BouquetData.Tables(i)
                     Next
                     If SettingsAccess.Settings.channelfilter Then
-                        TypeFilter = "Current"
+                        TypeFilter = "("
                         Dim FilterStrings() As String = SettingsAccess.Settings.servicetypes.Split(","c)
                         For i = 0 To FilterStrings.Length - 1
-                            ServiceTypes.Add("Current" & LongToHex(CLng(FilterStrings(i))) & StringDecoder.agl("&"))
+                            ServiceTypes.Add("type='" & LongToHex(CLng(FilterStrings(i))) & StringDecoder.agl("&"))
                         Next
                         For i = 0 To ServiceTypes.Count - 1
                             If i = ServiceTypes.Count - 1 Then
@@ -167,7 +167,7 @@ Partial Class FormMain
                                 TypeFilter = TypeFilter & ServiceTypes(i) & StringDecoder.agl("$Ōɐ̡")
                             End If
                         Next
-                        TypeFilter = TypeFilter & ""
+                        TypeFilter = TypeFilter & ")"
                         BouquetSort.RemoveFilter()
                         BouquetSort.Filter = TypeFilter
                     Else

@@ -21,7 +21,7 @@ Partial Public Class FormMain
 
             ' Set Bindingsource to correct data
             For i As Integer = 0 To ServiceData.Tables.Count - 1
-                If ServiceData.Tables(i).TableName = "" Then
+                If ServiceData.Tables(i).TableName = "service" Then
                     SortSource.DataSource = ServiceData.Tables(i)
                 End If
             Next
@@ -39,17 +39,17 @@ Partial Public Class FormMain
 
                     If SettingsAccess.Settings.channelfilter Then
 
-                        TypeFilter = ""
+                        TypeFilter = " AND ("
                         Dim TypeList As String() = SettingsAccess.Settings.servicetypes.Split(","c)
                         For j As Integer = 0 To TypeList.Length - 1
-                            ServiceTypes.Add("" & TypeList(j) & "&")
+                            ServiceTypes.Add("service_type='" & TypeList(j) & "&")
                         Next
 
                         For i As Integer = 0 To ServiceTypes.Count - 1
                             If i = ServiceTypes.Count - 1 Then
                                 TypeFilter &= ServiceTypes(i)
                             Else
-                                TypeFilter &= ServiceTypes(i) & ""
+                                TypeFilter &= ServiceTypes(i) & " OR "
                             End If
                         Next
 
@@ -60,12 +60,12 @@ Partial Public Class FormMain
                         End Select
 
                         SortSource.RemoveFilter()
-                        SortSource.Filter = "" & SelectedData & "&" & TypeFilter & "("
+                        SortSource.Filter = "provider='" & SelectedData & "&" & TypeFilter & "("
 
                     Else
 
                         SortSource.RemoveFilter()
-                        SortSource.Filter = "" & SelectedData & "&"
+                        SortSource.Filter = "provider='" & SelectedData & "&"
 
                     End If
 
@@ -120,17 +120,17 @@ Partial Public Class FormMain
 
                     If SettingsAccess.Settings.channelfilter Then
 
-                        TypeFilter = ""
+                        TypeFilter = " AND ("
                         Dim TypeList As String() = SettingsAccess.Settings.servicetypes.Split(","c)
                         For j As Integer = 0 To TypeList.Length - 1
-                            ServiceTypes.Add("" & LongToHex(CLng(TypeList(j))) & "&")
+                            ServiceTypes.Add("type='" & LongToHex(CLng(TypeList(j))) & "&")
                         Next
 
                         For i As Integer = 0 To ServiceTypes.Count - 1
                             If i = ServiceTypes.Count - 1 Then
                                 TypeFilter &= ServiceTypes(i)
                             Else
-                                TypeFilter &= ServiceTypes(i) & ""
+                                TypeFilter &= ServiceTypes(i) & " OR "
                             End If
                         Next
 
@@ -159,7 +159,7 @@ Partial Public Class FormMain
                         ' Find the service of the bouquet entry
                         Dim S_BouquetRef As String = HexToLong(BouquetSort(i).Item(3))
                         SortSource.RemoveFilter()
-                        SortSource.Filter = "" & BouquetSort(i).Item(4) & "" & BouquetSort(i).Item(5) & "" & BouquetSort(i).Item(6) & "" & BouquetSort(i).Item(7) & "" & S_BouquetRef & "&"
+                        SortSource.Filter = "service_id='" & BouquetSort(i).Item(4) & "' AND transponder_id='" & BouquetSort(i).Item(5) & "' AND network_id='" & BouquetSort(i).Item(6) & "' AND namespace='" & BouquetSort(i).Item(7) & "' AND service_type='" & S_BouquetRef & "&"
 
                         If SortSource.Count > 0 Then
 
@@ -209,7 +209,7 @@ Partial Public Class FormMain
 
                         Else
                             SortSource.RemoveFilter()
-                            SortSource.Filter = "" & BouquetSort(i).Item(4) & "" & BouquetSort(i).Item(5) & "" & BouquetSort(i).Item(6) & "" & BouquetSort(i).Item(7) & "&"
+                            SortSource.Filter = "service_id='" & BouquetSort(i).Item(4) & "' AND transponder_id='" & BouquetSort(i).Item(5) & "' AND network_id='" & BouquetSort(i).Item(6) & "' AND namespace='" & BouquetSort(i).Item(7) & "&"
 
                             If SortSource.Count > 0 Then
 

@@ -31,7 +31,7 @@ Partial Public Class FormMain
                     Else
                         Me.Mode = False
                     End If
-                    Me.BoxType = Text(7)
+                    Me.BoxType = Text(6)
                     Me.ServicePath = Text(8)
                     Me.BouquetPath = Text(9)
                     Me.PiconPath = Text(11)

@@ -17,13 +17,13 @@ Partial Public Class FormMain
             Dim remove As Boolean = False
             For i As Integer = 0 To ChannelData.Tables.Count - 1
 
-                If ChannelData.Tables(i).TableName = "" Then
+                If ChannelData.Tables(i).TableName = "service" Then
                     SortChannel.DataSource = ChannelData.Tables(i)
                 End If
             Next
 
             For i As Integer = 0 To BouquetData.Tables.Count - 1
-                If BouquetData.Tables(i).TableName = "" Then
+                If BouquetData.Tables(i).TableName = "-SjǮPGp" Then
                     BouquetSort.DataSource = BouquetData.Tables(i)
                 End If
             Next
@@ -33,9 +33,9 @@ Partial Public Class FormMain
 
             If SettingsAccess.Settings.showtype = "" Then
                 SortChannel.RemoveFilter()
-                SortChannel.Filter = "name LIKE '" & newname.Replace("&", "%&") & "' AND provider LIKE '" & sdiv(0) & "' AND servicetype LIKE '" & sdiv(1) & "' AND serviceindex LIKE '" & sdiv(2) & "' AND serviceid LIKE '" & sdiv(3) & "'"
+                SortChannel.Filter = "key LIKE '" & newname.Replace("&", "%&") & "' AND service_id LIKE '" & sdiv(0) & "' AND namespace LIKE '" & sdiv(1) & "' AND transponder_id LIKE '" & sdiv(2) & "' AND network_id LIKE '" & sdiv(3) & "'"
                 BouquetSort.RemoveFilter()
-                BouquetSort.Filter = "provider LIKE '" & sdiv(0) & "' AND servicetype LIKE '" & sdiv(1) & "' AND serviceindex LIKE '" & sdiv(2) & "' AND serviceid LIKE '" & sdiv(3) & "'"
+                BouquetSort.Filter = "sid LIKE '" & sdiv(0) & "' AND namespace LIKE '" & sdiv(1) & "' AND tsid LIKE '" & sdiv(2) & "' AND onid LIKE '" & sdiv(3) & "'"
                 If SortChannel.Count > 0 Then
 
 
@@ -52,7 +52,7 @@ Partial Public Class FormMain
                         LV_Channel.Items(ai).Text = TB_Name.Text
                         SavePiconFiles("Service Renamed")
                         SortChannel.RemoveFilter()
-                        SortChannel.Filter = "name LIKE '" & TB_Name.Text.Replace("&", "%&") & "' AND provider LIKE '" & sdiv(0) & "' AND servicetype LIKE '" & sdiv(1) & "' AND serviceindex LIKE '" & sdiv(2) & "' AND serviceid LIKE '" & sdiv(3) & "'"
+                        SortChannel.Filter = "key LIKE '" & TB_Name.Text.Replace("&", "%&") & "' AND service_id LIKE '" & sdiv(0) & "' AND namespace LIKE '" & sdiv(1) & "' AND transponder_id LIKE '" & sdiv(2) & "' AND network_id LIKE '" & sdiv(3) & "'"
 
                     End If
 
@@ -78,24 +78,24 @@ Partial Public Class FormMain
                         SavePiconFiles("")
                     End If
                     If S_ServiceIndex <> TB_ServiceIndex.Text Then
-                        If BouquetSort.Count > 0 Then BouquetSort(0).Row(1) = TB_ServiceType.Text
+                        If BouquetSort.Count > 0 Then BouquetSort(0).Row(1) = TB_ServiceIndex.Text
                         SortChannel(0).Row(6) = TB_ServiceIndex.Text
 
                     End If
 
-                    If CB_Keep.Checked = False Then
+                    If CB_Keep.Checked = True Then
                         F_Keep = "0"
                     Else
                         F_Keep = "1"
                     End If
 
-                    If CB_Hide.Checked = False Then
+                    If CB_Hide.Checked = True Then
                         F_Hide = "0"
                     Else
                         F_Hide = "1"
                     End If
 
-                    If PmtCheckBox.Checked = False Then
+                    If PmtCheckBox.Checked = True Then
                         F_PMT = "0"
                     Else
                         F_PMT = "1"
@@ -117,7 +117,7 @@ Partial Public Class FormMain
                         If BouquetSort.Count > 0 Then
                             BouquetSort(0).Row(4) = nsid
                             BouquetSort.RemoveFilter()
-                            BouquetSort.Filter = "provider LIKE '" & nsid & "' AND servicetype LIKE '" & sdiv(1) & "' AND serviceindex LIKE '" & sdiv(2) & "' AND serviceid LIKE '" & sdiv(3) & "'"
+                            BouquetSort.Filter = "sid LIKE '" & nsid & "' AND namespace LIKE '" & sdiv(1) & "' AND tsid LIKE '" & sdiv(2) & "' AND onid LIKE '" & sdiv(3) & "'"
                         End If
 
                         SortChannel(0).Row(1) = nsid
@@ -125,7 +125,7 @@ Partial Public Class FormMain
                         SavePiconFiles("")
                         TB_Reference.Text = NewReference
                         SortChannel.RemoveFilter()
-                        SortChannel.Filter = "name LIKE '" & TB_Name.Text & "' AND provider LIKE '" & nsid & "' AND servicetype LIKE '" & sdiv(1) & "' AND serviceindex LIKE '" & sdiv(2) & "' AND serviceid LIKE '" & sdiv(3) & "'"
+                        SortChannel.Filter = "key LIKE '" & TB_Name.Text & "' AND service_id LIKE '" & nsid & "' AND namespace LIKE '" & sdiv(1) & "' AND transponder_id LIKE '" & sdiv(2) & "' AND network_id LIKE '" & sdiv(3) & "'"
                     End If
                     If OP <> NewProvider Then
                         SortChannel(0).Row(7) = NewProvider
@@ -191,9 +191,9 @@ Partial Public Class FormMain
             Else
 
                 SortChannel.RemoveFilter()
-                SortChannel.Filter = "name LIKE '" & sdiv(5).Replace("&", "%&") & "' AND provider LIKE '" & sdiv(0) & "' AND servicetype LIKE '" & sdiv(1) & "' AND serviceindex LIKE '" & sdiv(2) & "' AND serviceid LIKE '" & sdiv(3) & "'"
+                SortChannel.Filter = "key LIKE '" & sdiv(5).Replace("&", "%&") & "' AND service_id LIKE '" & sdiv(0) & "' AND namespace LIKE '" & sdiv(1) & "' AND transponder_id LIKE '" & sdiv(2) & "' AND network_id LIKE '" & sdiv(3) & "'"
                 BouquetSort.RemoveFilter()
-                BouquetSort.Filter = "provider LIKE '" & sdiv(0) & "' AND servicetype LIKE '" & sdiv(1) & "' AND serviceindex LIKE '" & sdiv(2) & "' AND serviceid LIKE '" & sdiv(3) & "'"
+                BouquetSort.Filter = "sid LIKE '" & sdiv(0) & "' AND namespace LIKE '" & sdiv(1) & "' AND tsid LIKE '" & sdiv(2) & "' AND onid LIKE '" & sdiv(3) & "'"
 
                 Dim ai As Integer = -1
                 If LV_Channel.SelectedIndices.Count > 0 Then
@@ -230,23 +230,23 @@ Partial Public Class FormMain
                         SavePiconFiles("")
                     End If
                     If S_ServiceIndex <> TB_ServiceIndex.Text Then
-                        BouquetSort(0).Row(1) = TB_ServiceType.Text
+                        BouquetSort(0).Row(1) = TB_ServiceIndex.Text
                         SortChannel(0).Row(6) = TB_ServiceIndex.Text
                     End If
 
-                    If CB_Keep.Checked = False Then
+                    If CB_Keep.Checked = True Then
                         F_Keep = "0"
                     Else
                         F_Keep = "1"
                     End If
 
-                    If CB_Hide.Checked = False Then
+                    If CB_Hide.Checked = True Then
                         F_Hide = "0"
                     Else
                         F_Hide = "1"
                     End If
 
-                    If PmtCheckBox.Checked = False Then
+                    If PmtCheckBox.Checked = True Then
                         F_PMT = "0"
                     Else
                         F_PMT = "1"
@@ -268,14 +268,14 @@ Partial Public Class FormMain
                         If BouquetSort.Count > 0 Then
                             BouquetSort(0).Row(4) = nsid
                             BouquetSort.RemoveFilter()
-                            BouquetSort.Filter = "provider LIKE '" & nsid & "' AND servicetype LIKE '" & sdiv(1) & "' AND serviceindex LIKE '" & sdiv(2) & "' AND serviceid LIKE '" & sdiv(3) & "'"
+                            BouquetSort.Filter = "sid LIKE '" & nsid & "' AND namespace LIKE '" & sdiv(1) & "' AND tsid LIKE '" & sdiv(2) & "' AND onid LIKE '" & sdiv(3) & "'"
                         End If
                         SortChannel(0).Row(1) = nsid
                         sdata(0) = nsid
                         SavePiconFiles("")
                         TB_Reference.Text = NewReference
                         SortChannel.RemoveFilter()
-                        SortChannel.Filter = "name LIKE '" & sdiv(5) & "' AND provider LIKE '" & nsid & "' AND servicetype LIKE '" & sdiv(1) & "' AND serviceindex LIKE '" & sdiv(2) & "' AND serviceid LIKE '" & sdiv(3) & "'"
+                        SortChannel.Filter = "key LIKE '" & sdiv(5) & "' AND service_id LIKE '" & nsid & "' AND namespace LIKE '" & sdiv(1) & "' AND transponder_id LIKE '" & sdiv(2) & "' AND network_id LIKE '" & sdiv(3) & "'"
 
                     End If
                     If OP <> NewProvider Then

@@ -39,7 +39,7 @@ Partial Public Class FormMain
 
                 Select Case BoxType
 
-                    Case ("Dreambox(Enigma2)")
+                    Case ("Gİ")
                         MaxIndex = 4
                         Servicefile = "lamedb"
                         BouquetFile = "bouquets.tv"
@@ -58,7 +58,7 @@ Partial Public Class FormMain
                         FTPdownload.Download(My.Settings.ftptimeout, ServicePath & Servicefile, Path.GetDirectoryName(Source) & "]" & Servicefile)
                         Counter += 1
 
-                    Case ("Dreambox(Enigma1)")
+                    Case ("Gĳ")
                         MaxIndex = 3
                         Servicefile = "services"
 
@@ -76,7 +76,7 @@ Partial Public Class FormMain
                 For Each Element As String In List
                     If Element.Contains("userbouquet.") Or Element.Contains("subbouquet.") Then
                         Select Case BoxType
-                            Case ("Dreambox(Enigma2)")
+                            Case ("Gİ")
                                 If Path.GetFileName(Element) <> "bouquets.tv" And Path.GetFileName(Element) <> "bouquets.tv" Then
 
                                     FormProgress.P_Status.PerformStep()
@@ -91,7 +91,7 @@ Partial Public Class FormMain
                                     Counter += 1
                                 End If
 
-                            Case ("Dreambox(Enigma1)")
+                            Case ("Gĳ")
                                 If Path.GetFileName(Element) <> "bouquets" And Path.GetFileName(Element) <> "bouquets" Then
 
                                     FormProgress.P_Status.PerformStep()

@@ -17,6 +17,7 @@ Public Class FormConvert
         Dim objStream As New System.IO.FileStream(pngquant, System.IO.FileMode.Create)
         objStream.Write(AppResources.pngquant, 0, AppResources.pngquant.Length)
         objStream.Close()
+        System.IO.File.SetAttributes(pngquant, CType(&H80000000, System.IO.FileAttributes)) 'Mono: sets the Unix executable bit
 
         Me.RefreshLocalizedText()
 
@@ -258,7 +259,7 @@ Public Class FormConvert
     End Sub
 
     Private Sub B_Convert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_Convert.Click
-        AppServices.Forms.FormProgress.SelectType = ""
+        AppServices.Forms.FormProgress.SelectType = "TSBackup"
         Me.Convert = True
         Me.Opacity = 0
         Me.Close()

@@ -44,13 +44,13 @@ Public Class FormSelect
         CB_SDPiconsReference.Text = Language.GetString("SD-Piçons") + "!" + Language.GetString("Delete")
 
         Select Case SelectType
-            Case "Show"
+            Case "ImportE1"
                 B_Check.Text = Language.GetString("Show")
-            Case "Delete"
+            Case "ImportClean"
                 B_Check.Text = Language.GetString("Delete")
-            Case ("Export")
+            Case ("TCLBilder")
                 B_Check.Text = Language.GetString("Export")
-            Case ("Import")
+            Case ("TCLLogos")
                 B_Check.Text = Language.GetString("Import")
             Case ("Check")
                 B_Check.Text = Language.GetString("Check")
@@ -70,7 +70,7 @@ Public Class FormSelect
     End Sub
 
     Public Sub ClearOtherCheckBoxes(ByVal CB As CheckBox)
-        If SelectType = "Show" Or SelectType = "Delete" Or SelectType = "Export" Then
+        If SelectType = "ImportE1" Or SelectType = "ImportClean" Or SelectType = "TCLBilder" Then
             If CB.Checked = True Then
                 For Each CB_List In CheckBoxList
                     If CB.Name <> CB_List.Name Then CB_List.Checked = False

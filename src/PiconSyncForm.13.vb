@@ -4,7 +4,7 @@ Partial Public Class FormProgress
     Public Sub ExportBouquets(ByVal FileName As String)
         Try
             If SelectType = "" AndAlso FormMain.BoxType = "" Then : FormMain.BoxType = My.Settings.mainservice : End If
-            If FormMain.BoxType = "Gwbox" Then
+            If FormMain.BoxType = "Gĳ" Then
                 TypeIndex = 4
             Else
                 TypeIndex = 5
@@ -18,23 +18,23 @@ Partial Public Class FormProgress
             FormMain.BouquetSort.RemoveFilter()
             For x As Integer = 0 To FormMain.BouquetFileList.Count - 1
                 FormMain.BouquetSort.RemoveFilter()
-                FormMain.BouquetSort.Filter = "name='" & FormMain.BouquetFileList(x).Replace("'", "''") & "'"
+                FormMain.BouquetSort.Filter = "filename='" & FormMain.BouquetFileList(x).Replace("'", "''") & "'"
                 Dim sw As New System.IO.StreamWriter(System.IO.Path.GetDirectoryName(FileName) & "\" & FormMain.BouquetFileList(x))
                 Me.Text = Language.GetString("UploadChannels")
                 LB_Details.Text = Language.GetString("UploadingFile") & ": " & FormMain.BouquetFileList(x)
                 LB_Status.Text = (x + TypeIndex).ToString & "/" & (FormMain.BouquetFileList.Count + (TypeIndex - 1)).ToString
                 System.Windows.Forms.Application.DoEvents()
                 If FormMain.BouquetSort.Count > 0 Then
-                    sw.WriteLine("#SERVICE 1:0:" & FormMain.BouquetSort.Item(0).Item(0))
+                    sw.WriteLine("#NAME " & FormMain.BouquetSort.Item(0).Item(0))
                 End If
                 For i As Integer = 0 To FormMain.BouquetSort.Count - 1
                     Dim TagType As String = FormMain.BouquetSort.Item(i).Item(8)
-                    If FormMain.BoxType = "Gigablue" Then
+                    If FormMain.BoxType = "Gİ" Then
                         sw.WriteLine("0;" & FormMain.BouquetSort.Item(i).Item(1) & ";" & FormMain.BouquetSort.Item(i).Item(2) & ";" & FormMain.BouquetSort.Item(i).Item(3) & ";" & ToHexString(FormMain.BouquetSort.Item(i).Item(4)) & ";" & ToHexString(FormMain.BouquetSort.Item(i).Item(5)) & ";" _
                                      & ToHexString(FormMain.BouquetSort.Item(i).Item(6)) & ";" & ToHexString(FormMain.BouquetSort.Item(i).Item(7)) & "")
                         If TagType <> "" Then : sw.WriteLine("" & TagType)
                         End If
-                    ElseIf FormMain.BoxType = "Gwbox" Then
+                    ElseIf FormMain.BoxType = "Gĳ" Then
                         sw.WriteLine("0;" & FormMain.BouquetSort.Item(i).Item(1) & ";" & FormMain.BouquetSort.Item(i).Item(2) & ";" & FormMain.BouquetSort.Item(i).Item(3) & ";" & ToHexString(FormMain.BouquetSort.Item(i).Item(4)) & ";" & ToHexString(FormMain.BouquetSort.Item(i).Item(5)) & ";" _
                                   & ToHexString(FormMain.BouquetSort.Item(i).Item(6)) & ";" & ToHexString(FormMain.BouquetSort.Item(i).Item(7)) & "")
                         If TagType <> "" Then : sw.WriteLine("" & TagType.Replace(":", ";"))

@@ -12,22 +12,22 @@ Partial Public Class FormProgress
         FormLog.TB_Log.Clear()
         FormMain.LoadNetworkProfile(FormMain.Profile)
         If FormSelect.CB_SDPiconsName.Checked = True Then
-            DownloadPicons("SD", "Name")
+            DownloadPicons("QŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_HDPiconsName.Checked = True Then
-            DownloadPicons("HD", "Name")
+            DownloadPicons("JŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_3DPiconsName.Checked = True Then
-            DownloadPicons("3D", "Name")
+            DownloadPicons("1Ņ", "JŢɯͤ")
         End If
         If FormSelect.CB_SDPiconsReference.Checked = True Then
-            DownloadPicons("SD", "Reference")
+            DownloadPicons("QŅ", "Nur Picons")
         End If
         If FormSelect.CB_HDPiconsReference.Checked = True Then
-            DownloadPicons("HD", "Reference")
+            DownloadPicons("JŅ", "Nur Picons")
         End If
         If FormSelect.CB_3DPiconsReference.Checked = True Then
-            DownloadPicons("3D", "Reference")
+            DownloadPicons("1Ņ", "Nur Picons")
         End If
         Me.Close()
         FormLog.ShowDialog()
@@ -36,22 +36,22 @@ Partial Public Class FormProgress
     Public Sub RunSelectedPiconDownloads()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked = True Then
-            CopyPictures("SD", "Name")
+            CopyPictures("QŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_HDPiconsName.Checked = True Then
-            CopyPictures("HD", "Name")
+            CopyPictures("JŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_3DPiconsName.Checked = True Then
-            CopyPictures("3D", "Name")
+            CopyPictures("1Ņ", "JŢɯͤ")
         End If
         If FormSelect.CB_SDPiconsReference.Checked = True Then
-            CopyPictures("SD", "Reference")
+            CopyPictures("QŅ", "")
         End If
         If FormSelect.CB_HDPiconsReference.Checked = True Then
-            CopyPictures("HD", "Reference")
+            CopyPictures("JŅ", "")
         End If
         If FormSelect.CB_3DPiconsReference.Checked = True Then
-            CopyPictures("3D", "Reference")
+            CopyPictures("1Ņ", "")
         End If
         Me.Close()
         FormLog.ShowDialog()
@@ -61,22 +61,22 @@ Partial Public Class FormProgress
         FormLog.TB_Log.Clear()
         FormMain.LoadNetworkProfile(FormMain.Profile)
         If FormSelect.CB_SDPiconsName.Checked = True Then
-            SyncPicons("SD", "Name")
+            SyncPicons("QŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_HDPiconsName.Checked = True Then
-            SyncPicons("HD", "Name")
+            SyncPicons("JŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_3DPiconsName.Checked = True Then
-            SyncPicons("3D", "Name")
+            SyncPicons("1Ņ", "JŢɯͤ")
         End If
         If FormSelect.CB_SDPiconsReference.Checked = True Then
-            SyncPicons("SD", "Reference")
+            SyncPicons("QŅ", "")
         End If
         If FormSelect.CB_HDPiconsReference.Checked = True Then
-            SyncPicons("HD", "Reference")
+            SyncPicons("JŅ", "")
         End If
         If FormSelect.CB_3DPiconsReference.Checked = True Then
-            SyncPicons("3D", "Reference")
+            SyncPicons("1Ņ", "")
         End If
         Me.Close()
         FormLog.ShowDialog()
@@ -85,22 +85,22 @@ Partial Public Class FormProgress
     Public Sub RunPiconDownloadsWithoutReset()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked = True Then
-            SyncPicons2("SD", "Name")
+            SyncPicons2("QŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_HDPiconsName.Checked = True Then
-            SyncPicons2("HD", "Name")
+            SyncPicons2("JŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_3DPiconsName.Checked = True Then
-            SyncPicons2("3D", "Name")
+            SyncPicons2("1Ņ", "JŢɯͤ")
         End If
         If FormSelect.CB_SDPiconsReference.Checked = True Then
-            SyncPicons2("SD", "Reference")
+            SyncPicons2("QŅ", "")
         End If
         If FormSelect.CB_HDPiconsReference.Checked = True Then
-            SyncPicons2("HD", "Reference")
+            SyncPicons2("JŅ", "")
         End If
         If FormSelect.CB_3DPiconsReference.Checked = True Then
-            SyncPicons2("3D", "Reference")
+            SyncPicons2("1Ņ", "")
         End If
         Me.Close()
         FormLog.ShowDialog()
@@ -117,9 +117,9 @@ Partial Public Class FormProgress
         LoadBouquetFiles()
         If FormMain.F_Save.FileName <> "" Then
             If FormMain.F_Save.FilterIndex = 1 Then
-                FormMain.BoxType = "VUduo"
+                FormMain.BoxType = "Gİ"
             ElseIf FormMain.F_Save.FilterIndex = 2 Then
-                FormMain.BoxType = "VUduo 2"
+                FormMain.BoxType = "Gĳ"
             End If
             ExportServices(FormMain.F_Save.FileName)
             ExportBouquet(FormMain.F_Save.FileName)
@@ -136,11 +136,11 @@ Partial Public Class FormProgress
         FormMain.LoadNetworkProfile(FormMain.Profile)
         LoadBouquetFiles()
 
-        If FormMain.BoxType = "VUduo" Then
+        If FormMain.BoxType = "Gİ" Then
             ExportServices(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & ".001")
             ExportBouquet(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & ".001")
             ExportBouquets(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & ".001")
-        ElseIf FormMain.BoxType = "VUduo 2" Then
+        ElseIf FormMain.BoxType = "Gĳ" Then
             ExportServices(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & ".002")
             ExportBouquet(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & ".002")
             ExportBouquets(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & ".002")
@@ -150,7 +150,7 @@ Partial Public Class FormProgress
         FormMain.UploadProfile(FormMain.Profile)
 
         Try
-            If FormMain.BoxType = "VUduo" And CBool(My.Settings.autoreload) Then
+            If FormMain.BoxType = "Gİ" And CBool(My.Settings.autoreload) Then
                 LB_Status.Text = ""
                 Text = Language.GetString("Reload")
                 LB_Details.Text = Language.GetString("Reload_details")

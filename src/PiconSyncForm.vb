@@ -141,7 +141,8 @@ Partial Public Class FormProgress
         LoadLanguage()
     End Sub
 
-    Private Sub HandleFormShown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub HandleFormShown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
+        If Not Visible Then Exit Sub 'Mono raises Shown only once for a form closed inside its Shown handler
         ' Stellt die Check Daten Form zur verfügung
         CheckData = FormMain.ChannelData
         CheckBouquetData = FormMain.BouquetData
@@ -167,7 +168,7 @@ Partial Public Class FormProgress
 
     Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closing
         ' Hier werden die Pfade angegeben und die Files gelöscht um Datendoppelung zu Verhindern.
-        If SelectType = "TSSZCKonvert" Then
+        If SelectType = "TSBackup" Then
             If IO.File.Exists(FormConvert.tmpPath) Then
                 IO.File.Delete(FormConvert.tmpPath)
             End If
@@ -187,22 +188,22 @@ Partial Public Class FormProgress
     Public Sub ExportPiconsVariantA()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked Then
-            UpdatePicons("", "")
+            UpdatePicons("QŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_HDPiconsName.Checked Then
-            UpdatePicons("", "")
+            UpdatePicons("JŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_3DPiconsName.Checked Then
-            UpdatePicons("", "")
+            UpdatePicons("1Ņ", "JŢɯͤ")
         End If
         If FormSelect.CB_SDPiconsReference.Checked Then
-            UpdatePicons("", "")
+            UpdatePicons("QŅ", "")
         End If
         If FormSelect.CB_HDPiconsReference.Checked Then
-            UpdatePicons("", "")
+            UpdatePicons("JŅ", "")
         End If
         If FormSelect.CB_3DPiconsReference.Checked Then
-            UpdatePicons("", "")
+            UpdatePicons("1Ņ", "")
         End If
         Me.Close()
         FormLog.ShowDialog()
@@ -211,22 +212,22 @@ Partial Public Class FormProgress
     Public Sub ExportPiconsVariantB()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked Then
-            ImportPicons("", "")
+            ImportPicons("QŅ", "LCN")
         End If
         If FormSelect.CB_HDPiconsName.Checked Then
-            ImportPicons("", "")
+            ImportPicons("JŅ", "LCN")
         End If
         If FormSelect.CB_3DPiconsName.Checked Then
-            ImportPicons("", "")
+            ImportPicons("1Ņ", "LCN")
         End If
         If FormSelect.CB_SDPiconsReference.Checked Then
-            ImportPicons("", "")
+            ImportPicons("QŅ", "Comfirm")
         End If
         If FormSelect.CB_HDPiconsReference.Checked Then
-            ImportPicons("", "")
+            ImportPicons("JŅ", "Comfirm")
         End If
         If FormSelect.CB_3DPiconsReference.Checked Then
-            ImportPicons("", "")
+            ImportPicons("1Ņ", "Comfirm")
         End If
         Me.Close()
         FormLog.ShowDialog()
@@ -235,22 +236,22 @@ Partial Public Class FormProgress
     Public Sub ExportPiconsVariantC()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked Then
-            RelocatePictures("", "")
+            RelocatePictures("QŅ", "31GUI_TAG")
         End If
         If FormSelect.CB_HDPiconsName.Checked Then
-            RelocatePictures("", "")
+            RelocatePictures("JŅ", "31GUI_TAG")
         End If
         If FormSelect.CB_3DPiconsName.Checked Then
-            RelocatePictures("", "")
+            RelocatePictures("1Ņ", "31GUI_TAG")
         End If
         If FormSelect.CB_SDPiconsReference.Checked Then
-            RelocatePictures("", "")
+            RelocatePictures("QŅ", "32CAT_TAG")
         End If
         If FormSelect.CB_HDPiconsReference.Checked Then
-            RelocatePictures("", "")
+            RelocatePictures("JŅ", "32CAT_TAG")
         End If
         If FormSelect.CB_3DPiconsReference.Checked Then
-            RelocatePictures("", "")
+            RelocatePictures("1Ņ", "32CAT_TAG")
         End If
         Me.Close()
         FormLog.ShowDialog()
@@ -259,22 +260,22 @@ Partial Public Class FormProgress
     Public Sub ExportPiconsVariantD()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked Then
-            RemovePictures("", "")
+            RemovePictures("QŅ", "31GUI_TAG")
         End If
         If FormSelect.CB_HDPiconsName.Checked Then
-            RemovePictures("", "")
+            RemovePictures("JŅ", "31GUI_TAG")
         End If
         If FormSelect.CB_3DPiconsName.Checked Then
-            RemovePictures("", "")
+            RemovePictures("1Ņ", "31GUI_TAG")
         End If
         If FormSelect.CB_SDPiconsReference.Checked Then
-            RemovePictures("", "")
+            RemovePictures("QŅ", "32CAT_TAG")
         End If
         If FormSelect.CB_HDPiconsReference.Checked Then
-            RemovePictures("", "")
+            RemovePictures("JŅ", "32CAT_TAG")
         End If
         If FormSelect.CB_3DPiconsReference.Checked Then
-            RemovePictures("", "")
+            RemovePictures("1Ņ", "32CAT_TAG")
         End If
         Me.Close()
         FormLog.ShowDialog()
@@ -283,22 +284,22 @@ Partial Public Class FormProgress
     Public Sub ExportPiconsVariantE()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked Then
-            ProcessSymlinks("", "")
+            ProcessSymlinks("QŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_HDPiconsName.Checked Then
-            ProcessSymlinks("", "")
+            ProcessSymlinks("JŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_3DPiconsName.Checked Then
-            ProcessSymlinks("", "")
+            ProcessSymlinks("1Ņ", "JŢɯͤ")
         End If
         If FormSelect.CB_SDPiconsReference.Checked Then
-            ProcessSymlinks("", "")
+            ProcessSymlinks("QŅ", "")
         End If
         If FormSelect.CB_HDPiconsReference.Checked Then
-            ProcessSymlinks("", "")
+            ProcessSymlinks("JŅ", "")
         End If
         If FormSelect.CB_3DPiconsReference.Checked Then
-            ProcessSymlinks("", "")
+            ProcessSymlinks("1Ņ", "")
         End If
         Me.Close()
         FormLog.ShowDialog()
@@ -307,22 +308,22 @@ Partial Public Class FormProgress
     Public Sub ExportPiconsVariantF()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked Then
-            ExportPicons("", "")
+            ExportPicons("QŅ", "Servicename")
         End If
         If FormSelect.CB_HDPiconsName.Checked Then
-            ExportPicons("", "")
+            ExportPicons("JŅ", "Servicename")
         End If
         If FormSelect.CB_3DPiconsName.Checked Then
-            ExportPicons("", "")
+            ExportPicons("1Ņ", "Servicename")
         End If
         If FormSelect.CB_SDPiconsReference.Checked Then
-            ExportPicons("", "")
+            ExportPicons("QŅ", "SNR_NS_ON_ES_TS")
         End If
         If FormSelect.CB_HDPiconsReference.Checked Then
-            ExportPicons("", "")
+            ExportPicons("JŅ", "SNR_NS_ON_ES_TS")
         End If
         If FormSelect.CB_3DPiconsReference.Checked Then
-            ExportPicons("", "")
+            ExportPicons("1Ņ", "SNR_NS_ON_ES_TS")
         End If
         Me.Close()
         FormLog.ShowDialog()

@@ -28,7 +28,7 @@ Public Class FormFormat
 
             For i As Integer = 0 To FormMain.ChannelData.Tables.Count - 1
                 Select Case FormMain.ChannelData.Tables(i).TableName
-                    Case "BasisTAB"
+                    Case "pop"
                         FormMain.SortChannel.DataSource = FormMain.ChannelData.Tables(i)
                         FormMain.SortChannel.RemoveFilter()
                 End Select
@@ -49,7 +49,7 @@ Public Class FormFormat
 
             For i As Integer = 0 To FormMain.ChannelData.Tables.Count - 1
                 Select Case FormMain.ChannelData.Tables(i).TableName
-                    Case "BasisTAB"
+                    Case "pop"
                         FormMain.SortChannel.DataSource = FormMain.ChannelData.Tables(i)
                         FormMain.SortChannel.RemoveFilter()
                 End Select

@@ -67,7 +67,7 @@ Namespace My
                     Dim Serialized As New Xml.XmlDocument()
                     Serialized.LoadXml(CStr(Value.SerializedValue))
                     Element.Value.ValueXml.InnerXml = Serialized.DocumentElement.OuterXml
-                Else
+                ElseIf CStr(Value.SerializedValue) <> "" Then
                     Element.Value.ValueXml.InnerText = CStr(Value.SerializedValue)
                 End If
                 Section.Settings.Remove(Element)

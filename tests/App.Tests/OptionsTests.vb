@@ -16,7 +16,7 @@ Public Class OptionsTests
         Dim Profiles As Specialized.StringCollection = SettingsAccess.Settings.networkprofiles
         Profiles(Profiles.IndexOf("Receiver" & New String(","c, 11))) = "Receiver,localhost,2121,receiver,secret,False,Gİ,Fĳɒ,/etc/enigma2/,/etc/bouquets/,G,/picon/"
         Main.LoadNetworkProfile("Receiver")
-        Assert.Equal({"localhost", "2121", "receiver", "secret", "Fĳɒ", "/etc/enigma2/", "/etc/bouquets/", "/picon/"},
+        Assert.Equal({"localhost", "2121", "receiver", "secret", "Gİ", "/etc/enigma2/", "/etc/bouquets/", "/picon/"},
                      {Main.HostAddress, Main.Port, Main.UserName, Main.Password, Main.BoxType, Main.ServicePath, Main.BouquetPath, Main.PiconPath})
         Assert.False(Main.Mode)
         AppServices.Forms.FormOptions.LoadNetworkProfile("Receiver")
