@@ -106,6 +106,7 @@ Partial Public Class FormMain
 
     ''' <summary>Marks each style by name and by reference as present in its size, present in another size, or missing; then shows the main style.</summary>
     Public Sub RefreshPiconSizes()
+        If S_Name Is Nothing Then Exit Sub
         Try
             Dim Styles As String() = {AppResources.TRANSPARENT, AppResources.BLACK, AppResources.WHITEALPHA}
             Dim Sizes As Size() = {SettingsAccess.Settings.hdpiconsize, SettingsAccess.Settings.sdpiconsize, SettingsAccess.Settings.d3piconsize}
