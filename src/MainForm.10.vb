@@ -149,6 +149,7 @@ Partial Public Class FormMain
             AppServices.Forms.FormProgress.ShowDialog()
         Else
             AppServices.Forms.FormProgress.SelectType = "SymLink"
+            Profile = SettingsAccess.Settings.lastprofil
             AppServices.Forms.FormProgress.ShowDialog()
         End If
     End Sub

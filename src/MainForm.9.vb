@@ -393,7 +393,7 @@ Partial Public Class FormMain
             My.Settings.restart = False
             If IO.File.Exists(My.Settings.lastservicefile) Then
                 Select Case My.Settings.lastprofil
-                    Case Is <> "Importlist"
+                    Case Is <> "local"
                         ST_Status.Text = Language.GetString("frmMainMsg4").Replace("'ő", My.Settings.lastprofil)
                         Application.DoEvents()
                         ImportFromFtp(My.Settings.lastprofil)

@@ -149,7 +149,7 @@ Public Class FormConvert
             Else
                 Me.Template = AppServices.Forms.FormMain.LoadImageFromFile(SettingsAccess.Settings.templatepath)
             End If
-            Dim t() As String = Me.TB_Size.Text.Split(";"c)
+            Dim t() As String = Me.TB_Size.Text.Split(":"c)
             Dim previewSize As New Size(CInt(t(0)), CInt(t(1)))
             Dim target As Bitmap = New Bitmap(previewSize.Width, previewSize.Height, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
             Dim gr As Graphics = Graphics.FromImage(target)
@@ -165,7 +165,7 @@ Public Class FormConvert
             'process pngquant
             Dim myProcess As New System.Diagnostics.Process()
             myProcess.StartInfo.FileName = Me.pngquant
-            myProcess.StartInfo.Arguments = """" & Me.ColorDepth & """ -o " & tmpPath & " --force --skip-if-larger"
+            myProcess.StartInfo.Arguments = """" & Me.ColorDepth & """ -o """ & tmpPath & ".png"" --force --skip-if-larger """ & tmpPath & """"
             myProcess.StartInfo.CreateNoWindow = True
             myProcess.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
             myProcess.StartInfo.UseShellExecute = False

@@ -334,7 +334,7 @@ Partial Public Class FormProgress
             LB_Status.Text = 1 & "/" & (FormMain.BouquetFileList.Count + 4)
             Application.DoEvents()
 
-            Writer.WriteLine("eDVB services /4/")
+            Writer.WriteLine("eDVB services /" & System.Text.RegularExpressions.Regex.Match(FormMain.ChannelData.Tables("pop").Rows(0)("sourcetype").ToString, "\d").Value & "/")
             Writer.WriteLine("transponders")
             For Each TableName As String In New String() {"sat", "cab", "ter"}
                 If Not FormMain.ChannelData.Tables.Contains(TableName) Then Continue For

@@ -121,9 +121,9 @@ Public Class ChannelListTests
         Main.Dispose()
     End Sub
 
-    ' Format change: FormFormat stores the version chosen in the cached list.
+    ' Format change: FormFormat stores the version chosen in the cached list; Save then writes the list in that version.
     <Fact>
-    Public Sub ChosenFormatIsStoredInTheCache()
+    Public Sub ChosenFormatIsStoredInTheCacheAndSaved()
         OpenCache()
         Dim Format As New FormFormat()
         Format.LoadFormatOptions()
@@ -134,5 +134,10 @@ Public Class ChannelListTests
         Dim Saved As New DataSet
         Saved.ReadXml(SettingsAccess.Settings.lastservicefile)
         Assert.Equal("Version 3.", Saved.Tables("pop").Rows(0)(2))
+        Dim Progress As New FormProgress()
+        Progress.LoadLanguage()
+        Progress.ExportServices(Path.Combine(Work, "bouquets.tv"))
+        Progress.Dispose()
+        Assert.Equal("eDVB services /3/", File.ReadLines(Path.Combine(Work, "lamedb")).First())
     End Sub
 End Class
