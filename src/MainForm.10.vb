@@ -368,7 +368,7 @@ Partial Public Class FormMain
     Private Sub ExpandHeightStep(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TI_Open.Tick
         Me.Height = Me.Height + 20
         Select Case Me.Height
-            Case Is >= 7340 : Me.Height = 7340 : TI_Open.Enabled = False
+            Case Is >= 475 : Me.Height = 475 : TI_Open.Enabled = False
         End Select
     End Sub
 

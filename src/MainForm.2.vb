@@ -75,8 +75,9 @@ Partial Public Class FormMain
     Dim RadioIndex As Integer
 
     Public Sub WriteChannelFile(ByVal myfile As String)
+        Dim S_XMLWriter As XmlTextWriter = Nothing
         Try
-            Dim S_XMLWriter As New XmlTextWriter(myfile, System.Text.Encoding.UTF8)
+            S_XMLWriter = New XmlTextWriter(myfile, System.Text.Encoding.UTF8)
             S_XMLWriter.WriteStartDocument()
             S_XMLWriter.WriteStartElement("push")
             S_XMLWriter.WriteStartElement("pop")
@@ -181,16 +182,18 @@ Partial Public Class FormMain
         Catch ex As Exception
             WriteErrorLog("Error: ", ex.ToString)
             MsgBox(Language.GetString("channelerror"), MsgBoxStyle.Critical, Language.GetString("error"))
+            If S_XMLWriter IsNot Nothing Then S_XMLWriter.Close()
             File.Delete(myfile)
             Environment.Exit(0)
         End Try
     End Sub
 
     Public Sub WriteBouquetFile(ByVal myfile As String)
+        Dim B_XMLWriter As XmlTextWriter = Nothing
         Try
             TVIndex = 0
             RadioIndex = 0
-            Dim B_XMLWriter As New XmlTextWriter(myfile, System.Text.Encoding.UTF8)
+            B_XMLWriter = New XmlTextWriter(myfile, System.Text.Encoding.UTF8)
             B_XMLWriter.WriteStartDocument()
             B_XMLWriter.WriteStartElement("push")
             If tmpBonquetIndexList.Count <= 0 Then
@@ -239,6 +242,7 @@ Partial Public Class FormMain
         Catch ex As Exception
             WriteErrorLog("Error: ", ex.ToString)
             MsgBox(Language.GetString("bouquetserror"), MsgBoxStyle.Critical, Language.GetString("error"))
+            If B_XMLWriter IsNot Nothing Then B_XMLWriter.Close()
             File.Delete(myfile)
             Environment.Exit(0)
         End Try
@@ -405,7 +409,7 @@ Partial Public Class FormMain
                     Me.ST_Status.Text = Language.GetString("noradiochannels")
                 End If
             End If
-            If Me.LV_Channel.Items.Count > 1 Then
+            If Me.LV_Channel.Items.Count > 0 Then
                 Me.LV_Channel.Items(0).Selected = True
             End If
             Me.MI_Save.Enabled = True

@@ -188,8 +188,6 @@ Partial Class FormMain
         Catch ex As Exception
             WriteErrorLog("EXCEPTION", ex.ToString)
             MsgBox(Language.GetString("ServiceFileLoadingError"), MsgBoxStyle.Critical, Language.GetString(StringDecoder.agl("@Ŷɱͭѳ")))
-            File.Delete(SettingsAccess.Settings.lastservicefile)
-            Environment.Exit(0)
         End Try
     End Sub
 

@@ -278,6 +278,7 @@ Partial Public Class FormMain
             WorkingUpdate = False
 
         Catch ex As Exception
+            WorkingUpdate = False
             WriteErrorLog("", ex.ToString)
             MsgBox(Language.GetString(""), MsgBoxStyle.Critical, Language.GetString("@"))
         End Try

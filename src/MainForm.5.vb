@@ -24,7 +24,7 @@ Partial Public Class FormMain
                 End If
             Next
             If SettingsAccess.Settings.showtype = StringDecoder.Decode("") Then
-                SortChannel.Filter = StringDecoder.Decode("hŤɩͦпԦ") & Na & StringDecoder.Decode("") & Parts(0) & StringDecoder.Decode("") & Parts(1) & StringDecoder.Decode("") & Parts(2) & StringDecoder.Decode("") & Parts(3) & StringDecoder.Decode("") & Parts(4) & StringDecoder.Decode("&")
+                SortChannel.Filter = StringDecoder.Decode("hŤɩͦпԦ") & Na.Replace("'", "''") & StringDecoder.Decode("") & Parts(0) & StringDecoder.Decode("") & Parts(1) & StringDecoder.Decode("") & Parts(2) & StringDecoder.Decode("") & Parts(3) & StringDecoder.Decode("") & Parts(4) & StringDecoder.Decode("&")
                 If SortChannel.Count > 0 Then
 
                     S_Provider = CallByName(SortChannel.Item(0), StringDecoder.Decode("qŭɶ"), CallType.Get, 7)
@@ -50,7 +50,7 @@ Partial Public Class FormMain
                     P_PCMDelay = CallByName(SortChannel.Item(0), StringDecoder.Decode("qŭɶ"), CallType.Get, 17)
                 End If
             Else
-                SortChannel.Filter = StringDecoder.Decode("hŤɩͦпԦ") & Parts(5).Replace(StringDecoder.Decode("&"), StringDecoder.Decode("%Ħ")) & StringDecoder.Decode("") & Parts(0) & StringDecoder.Decode("") & Parts(1) & StringDecoder.Decode("") & Parts(2) & StringDecoder.Decode("") & Parts(3) & StringDecoder.Decode("") & Parts(4) & StringDecoder.Decode("&")
+                SortChannel.Filter = StringDecoder.Decode("hŤɩͦпԦ") & Parts(5).Replace(StringDecoder.Decode("&"), StringDecoder.Decode("%Ħ")).Replace("'", "''") & StringDecoder.Decode("") & Parts(0) & StringDecoder.Decode("") & Parts(1) & StringDecoder.Decode("") & Parts(2) & StringDecoder.Decode("") & Parts(3) & StringDecoder.Decode("") & Parts(4) & StringDecoder.Decode("&")
                 If SortChannel.Count > 0 Then
 
                     S_Provider = CallByName(SortChannel.Item(0), StringDecoder.Decode("qŭɶ"), CallType.Get, 7)

@@ -33,7 +33,7 @@ Partial Public Class FormMain
 
             If SettingsAccess.Settings.showtype = "" Then
                 SortChannel.RemoveFilter()
-                SortChannel.Filter = "key LIKE '" & newname.Replace("&", "%&") & "' AND service_id LIKE '" & sdiv(0) & "' AND namespace LIKE '" & sdiv(1) & "' AND transponder_id LIKE '" & sdiv(2) & "' AND network_id LIKE '" & sdiv(3) & "'"
+                SortChannel.Filter = "key LIKE '" & newname.Replace("&", "%&").Replace("'", "''") & "' AND service_id LIKE '" & sdiv(0) & "' AND namespace LIKE '" & sdiv(1) & "' AND transponder_id LIKE '" & sdiv(2) & "' AND network_id LIKE '" & sdiv(3) & "'"
                 BouquetSort.RemoveFilter()
                 BouquetSort.Filter = "sid LIKE '" & sdiv(0) & "' AND namespace LIKE '" & sdiv(1) & "' AND tsid LIKE '" & sdiv(2) & "' AND onid LIKE '" & sdiv(3) & "'"
                 If SortChannel.Count > 0 Then
@@ -52,7 +52,7 @@ Partial Public Class FormMain
                         LV_Channel.Items(ai).Text = TB_Name.Text
                         SavePiconFiles("Service Renamed")
                         SortChannel.RemoveFilter()
-                        SortChannel.Filter = "key LIKE '" & TB_Name.Text.Replace("&", "%&") & "' AND service_id LIKE '" & sdiv(0) & "' AND namespace LIKE '" & sdiv(1) & "' AND transponder_id LIKE '" & sdiv(2) & "' AND network_id LIKE '" & sdiv(3) & "'"
+                        SortChannel.Filter = "key LIKE '" & TB_Name.Text.Replace("&", "%&").Replace("'", "''") & "' AND service_id LIKE '" & sdiv(0) & "' AND namespace LIKE '" & sdiv(1) & "' AND transponder_id LIKE '" & sdiv(2) & "' AND network_id LIKE '" & sdiv(3) & "'"
 
                     End If
 
@@ -125,7 +125,7 @@ Partial Public Class FormMain
                         SavePiconFiles("")
                         TB_Reference.Text = NewReference
                         SortChannel.RemoveFilter()
-                        SortChannel.Filter = "key LIKE '" & TB_Name.Text & "' AND service_id LIKE '" & nsid & "' AND namespace LIKE '" & sdiv(1) & "' AND transponder_id LIKE '" & sdiv(2) & "' AND network_id LIKE '" & sdiv(3) & "'"
+                        SortChannel.Filter = "key LIKE '" & TB_Name.Text.Replace("'", "''") & "' AND service_id LIKE '" & nsid & "' AND namespace LIKE '" & sdiv(1) & "' AND transponder_id LIKE '" & sdiv(2) & "' AND network_id LIKE '" & sdiv(3) & "'"
                     End If
                     If OP <> NewProvider Then
                         SortChannel(0).Row(7) = NewProvider
@@ -161,7 +161,7 @@ Partial Public Class FormMain
                     Dim sub1 As String
                     sub1 = ""
                     For i As Integer = 0 To sdata.Length - 1
-                        sub1 = sub1 & sdata(i) & "-"
+                        sub1 = sub1 & sdata(i) & If(i < sdata.Length - 1, "-", "")
                     Next
 
                     LV_Channel.Items(ai).Tag = sub1
@@ -191,7 +191,7 @@ Partial Public Class FormMain
             Else
 
                 SortChannel.RemoveFilter()
-                SortChannel.Filter = "key LIKE '" & sdiv(5).Replace("&", "%&") & "' AND service_id LIKE '" & sdiv(0) & "' AND namespace LIKE '" & sdiv(1) & "' AND transponder_id LIKE '" & sdiv(2) & "' AND network_id LIKE '" & sdiv(3) & "'"
+                SortChannel.Filter = "key LIKE '" & sdiv(5).Replace("&", "%&").Replace("'", "''") & "' AND service_id LIKE '" & sdiv(0) & "' AND namespace LIKE '" & sdiv(1) & "' AND transponder_id LIKE '" & sdiv(2) & "' AND network_id LIKE '" & sdiv(3) & "'"
                 BouquetSort.RemoveFilter()
                 BouquetSort.Filter = "sid LIKE '" & sdiv(0) & "' AND namespace LIKE '" & sdiv(1) & "' AND tsid LIKE '" & sdiv(2) & "' AND onid LIKE '" & sdiv(3) & "'"
 
@@ -275,7 +275,7 @@ Partial Public Class FormMain
                         SavePiconFiles("")
                         TB_Reference.Text = NewReference
                         SortChannel.RemoveFilter()
-                        SortChannel.Filter = "key LIKE '" & sdiv(5) & "' AND service_id LIKE '" & nsid & "' AND namespace LIKE '" & sdiv(1) & "' AND transponder_id LIKE '" & sdiv(2) & "' AND network_id LIKE '" & sdiv(3) & "'"
+                        SortChannel.Filter = "key LIKE '" & sdiv(5).Replace("'", "''") & "' AND service_id LIKE '" & nsid & "' AND namespace LIKE '" & sdiv(1) & "' AND transponder_id LIKE '" & sdiv(2) & "' AND network_id LIKE '" & sdiv(3) & "'"
 
                     End If
                     If OP <> NewProvider Then
@@ -321,7 +321,7 @@ Partial Public Class FormMain
                     Dim sub1 As String
                     sub1 = ""
                     For i As Integer = 0 To sdata.Length - 1
-                        sub1 = sub1 & sdata(i) & "-"
+                        sub1 = sub1 & sdata(i) & If(i < sdata.Length - 1, "-", "")
                     Next
 
                     LV_Channel.Items(ai).Tag = sub1

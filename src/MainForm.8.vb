@@ -215,6 +215,7 @@ Partial Public Class FormMain
             Dim Prov As New MD5CryptoServiceProvider()
             Prov.ComputeHash(ServiceBin)
             Hash = BitConverter.ToString(Prov.Hash).Replace(g.x(1123), g.x(1112)).ToLower
+            Prov.Dispose()
         Catch ex As Exception
             WriteErrorLog(g.x(1105), ex.ToString)
             MsgBox(Language.GetString(g.x(1122)), MsgBoxStyle.Critical, Language.GetString(g.x(1121)))
@@ -279,6 +280,8 @@ Partial Public Class FormMain
                     For Each entry As FtpFileEntry In FTP.GetSubContent(SettingsAccess.Settings.ftptimeout, BouquetPath)
                         If (entry.Name.Contains(g.x(1132)) Or entry.Name.Contains(g.x(1131))) AndAlso IsInsideFolder(TargetData, TargetData & entry.Name) Then FTP.DownloadImageFile(SettingsAccess.Settings.ftptimeout, TargetData & entry.Name, BouquetPath & entry.Name)
                     Next
+                Else
+                    IO.File.Delete(TempFile)
                 End If 'directory exist
                 SettingsAccess.Settings.lastsourcefile = TargetData & Servicefile
                 SettingsAccess.Settings.lastprofil = ProfilName : OpenProfile(SettingsAccess.Settings.lastsourcefile, False) : Text = g.x(1128) & ProfilName

@@ -48,7 +48,7 @@ Partial Public Class FormMain
                         FormProgress.LB_Status.Text = Counter & "]" & BouquetFileList.Count + MaxIndex
 
                         Application.DoEvents()
-                        FTPdownload.Download(My.Settings.ftptimeout, BouquetPath & BouquetFile, Path.GetDirectoryName(Source) & "]")
+                        FTPdownload.Download(My.Settings.ftptimeout, BouquetPath & BouquetFile, Path.GetDirectoryName(Source) & "]" & BouquetFile)
                         Counter += 1
 
                         FormProgress.LB_Details.Text = Language.GetString("frmProgressLB") & "!" & Servicefile

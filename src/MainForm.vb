@@ -94,6 +94,7 @@ Partial Public Class FormMain
                 End If
                 If (Line = StringDecoder.Decode("fŬɥ")) Then AddSubService = False
             Loop
+            LameDB.Close()
             If tmpType.Contains(StringDecoder.Decode("pvfc")) = False Then
                 MsgBox(Language.GetString("Error_InvalidChannelFormatFound"), MsgBoxStyle.Critical, Language.GetString(StringDecoder.Decode("@Ŷɱͭѳ")))
                 Environment.Exit(0)

@@ -89,6 +89,7 @@ Public Class ChannelListTests
         View.Items(0).Selected = True
         Main.LV_Channel = View
         SetField(Main, "S_ServiceID", "10301") : SetField(Main, "S_Provider", "ARD") : SetField(Main, "S_ServiceType", "25") : SetField(Main, "S_ServiceIndex", "0")
+        Main.S_Name = "Das Erste HD" : Main.S_Reference = "1_0_19_283D_3FB_1_C00000_0_0_0"
         Main.TB_Name.Text = "Das Erste HD" : Main.TB_Provider.Text = "ARD" : Main.TB_ServiceType.Text = "25" : Main.TB_ServiceID.Text = "10301" : Main.TB_ServiceIndex.Text = "0"
         Main.CB_Keep.Checked = False : Main.CB_Hide.Checked = True : Main.PmtCheckBox.Checked = False : Main.TB_VideoPid.Text = "4096"
         Main.ApplyChannelEdit("Das Erste HD", "10301,12582912,1019,1,25")
@@ -96,6 +97,61 @@ Public Class ChannelListTests
         Saved.ReadXml(SettingsAccess.Settings.lastservicefile)
         Dim Row As DataRow = Saved.Tables("service").Rows(0)
         Assert.Equal("Das Erste HD,1,0,1,4096", String.Join(",", Row(0), Row(8), Row(9), Row(10), Row(11)))
+
+        ' A name with an apostrophe: renamed to it, then edited under it.
+        Main.TB_Name.Text = "Das Erste's HD"
+        Assert.Empty(MessageBoxes.Closed(Sub() Main.ApplyChannelEdit("Das Erste HD", "10301,12582912,1019,1,25")))
+        Main.CB_Hide.Checked = False
+        Assert.Empty(MessageBoxes.Closed(Sub() Main.ApplyChannelEdit("Das Erste's HD", "10301,12582912,1019,1,25")))
+        Saved = New DataSet
+        Saved.ReadXml(SettingsAccess.Settings.lastservicefile)
+        Row = Saved.Tables("service").Rows(0)
+        Assert.Equal("Das Erste's HD,1", String.Join(",", Row(0), Row(9)))
+    End Sub
+
+    ' Open: a list that LoadServices cannot show (here its hidden column name stops it) keeps its cache, and the program goes on.
+    <Fact>
+    Public Sub ListThatCannotBeShownKeepsItsCache()
+        Dim Main As FormMain = OpenCache()
+        Main.ServiceInfo = Main.ChannelData.Copy()
+        Assert.Single(MessageBoxes.Closed(Sub() Main.LoadServices()))
+        Assert.True(File.Exists(SettingsAccess.Settings.lastservicefile))
+    End Sub
+
+    ' Open: the window that opens with the list grows to its full height, then its timer stops.
+    <Fact>
+    Public Sub OpenedWindowStopsGrowingAtItsFullHeight()
+        Dim Main As FormMain = AppServices.Forms.FormMain
+        Main.Show()
+        Main.Height = 75
+        Main.TI_Open.Enabled = True
+        Dim Until As Date = Date.Now.AddSeconds(20)
+        While Main.TI_Open.Enabled AndAlso Date.Now < Until
+            Windows.Forms.Application.DoEvents()
+        End While
+        Dim Height As Integer = Main.Height
+        Main.TI_Open.Enabled = False
+        Main.Close()
+        Assert.Equal(475, Height)
+    End Sub
+
+    ' Save As a profile: UploadProfile sends the bouquet index and the list that lie beside the opened file
+    ' (that folder's name joined with the "]" sign, as written) to the receiver's stand-in.
+    <Fact>
+    Public Sub SaveToProfileSendsTheBouquetIndex()
+        Dim Main As FormMain = OpenCache()
+        Dim Port As String = If(Environment.GetEnvironmentVariable("RECEIVER_FTP_PORT"), "2121")
+        SettingsAccess.Settings.lastsourcefile = Path.Combine(Work, "lamedb")
+        File.WriteAllText(Work & "]bouquets.tv", "#NAME Sent (TV)" & vbLf)
+        File.Copy(Path.Combine(Data, "lamedb"), Work & "]lamedb", True)
+        SettingsAccess.Settings.networkprofiles.Add("Upload,127.0.0.1," & Port & ",receiver,receiver,True,Gİ,,/etc/enigma2/,/etc/enigma2/,,/")
+        MessageBoxes.Closed(Sub() Main.UploadProfile("Upload"))
+        Dim Client As New Parsing.FtpClient With {.PassiveMode = True}
+        Client.Connect(10, "127.0.0.1", CInt(Port))
+        Client.Login(10, "receiver", "receiver")
+        Client.DownloadImageFile(10, Path.Combine(Work, "sent.tv"), "/etc/enigma2/bouquets.tv")
+        Client.Close(10)
+        Assert.Equal("#NAME Sent (TV)" & vbLf, File.ReadAllText(Path.Combine(Work, "sent.tv")))
     End Sub
 
     ' A channel's picon: Add as link stores it by name and records the link, the arrow copies it to the reference, Delete removes it.
