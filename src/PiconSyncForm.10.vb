@@ -326,6 +326,7 @@ Partial Public Class FormProgress
                         GetCheckData.RemoveFilter()
 
                         GetCheckData.Filter = "" & GetBouquetCheckData(i).qŭɶ(4) & "" & GetBouquetCheckData(i).qŭɶ(5) & "" & GetBouquetCheckData(i).qŭɶ(6) & "&"
+                        If GetCheckData.Count = 0 Then counter = counter + 1 : Continue For 'kein Eintrag in Bouquet Satellites: als nicht gefunden zählen
 
                         If GetBouquetCheckData(i).qŭɶ(8) = ("") Then
                             Me.Name = CStr(GetCheckData(0).qŭɶ(0)) 'Name aus Bouquet Satellites

@@ -137,13 +137,13 @@ Partial Public Class FormProgress
         LoadBouquetFiles()
 
         If FormMain.BoxType = "Gİ" Then
-            ExportServices(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & ".001")
-            ExportBouquet(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & ".001")
-            ExportBouquets(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & ".001")
+            ExportServices(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & "\.001")
+            ExportBouquet(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & "\.001")
+            ExportBouquets(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & "\.001")
         ElseIf FormMain.BoxType = "Gĳ" Then
-            ExportServices(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & ".002")
-            ExportBouquet(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & ".002")
-            ExportBouquets(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & ".002")
+            ExportServices(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & "\.002")
+            ExportBouquet(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & "\.002")
+            ExportBouquets(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & "\.002")
         End If
 
         ResetProgress()
@@ -163,6 +163,7 @@ Partial Public Class FormProgress
                 SendTelnetCommand(Chr(13))
                 System.Threading.Thread.Sleep(My.Settings.telnetconnect)
                 Telnet.Disconnect(False) ' Close
+                Telnet.Close()
             End If
             Me.Close()
         Catch ex As Exception

@@ -37,7 +37,7 @@ Partial Public Class FormProgress
                         BackFilename = BackFilename.Replace(reply2, "")
                         BackFilename = BackFilename.Replace("\Conrifm\", "")
                         BackFilename = BackFilename.Replace("]", ".")
-                        BackFilename = BackFilename.Replace("&", "%26")
+                        BackFilename = BackFilename.Replace("&", "%26").Replace("'", "''")
                         Dim task As String = taskFilename
                         task = task.Replace(reply2, "")
                         LB_Details.Text = Language.GetString("Copytask") & "!" & task
@@ -51,7 +51,7 @@ Partial Public Class FormProgress
                                 End If
                                 System.IO.File.Copy(taskFilename, Comfirmpath & task, True)
                                 System.IO.File.Delete(taskFilename)
-                                If System.IO.Directory.GetFiles(System.IO.Path.GetDirectoryName(taskFilename)).Length = 0 Then
+                                If System.IO.Directory.GetFileSystemEntries(System.IO.Path.GetDirectoryName(taskFilename)).Length = 0 Then
                                     If System.IO.Path.GetDirectoryName(taskFilename) & "\" <> reply2 Then
                                         System.IO.Directory.Delete(System.IO.Path.GetDirectoryName(taskFilename))
                                     End If
@@ -65,7 +65,7 @@ Partial Public Class FormProgress
                         End Select
                     ElseIf Data_Provider = "Comfirm" Then
                         Dim BackFilename As String = taskFilename
-                        Dim BackFilename2() As String = taskFilename.Split("_")
+                        Dim BackFilename2() As String = System.IO.Path.GetFileName(taskFilename).Split("_")
                         Dim task As String = taskFilename
                         task = task.Replace(reply2, "")
                         LB_Details.Text = Language.GetString("Copytask") & "!" & task
@@ -81,7 +81,7 @@ Partial Public Class FormProgress
                                         End If
                                         System.IO.File.Copy(taskFilename, Comfirmpath & task, True)
                                         System.IO.File.Delete(taskFilename)
-                                        If System.IO.Directory.GetFiles(System.IO.Path.GetDirectoryName(taskFilename)).Length = 0 Then
+                                        If System.IO.Directory.GetFileSystemEntries(System.IO.Path.GetDirectoryName(taskFilename)).Length = 0 Then
                                             If System.IO.Path.GetDirectoryName(taskFilename) & "\" <> reply2 Then
                                                 System.IO.Directory.Delete(System.IO.Path.GetDirectoryName(taskFilename))
                                             End If
@@ -95,7 +95,7 @@ Partial Public Class FormProgress
                                 End Select
                             Case Else
                                 System.IO.File.Delete(taskFilename)
-                                If System.IO.Directory.GetFiles(System.IO.Path.GetDirectoryName(taskFilename)).Length = 0 Then
+                                If System.IO.Directory.GetFileSystemEntries(System.IO.Path.GetDirectoryName(taskFilename)).Length = 0 Then
                                     If System.IO.Path.GetDirectoryName(taskFilename) & "\" <> reply2 Then
                                         System.IO.Directory.Delete(System.IO.Path.GetDirectoryName(taskFilename))
                                     End If
@@ -141,7 +141,7 @@ Partial Public Class FormProgress
                         BackFilename = BackFilename.Replace(reply, "")
                         BackFilename = BackFilename.Replace("\Conrifm\", "")
                         BackFilename = BackFilename.Replace("]", ".")
-                        BackFilename = BackFilename.Replace("&", "%26")
+                        BackFilename = BackFilename.Replace("&", "%26").Replace("'", "''")
                         Dim task As String = taskFilename
                         task = task.Replace(reply, "")
                         LB_Details.Text = Language.GetString("Copytask") & "!" & task
@@ -159,7 +159,7 @@ Partial Public Class FormProgress
                                         End If
                                         System.IO.File.Copy(taskFilename, reply2 & task, True)
                                         System.IO.File.Delete(taskFilename)
-                                        If System.IO.Directory.GetFiles(System.IO.Path.GetDirectoryName(taskFilename)).Length = 0 Then
+                                        If System.IO.Directory.GetFileSystemEntries(System.IO.Path.GetDirectoryName(taskFilename)).Length = 0 Then
                                             If System.IO.Path.GetDirectoryName(taskFilename) & "\" <> reply Then
                                                 System.IO.Directory.Delete(System.IO.Path.GetDirectoryName(taskFilename))
                                             End If
@@ -176,7 +176,7 @@ Partial Public Class FormProgress
                                     End If
                                     System.IO.File.Copy(taskFilename, reply2 & task, True)
                                     System.IO.File.Delete(taskFilename)
-                                    If System.IO.Directory.GetFiles(System.IO.Path.GetDirectoryName(taskFilename)).Length = 0 Then
+                                    If System.IO.Directory.GetFileSystemEntries(System.IO.Path.GetDirectoryName(taskFilename)).Length = 0 Then
                                         If System.IO.Path.GetDirectoryName(taskFilename) & "\" <> reply Then
                                             System.IO.Directory.Delete(System.IO.Path.GetDirectoryName(taskFilename))
                                         End If
@@ -191,7 +191,7 @@ Partial Public Class FormProgress
                         End Select
                     ElseIf Data_Provider = "Comfirm" Then
                         Dim BackFilename As String = taskFilename
-                        Dim BackFilename2() As String = taskFilename.Split("_")
+                        Dim BackFilename2() As String = System.IO.Path.GetFileName(taskFilename).Split("_")
                         Dim task As String = taskFilename
                         task = task.Replace(reply, "")
                         LB_Details.Text = Language.GetString("Copytask") & "!" & task
@@ -207,7 +207,7 @@ Partial Public Class FormProgress
                                         End If
                                         System.IO.File.Copy(taskFilename, reply2 & task, True)
                                         System.IO.File.Delete(taskFilename)
-                                        If System.IO.Directory.GetFiles(System.IO.Path.GetDirectoryName(taskFilename)).Length = 0 Then
+                                        If System.IO.Directory.GetFileSystemEntries(System.IO.Path.GetDirectoryName(taskFilename)).Length = 0 Then
                                             If System.IO.Path.GetDirectoryName(taskFilename) & "\" <> reply Then
                                                 System.IO.Directory.Delete(System.IO.Path.GetDirectoryName(taskFilename))
                                             End If
@@ -221,7 +221,7 @@ Partial Public Class FormProgress
                                 End Select
                             Case Else
                                 System.IO.File.Delete(taskFilename)
-                                If System.IO.Directory.GetFiles(System.IO.Path.GetDirectoryName(taskFilename)).Length = 0 Then
+                                If System.IO.Directory.GetFileSystemEntries(System.IO.Path.GetDirectoryName(taskFilename)).Length = 0 Then
                                     If System.IO.Path.GetDirectoryName(taskFilename) & "\" <> reply Then
                                         System.IO.Directory.Delete(System.IO.Path.GetDirectoryName(taskFilename))
                                     End If

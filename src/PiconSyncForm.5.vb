@@ -42,7 +42,7 @@ Partial Public Class FormProgress
                         End If
                         File.Copy(sourceFile, Path1 + dln, True)
                         File.Delete(sourceFile)
-                        If Directory.GetFiles(IO.Path.GetDirectoryName(sourceFile)).Length = 0 Then
+                        If Directory.GetFileSystemEntries(IO.Path.GetDirectoryName(sourceFile)).Length = 0 Then
                             If IO.Path.GetDirectoryName(sourceFile) + "]" = Path2 Then
                             Else
                                 Directory.Delete(IO.Path.GetDirectoryName(sourceFile))
@@ -71,7 +71,7 @@ Partial Public Class FormProgress
                         End If
                         File.Copy(sourceFile, Path1 + dln, True)
                         File.Delete(sourceFile)
-                        If Directory.GetFiles(IO.Path.GetDirectoryName(sourceFile)).Length = 0 Then
+                        If Directory.GetFileSystemEntries(IO.Path.GetDirectoryName(sourceFile)).Length = 0 Then
                             If IO.Path.GetDirectoryName(sourceFile) + "]" = Path2 Then
                             Else
                                 Directory.Delete(IO.Path.GetDirectoryName(sourceFile))

@@ -78,11 +78,13 @@ Partial Public Class FormProgress
                                 Dim Picture As New System.Drawing.Bitmap(picturesize.Width, picturesize.Height, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
                                 Dim canvas_Picture As Graphics = Graphics.FromImage(Picture)
 
-                                canvas_Picture.FillRectangle(New SolidBrush(AppServices.Forms.FormConvert.CD_Change.Color), New RectangleF(0.0F, 0.0F, picturesize.Width, picturesize.Height))
+                                Dim canvas_Brush As New SolidBrush(AppServices.Forms.FormConvert.CD_Change.Color)
+                                canvas_Picture.FillRectangle(canvas_Brush, New RectangleF(0.0F, 0.0F, picturesize.Width, picturesize.Height))
                                 canvas_Picture.DrawImage(tmppicon, 0, 0, picturesize.Width, picturesize.Height)
                                 canvas_Picture.DrawImage(Template, 0, 0, picturesize.Width, picturesize.Height) 'ihn auf die Piconleinwand zeichnen
                                 canvas_Picture.Dispose()
                                 Picture.Save(AppServices.Forms.FormConvert.tmpPath)
+                                Picture.Dispose() : canvas_Brush.Dispose() : tmppicon.Dispose() : Template.Dispose()
 
                                 Dim pngquant As New Process()
                                 pngquant.StartInfo.FileName = AppServices.Forms.FormConvert.pngquant
@@ -114,6 +116,7 @@ Partial Public Class FormProgress
                                     File.Copy(AppServices.Forms.FormConvert.tmpPath & "", tmpnewfile, True)
                                     PiconCount += 1
                                 End If
+                                pngquant.Dispose()
                             Else
                                 AppServices.Forms.FormLog.TB_Log.Text &= Language.GetString("PiconSource").Replace("XXX", IO.Path.GetFileName(tmpnewfile)) & vbCrLf
                                 count += 1
@@ -132,11 +135,13 @@ Partial Public Class FormProgress
                             Dim Picture As New System.Drawing.Bitmap(picturesize.Width, picturesize.Height, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
                             Dim canvas_Picture As Graphics = Graphics.FromImage(Picture)
 
-                            canvas_Picture.FillRectangle(New SolidBrush(AppServices.Forms.FormConvert.CD_Change.Color), New RectangleF(0.0F, 0.0F, picturesize.Width, picturesize.Height))
+                            Dim canvas_Brush As New SolidBrush(AppServices.Forms.FormConvert.CD_Change.Color)
+                            canvas_Picture.FillRectangle(canvas_Brush, New RectangleF(0.0F, 0.0F, picturesize.Width, picturesize.Height))
                             canvas_Picture.DrawImage(tmppicon, 0, 0, picturesize.Width, picturesize.Height)
                             canvas_Picture.DrawImage(Template, 0, 0, picturesize.Width, picturesize.Height) 'ihn auf die Piconleinwand zeichnen
                             canvas_Picture.Dispose()
                             Picture.Save(AppServices.Forms.FormConvert.tmpPath)
+                            Picture.Dispose() : canvas_Brush.Dispose() : tmppicon.Dispose() : Template.Dispose()
 
                             Dim pngquant As New Process()
                             pngquant.StartInfo.FileName = AppServices.Forms.FormConvert.pngquant
@@ -167,6 +172,7 @@ Partial Public Class FormProgress
                                 File.Copy(AppServices.Forms.FormConvert.tmpPath & "", tmpnewfile, True)
                                 PiconCount += 1
                             End If
+                            pngquant.Dispose()
                         End If
                     Else
                         AppServices.Forms.FormLog.TB_Log.Text &= Language.GetString("PiconSource").Replace("XXX", IO.Path.GetFileName(tmpnewfile)) & vbCrLf

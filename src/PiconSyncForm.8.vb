@@ -203,7 +203,7 @@ Partial Public Class FormProgress
                             LB_Details.Text = Language.GetString("C_ExportCreatingPicon") & "! " & piconname
                             LB_Status.Text = CStr(counter + 1) + " von " + CStr(P_Status.Maximum)
                             If File.Exists(piconrg) Then
-                                Dim CopyPath As String = SettingsAccess.Settings.exportpath & "]" & Date.Today & "]" & folderse & "]" & type & "]" & by & "]" & piconname & ".png"
+                                Dim CopyPath As String = SettingsAccess.Settings.exportpath & "]" & Date.Today & "]" & folderse & "]" & type & "]" & by & "]" & Regex.Replace(piconname, "[\\\:\*\?""<>\|]", SettingsAccess.Settings.replacechar) & ".png"
                                 If Not Directory.Exists(Path.GetDirectoryName(CopyPath)) Then
                                     Directory.CreateDirectory(Path.GetDirectoryName(CopyPath))
                                 End If

@@ -18,6 +18,8 @@ Partial Public Class FormProgress
 
     Public Sub DownloadDirectory(ByVal ItemInfo As FtpFileEntry)
 
+        Dim ParentPiconSubPath As String = PiconSubPath
+        Dim ParentSubImagePath As String = subimagepath
         Try
 
             If Not IsWithinFolder(subimagepath, ItemInfo.Name) Then
@@ -74,7 +76,7 @@ Partial Public Class FormProgress
                                     LB_Details.Text = Language.GetString("LoadingImageFile") & "!" & IO.Path.GetFileName(imageName)
                                     Application.DoEvents()
 
-                                    ftpclient.DownloadImageFile(CInt(SettingsAccess.Settings.ftptimeout), imagepath & imageName, FormMain.PiconPath & KeyItem.Name)
+                                    ftpclient.DownloadImageFile(CInt(SettingsAccess.Settings.ftptimeout), subimagepath & imageName, PiconSubPath & KeyItem.Name)
 
                                     LB_Details.Text = Language.GetString("LoadingFinished") & "!" & IO.Path.GetFileName(imageName)
                                     Application.DoEvents()
@@ -188,19 +190,20 @@ Partial Public Class FormProgress
                 End If
             Next
 
-            PiconSubPath = PiconSubPath.Replace(ItemInfo.Name & ".", "")
-            subimagepath = subimagepath.Replace(ItemInfo.Name & ".", "")
-
         Catch ex As Exception
             FormMain.WriteErrorLog("Function Download_Picons: ", ex.ToString)
 
             MsgBox(Language.GetString("DownloadError"), vbCritical, Language.GetString("@Ŷɱͭѳ"))
+        Finally
+            PiconSubPath = ParentPiconSubPath
+            subimagepath = ParentSubImagePath
         End Try
 
     End Sub
 
     Public Sub ScanDirectory(ByVal ItemInfo As FtpFileEntry)
 
+        Dim ParentCheckPath As String = CheckPath
         Try
 
             CheckPath &= ItemInfo.Name & "."
@@ -242,12 +245,12 @@ Partial Public Class FormProgress
 
             Next
 
-            CheckPath = CheckPath.Replace(ItemInfo.Name & ".", "")
-
         Catch ex As Exception
             FormMain.WriteErrorLog("Function Check: ", ex.ToString)
 
             MsgBox(Language.GetString("DownloadError"), vbCritical, Language.GetString("@Ŷɱͭѳ"))
+        Finally
+            CheckPath = ParentCheckPath
         End Try
 
     End Sub

@@ -75,6 +75,21 @@ Public Class ChannelListTests
         Assert.Contains("302", File.ReadAllText(Path.Combine(Work, "userbouquet.regional.tv")))
     End Sub
 
+    ' Save As a profile: ConnectAndLoadFiles writes the list beside the opened one, in the folder that UploadProfile sends.
+    <Fact>
+    Public Sub SaveToProfileWritesTheListBesideTheOpenedOne()
+        Dim Main As FormMain = OpenCache()
+        SettingsAccess.Settings.lastsourcefile = Path.Combine(Work, "box", "bouquets.tv")
+        Directory.CreateDirectory(Path.Combine(Work, "box"))
+        Main.Profile = "" : Main.BoxType = "Gİ"
+        Main.HostAddress = "127.0.0.1" : Main.Port = If(Environment.GetEnvironmentVariable("RECEIVER_FTP_PORT"), "2121") : Main.UserName = "receiver" : Main.Password = "receiver"
+        Dim Progress As New FormProgress()
+        Progress.LoadLanguage()
+        MessageBoxes.Closed(Sub() Progress.ConnectAndLoadFiles()) ' the upload stops at its hidden path sign
+        Progress.Dispose()
+        Assert.True(File.Exists(Path.Combine(Work, "box", "lamedb")))
+    End Sub
+
     ' Edit: ApplyChannelEdit stores the edited fields in the cache file; a ticked box as "0", as the parse step stores a set flag.
     ' It splits the reference fields at ","; the list item's tag (built by RefreshChannels) joins them with "-", a literal left as written.
     <Fact>

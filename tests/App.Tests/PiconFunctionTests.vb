@@ -85,6 +85,32 @@ Public Class PiconFunctionTests
     End Sub
 
     <Fact>
+    Public Sub RestoreUnusedMovesAFoldersFilesBeforeItsSubfolders()
+        For Each Kind As String In {"31GUI_TAG", "32CAT_TAG"}
+            Dim Aside As String = SettingsAccess.Settings.piconpath & "]JŅ" & Kind & "]"
+            Directory.CreateDirectory(Path.Combine(Aside, "sat", "hd"))
+            File.WriteAllBytes(Path.Combine(Aside, "sat", "one.png"), New Byte() {1})
+            File.WriteAllBytes(Path.Combine(Aside, "sat", "hd", "two.png"), New Byte() {1})
+        Next
+        AppServices.Forms.FormSelect.CB_HDPiconsName.Checked = True
+        AppServices.Forms.FormSelect.CB_HDPiconsReference.Checked = True
+        Assert.Empty(MessageBoxes.Closed(Sub() RunFunction("ImportFTP")))
+        For Each Kind As String In {"31GUI_TAG", "32CAT_TAG"}
+            Assert.True(File.Exists(SettingsAccess.Settings.piconpath & "]JŅ]" & Kind & "]/sat/hd/two.png"))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub CheckUnusedKeepsReferencePiconsUnderAFolderNamedWithAnUnderscore()
+        SettingsAccess.Settings.piconpath = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName(), "my_picons")
+        Directory.CreateDirectory(Path.Combine(SettingsAccess.Settings.piconpath, "JŅ", "Comfirm"))
+        File.WriteAllBytes(Path.Combine(SettingsAccess.Settings.piconpath, "JŅ", "Comfirm", PiconName), New Byte() {1})
+        AppServices.Forms.FormSelect.CB_HDPiconsReference.Checked = True
+        RunFunction("ImportE1")
+        Assert.Single(Directory.GetFiles(Path.GetDirectoryName(SettingsAccess.Settings.piconpath), PiconName, SearchOption.AllDirectories))
+    End Sub
+
+    <Fact>
     Public Sub ExportToProfileAsksWithTheExportButton()
         Dim Selection As FormSelect = AppServices.Forms.FormSelect
         Selection.SelectType = "TCLBilder"
