@@ -75,21 +75,6 @@ Public Class ChannelListTests
         Assert.Contains("302", File.ReadAllText(Path.Combine(Work, "userbouquet.regional.tv")))
     End Sub
 
-    ' Save As a profile: ConnectAndLoadFiles writes the list beside the opened one, in the folder that UploadProfile sends.
-    <Fact>
-    Public Sub SaveToProfileWritesTheListBesideTheOpenedOne()
-        Dim Main As FormMain = OpenCache()
-        SettingsAccess.Settings.lastsourcefile = Path.Combine(Work, "box", "bouquets.tv")
-        Directory.CreateDirectory(Path.Combine(Work, "box"))
-        Main.Profile = "" : Main.BoxType = "Gİ"
-        Main.HostAddress = "127.0.0.1" : Main.Port = If(Environment.GetEnvironmentVariable("RECEIVER_FTP_PORT"), "2121") : Main.UserName = "receiver" : Main.Password = "receiver"
-        Dim Progress As New FormProgress()
-        Progress.LoadLanguage()
-        MessageBoxes.Closed(Sub() Progress.ConnectAndLoadFiles()) ' the upload stops at its hidden path sign
-        Progress.Dispose()
-        Assert.True(File.Exists(Path.Combine(Work, "box", "lamedb")))
-    End Sub
-
     ' Edit: ApplyChannelEdit stores the edited fields in the cache file; a ticked box as "0", as the parse step stores a set flag.
     ' It splits the reference fields at ","; the list item's tag (built by RefreshChannels) joins them with "-", a literal left as written.
     <Fact>
@@ -150,17 +135,24 @@ Public Class ChannelListTests
         Assert.Equal(475, Height)
     End Sub
 
-    ' Save As a profile: UploadProfile sends the bouquet index and the list that lie beside the opened file
-    ' (that folder's name joined with the "]" sign, as written) to the receiver's stand-in.
+    ' Save As a profile: ConnectAndLoadFiles writes the list beside the opened one, then UploadProfile sends the bouquet
+    ' index and the list that lie beside it (that folder's name joined with the "]" sign, as written) to the receiver's stand-in.
     <Fact>
-    Public Sub SaveToProfileSendsTheBouquetIndex()
+    Public Sub SaveToProfileWritesTheListAndSendsIt()
         Dim Main As FormMain = OpenCache()
         Dim Port As String = If(Environment.GetEnvironmentVariable("RECEIVER_FTP_PORT"), "2121")
-        SettingsAccess.Settings.lastsourcefile = Path.Combine(Work, "lamedb")
-        File.WriteAllText(Work & "]bouquets.tv", "#NAME Sent (TV)" & vbLf)
-        File.Copy(Path.Combine(Data, "lamedb"), Work & "]lamedb", True)
+        Dim Box As String = Path.Combine(Work, "box")
+        Directory.CreateDirectory(Box)
+        SettingsAccess.Settings.lastsourcefile = Path.Combine(Box, "bouquets.tv")
+        File.WriteAllText(Box & "]bouquets.tv", "#NAME Sent (TV)" & vbLf)
+        File.Copy(Path.Combine(Data, "lamedb"), Box & "]lamedb", True)
         SettingsAccess.Settings.networkprofiles.Add("Upload,127.0.0.1," & Port & ",receiver,receiver,True,Gİ,,/etc/enigma2/,/etc/enigma2/,,/")
-        MessageBoxes.Closed(Sub() Main.UploadProfile("Upload"))
+        Main.Profile = "Upload"
+        Dim Progress As New FormProgress()
+        Progress.LoadLanguage()
+        MessageBoxes.Closed(Sub() Progress.ConnectAndLoadFiles()) ' the upload stops at its hidden path sign after the list
+        Progress.Dispose()
+        Assert.True(File.Exists(Path.Combine(Box, "lamedb")))
         Dim Client As New Parsing.FtpClient With {.PassiveMode = True}
         Client.Connect(10, "127.0.0.1", CInt(Port))
         Client.Login(10, "receiver", "receiver")
