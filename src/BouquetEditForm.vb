@@ -32,11 +32,11 @@ Public Class FormBouquet
                 End If
             Next i
 
-            FormMain.BouquetSort.Filter = "sourcetype like '" & FileType & "&'"
+            FormMain.BouquetSort.Filter = "sourcetype like '" & FileType & "'"
 
             For n = 0 To FormMain.BouquetSort.Count - 1
                 FormMain.BouquetSort.RemoveFilter()
-                FormMain.BouquetSort.Filter = "sourcetype like '" & FileType & "' AND index like '" & n & "&'"
+                FormMain.BouquetSort.Filter = "sourcetype like '" & FileType & "' AND index like '" & n & "'"
                 If FormMain.BouquetSort.Count > 0 Then
                     Dim TempBouquetName As String = FormMain.BouquetSort.Item(0).Item(0)
                     Dim TempBouquetType As String = FormMain.BouquetSort.Item(0).Item(2)
@@ -59,7 +59,7 @@ Public Class FormBouquet
             For n = 0 To FormMain.BouquetFileList.Count - 1
 
                 FormMain.BouquetSort.RemoveFilter()
-                FormMain.BouquetSort.Filter = "filename like '" & FormMain.BouquetFileList(n) & "&'"
+                FormMain.BouquetSort.Filter = "filename like '" & FormMain.BouquetFileList(n) & "'"
 
                 If FormMain.BouquetSort.Count > 0 Then
                     LB_Bouquet.Items.Add(FormMain.BouquetSort.Item(0).Item(0))
@@ -86,7 +86,7 @@ Public Class FormBouquet
 
             For i = 0 To LB_Bouquet.Items.Count - 1
                 FormMain.BouquetSort.RemoveFilter()
-                FormMain.BouquetSort.Filter = "key like '" & LB_Bouquet.Items.Item(i) & "&'"
+                FormMain.BouquetSort.Filter = "key like '" & LB_Bouquet.Items.Item(i) & "'"
                 Dim TempBouquetName As String = FormMain.BouquetSort.Item(0).Item(9)
 
                 If Not FormMain.BouquetFileList.Contains(TempBouquetName) Then
@@ -103,7 +103,7 @@ Public Class FormBouquet
 
             For i = 0 To FormMain.BouquetFileList.Count - 1
                 FormMain.BouquetSort.RemoveFilter()
-                FormMain.BouquetSort.Filter = "key like '" & FormMain.BouquetFileList.Item(i) & "&'"
+                FormMain.BouquetSort.Filter = "key like '" & FormMain.BouquetFileList.Item(i) & "'"
 
                 FormMain.BouquetSort.Item(0).Item(1) = i
             Next
@@ -116,11 +116,11 @@ Public Class FormBouquet
 
     Public Sub SaveBouquetData()
         Try
-            Dim xmlSW As New IO.FileStream(My.Settings.lastbonquetfile, IO.FileMode.Create)
+            Using xmlSW As New IO.FileStream(My.Settings.lastbonquetfile, IO.FileMode.Create)
 
-            FormMain.BouquetData.WriteXml(xmlSW)
+                FormMain.BouquetData.WriteXml(xmlSW)
 
-            xmlSW.Close()
+            End Using
 
             FormMain.BouquetData.AcceptChanges()
         Catch ex As Exception

@@ -26,6 +26,7 @@ Public Class ImageComboBox
         Dim ComboItm As New ImageItem
         Dim ImageSize As New Size
         Dim ItemRect As New Rectangle
+        Dim TextBrush As New SolidBrush(e.ForeColor)
 
         ImageSize = ListaImg1.ImageSize
         ItemRect = e.Bounds
@@ -35,20 +36,21 @@ Public Class ImageComboBox
 
             Select Case ComboItm.ImageIndex
                 Case -1
-                    e.Graphics.DrawString(ComboItm.Text, e.Font, New SolidBrush(e.ForeColor), ItemRect.Left, ItemRect.Top)
+                    e.Graphics.DrawString(ComboItm.Text, e.Font, TextBrush, ItemRect.Left, ItemRect.Top)
                 Case Else
                     ImageList.Draw(e.Graphics, ItemRect.Left, ItemRect.Top + 1, ComboItm.ImageIndex)
-                    e.Graphics.DrawString(ComboItm.Text, e.Font, New SolidBrush(e.ForeColor), ItemRect.Left + ImageSize.Width + 2, ItemRect.Top)
+                    e.Graphics.DrawString(ComboItm.Text, e.Font, TextBrush, ItemRect.Left + ImageSize.Width + 2, ItemRect.Top)
             End Select
 
         Catch ex As Exception
             Select Case e.Index
                 Case -1
-                    e.Graphics.DrawString(Text, e.Font, New SolidBrush(e.ForeColor), ItemRect.Left, ItemRect.Top)
+                    e.Graphics.DrawString(Text, e.Font, TextBrush, ItemRect.Left, ItemRect.Top)
                 Case Else
-                    e.Graphics.DrawString(Items(e.Index).ToString(), e.Font, New SolidBrush(e.ForeColor), ItemRect.Left, ItemRect.Top)
+                    e.Graphics.DrawString(Items(e.Index).ToString(), e.Font, TextBrush, ItemRect.Left, ItemRect.Top)
             End Select
         End Try
+        TextBrush.Dispose()
 
         MyBase.OnDrawItem(e)
 

@@ -108,10 +108,12 @@ Partial Public Class FormOptions
 
             If SettingsAccess.Settings.firststart = True Then
                 TB_ServicePath.Text = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Picons"
-                Dim deleteservicepaths As String() = System.IO.Directory.GetDirectories(TB_ServicePath.Text)
-                For Each foundservicepath As String In deleteservicepaths
-                    System.IO.Directory.Delete(foundservicepath, True)
-                Next
+                If System.IO.Directory.Exists(TB_ServicePath.Text) Then
+                    Dim deleteservicepaths As String() = System.IO.Directory.GetDirectories(TB_ServicePath.Text)
+                    For Each foundservicepath As String In deleteservicepaths
+                        System.IO.Directory.Delete(foundservicepath, True)
+                    Next
+                End If
             Else
                 TB_ServicePath.Text = SettingsAccess.Settings.servicepath
             End If
@@ -188,10 +190,10 @@ Partial Public Class FormOptions
             Else
                 TB_ExportPath.Text = SettingsAccess.Settings.exportpath
             End If
-            TB_ServicePath.SelectionStart = TB_ServicePath.Text.Length - 1
-            TB_PiconPath.SelectionStart = TB_PiconPath.Text.Length - 1
-            TB_ExportPath.SelectionStart = TB_ExportPath.Text.Length - 1
-            TB_TemplatePath.SelectionStart = TB_TemplatePath.Text.Length - 1
+            TB_ServicePath.SelectionStart = TB_ServicePath.Text.Length
+            TB_PiconPath.SelectionStart = TB_PiconPath.Text.Length
+            TB_ExportPath.SelectionStart = TB_ExportPath.Text.Length
+            TB_TemplatePath.SelectionStart = TB_TemplatePath.Text.Length
             Exit Try
         Catch ex As Exception
             AppServices.Forms.FormMain.WriteErrorLog("Masterbox_Error", ex.ToString)

@@ -92,7 +92,7 @@ Partial Public Class FormOptions
                 Case Language.GetString(StringDecoder.Decode("QŅ"))
                     SettingsAccess.Settings.mainpiconstyle = StringDecoder.Decode("QŅ")
             End Select
-            Dim TMPS() As String = TB_PiconSize.Text.Split(";"c)
+            Dim TMPS() As String = TB_PiconSize.Text.Split(":"c)
             SettingsAccess.Settings.piconsize = New Size(TMPS(0), TMPS(1))
             SettingsAccess.Settings.replacechar = TB_SpecialChar.Text
             Select Case C_ThumbnailStyle.Text
@@ -103,18 +103,18 @@ Partial Public Class FormOptions
                 Case Language.GetString(StringDecoder.Decode("QŅ"))
                     SettingsAccess.Settings.thumbnailstyle = StringDecoder.Decode("QŅ")
             End Select
-            TMPS = TB_ThumbnailSize.Text.Split(";"c)
+            TMPS = TB_ThumbnailSize.Text.Split(":"c)
             SettingsAccess.Settings.thumbnailsize = New Size(TMPS(0), TMPS(1))
             SettingsAccess.Settings.piconpath = TB_PiconPath.Text
             SettingsAccess.Settings.exportpath = TB_ExportPath.Text
             SettingsAccess.Settings.templatepath = TB_TemplatePath.Text
             If Directory.Exists(SettingsAccess.Settings.piconpath) = False Then Directory.CreateDirectory(SettingsAccess.Settings.piconpath)
             If Directory.Exists(SettingsAccess.Settings.exportpath) = False Then Directory.CreateDirectory(SettingsAccess.Settings.exportpath)
-            TMPS = TB_HDPiconSize.Text.Split(";"c)
+            TMPS = TB_HDPiconSize.Text.Split(":"c)
             SettingsAccess.Settings.hdpiconsize = New Size(TMPS(0), TMPS(1))
-            TMPS = TB_SDPiconSize.Text.Split(";"c)
+            TMPS = TB_SDPiconSize.Text.Split(":"c)
             SettingsAccess.Settings.sdpiconsize = New Size(TMPS(0), TMPS(1))
-            TMPS = TB_3DPiconSize.Text.Split(";"c)
+            TMPS = TB_3DPiconSize.Text.Split(":"c)
             SettingsAccess.Settings.d3piconsize = New Size(TMPS(0), TMPS(1))
             If CB_Symlinks.Checked = True Then
                 SettingsAccess.Settings.winsymlinks = True
@@ -162,8 +162,7 @@ Partial Public Class FormOptions
             Dim DecStream As CryptoStream = New CryptoStream(InStream, RijndaelAlg.CreateDecryptor, _
             CryptoStreamMode.Read)
             Dim FileContent(InStream.Length - ivLength) As Byte
-            DecStream.Read(FileContent, 0, (FileContent.Length))
-            OutStream.Write(FileContent, 0, FileContent.Length)
+            OutStream.Write(FileContent, 0, DecStream.Read(FileContent, 0, (FileContent.Length)))
             OutStream.Close()
             InStream.Close()
             DecStream.Close()

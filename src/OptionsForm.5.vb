@@ -130,14 +130,14 @@ Partial Public Class FormOptions
         End While
 
     End Sub
-    Public Function IsValidServerAddress(ByVal strIP As String) As Boolean
-        Dim Pattern As String = "^\d{1,3}[.]\d{1,3}[.]\d{1,3}[.]\d{1,3}$"
+    Public Function IsValidSize(ByVal strSize As String) As Boolean
+        Dim Pattern As String = "^\d+:\d+$"
 
-        If strIP.Contains(StringDecoder.Decode(":")) = False Or strIP = "" Then
+        If strSize.Contains(StringDecoder.Decode(":")) = False Or strSize = "" Then
             Return False
         End If
 
-        Dim isValid As Boolean = Regex.IsMatch(strIP, Pattern)
+        Dim isValid As Boolean = Regex.IsMatch(strSize, Pattern)
 
         If isValid = True Then
             Return True

@@ -142,7 +142,7 @@ Partial Public Class FormOptions
 
     Private Sub ValidateSizeFields(ByVal sender As Object, ByVal e As EventArgs) Handles TB_3DPiconSize.LostFocus, TB_SDPiconSize.LostFocus, TB_HDPiconSize.LostFocus
         Dim oldSize As Size = Nothing
-        Dim isError As Boolean = Not IsValidServerAddress(DirectCast(sender, TextBox).Text)
+        Dim isError As Boolean = Not IsValidSize(DirectCast(sender, TextBox).Text)
         If isError Then
             DirectCast(sender, TextBox).BackColor = Color.Red
             TBError = True
@@ -154,9 +154,9 @@ Partial Public Class FormOptions
 
             TAB_Options.SelectedIndex = 3
             DirectCast(sender, TextBox).Focus()
-        ElseIf TBErrorName = DirectCast(sender, TextBox).Name Then
+        Else
             DirectCast(sender, TextBox).BackColor = Color.White
-            Dim parts As String() = DirectCast(sender, TextBox).Text.Split(";"c)
+            Dim parts As String() = DirectCast(sender, TextBox).Text.Split(":"c)
             Dim newSize As New Size(CInt(parts(0)), CInt(parts(1)))
             If DirectCast(sender, TextBox).Name = "" Then
                 oldSize = SettingsAccess.Settings.piconsize
@@ -173,8 +173,10 @@ Partial Public Class FormOptions
             If newSize <> oldSize Then
                 Restart = True
             End If
-            TBError = False
-            TBErrorName = ""
+            If TBErrorName = DirectCast(sender, TextBox).Name Then
+                TBError = False
+                TBErrorName = ""
+            End If
         End If
     End Sub
 

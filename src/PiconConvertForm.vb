@@ -152,11 +152,11 @@ Public Class FormConvert
             Dim t() As String = Me.TB_Size.Text.Split(":"c)
             Dim previewSize As New Size(CInt(t(0)), CInt(t(1)))
             Dim target As Bitmap = New Bitmap(previewSize.Width, previewSize.Height, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
-            Dim gr As Graphics = Graphics.FromImage(target)
-            gr.FillRectangle(New SolidBrush(Me.CD_Change.Color), New RectangleF(0, 0, previewSize.Width, previewSize.Height))
-            gr.DrawImage(Me.Picon, 0, 0, previewSize.Width, previewSize.Height)
-            gr.DrawImage(Me.Template, 0, 0, previewSize.Width, previewSize.Height)
-            gr.Dispose()
+            Using gr As Graphics = Graphics.FromImage(target), Background As New SolidBrush(Me.CD_Change.Color)
+                gr.FillRectangle(Background, New RectangleF(0, 0, previewSize.Width, previewSize.Height))
+                gr.DrawImage(Me.Picon, 0, 0, previewSize.Width, previewSize.Height)
+                gr.DrawImage(Me.Template, 0, 0, previewSize.Width, previewSize.Height)
+            End Using
             If Not Preview Then
                 Me.P_Original.Image = Me.Picon
                 Me.P_Edited.Image = target
@@ -181,6 +181,7 @@ Public Class FormConvert
             If myProcess.HasExited Then
                 Me.P_Edited.Image = AppServices.Forms.FormMain.LoadImageFromFile(Me.tmpPath & ".png")
             End If
+            myProcess.Dispose()
         Catch ex As Exception
             AppServices.Forms.FormMain.WriteErrorLog("ConvertPicon", ex.ToString)
             MsgBox(Language.GetString("GetimageFail"), MsgBoxStyle.Critical, Language.GetString("Error"))
@@ -189,7 +190,7 @@ Public Class FormConvert
 #End Region
 #Region "Change"
     Private Sub C_Template_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles C_Template.SelectedIndexChanged
-        RenderPreview(Me.ThumbnailFile, Me.C_Template.SelectedItem & "*.png", False)
+        RenderPreview(Me.ThumbnailFile, Me.C_Template.SelectedItem & ".png", False)
     End Sub
 
     Private Sub C_Source_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles C_Source.SelectedIndexChanged
@@ -202,7 +203,7 @@ Public Class FormConvert
             Me.TB_Size.Text = SettingsAccess.Settings.d3piconsize.Width & ":" & SettingsAccess.Settings.d3piconsize.Height
         End If
         PickRandomThumbnail()
-        RenderPreview(Me.ThumbnailFile, Me.C_Template.SelectedItem & "*.png", False)
+        RenderPreview(Me.ThumbnailFile, Me.C_Template.SelectedItem & ".png", False)
     End Sub
 
     Private Sub C_SourceType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles C_SourceType.SelectedIndexChanged
@@ -212,7 +213,7 @@ Public Class FormConvert
             Me.Type = "SD"
         End If
         PickRandomThumbnail()
-        RenderPreview(Me.ThumbnailFile, Me.C_Template.SelectedItem & "*.png", False)
+        RenderPreview(Me.ThumbnailFile, Me.C_Template.SelectedItem & ".png", False)
     End Sub
 
     Private Sub C_ColorDepth_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles C_ColorDepth.SelectedIndexChanged
@@ -230,7 +231,7 @@ Public Class FormConvert
             Case 5
                 Me.ColorDepth = 8
         End Select
-        RenderPreview(Me.ThumbnailFile, Me.C_Template.SelectedItem & "*.png", False)
+        RenderPreview(Me.ThumbnailFile, Me.C_Template.SelectedItem & ".png", False)
     End Sub
 
     Private Sub C_Format_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles C_Format.SelectedIndexChanged
@@ -244,7 +245,7 @@ Public Class FormConvert
     Private Sub TB_Size_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TB_Size.LostFocus
         If IsValidSizeText(CType(sender, TextBox).Text) Then
             CType(sender, TextBox).BackColor = Color.White
-            RenderPreview(Me.ThumbnailFile, Me.C_Template.SelectedItem & "*.png", False)
+            RenderPreview(Me.ThumbnailFile, Me.C_Template.SelectedItem & ".png", False)
         Else
             CType(sender, TextBox).BackColor = Color.Red
             MsgBox(Language.GetString("WrongRes"), MsgBoxStyle.Information, Language.GetString("Confirmation"))
@@ -255,7 +256,7 @@ Public Class FormConvert
 #Region "Events"
     Private Sub P_NextPicon_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P_NextPicon.Click
         Me.PickRandomThumbnail()
-        Me.RenderPreview(Me.ThumbnailFile, Me.C_Template.SelectedItem & "*.png", False)
+        Me.RenderPreview(Me.ThumbnailFile, Me.C_Template.SelectedItem & ".png", False)
     End Sub
 
     Private Sub B_Convert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_Convert.Click
@@ -273,12 +274,12 @@ Public Class FormConvert
                 Msg = Me.CD_Change.ShowDialog()
                 If Msg = Windows.Forms.DialogResult.OK Then
                     Me.P_Color.BackColor = Me.CD_Change.Color
-                    Me.RenderPreview(Me.ThumbnailFile, Me.C_Template.SelectedItem & "*.png", False)
+                    Me.RenderPreview(Me.ThumbnailFile, Me.C_Template.SelectedItem & ".png", False)
                 End If
             Case Windows.Forms.MouseButtons.Right
                 Me.P_Color.BackColor = Color.Transparent
                 Me.CD_Change.Color = Color.Transparent
-                Me.RenderPreview(Me.ThumbnailFile, Me.C_Template.SelectedItem & "*.png", False)
+                Me.RenderPreview(Me.ThumbnailFile, Me.C_Template.SelectedItem & ".png", False)
         End Select
     End Sub
 #End Region

@@ -62,9 +62,9 @@ Public Class FormFormat
 
             FormMain.ServiceData.CaseSensitive = True
 
-            Dim fs As New FileStream(My.Settings.lastservicefile, FileMode.Create)
-            FormMain.ChannelData.WriteXml(fs)
-            fs.Close()
+            Using fs As New FileStream(My.Settings.lastservicefile, FileMode.Create)
+                FormMain.ChannelData.WriteXml(fs)
+            End Using
 
         Catch ex As Exception
             FormMain.WriteErrorLog("SaveServiceData", ex.ToString)

@@ -121,6 +121,21 @@ Public Class ChannelListTests
         Main.Dispose()
     End Sub
 
+    ' Bouquet sort: FormBouquet lists the bouquets of the type it opens with (TV); Save stores the order they are put in.
+    <Fact>
+    Public Sub BouquetSortListsTheBouquetsOfTheTypeAndSavesTheirOrder()
+        OpenCache()
+        Dim Bouquet As New FormBouquet()
+        Bouquet.Show()
+        Assert.Equal({"Favourites (TV)", "Regional (TV)"}, Bouquet.LB_Bouquet.Items.Cast(Of String)())
+        Bouquet.LB_Bouquet.Items.RemoveAt(0)
+        Bouquet.LB_Bouquet.Items.Add("Favourites (TV)")
+        Bouquet.B_Save.PerformClick()
+        Dim Saved As New DataSet
+        Saved.ReadXml(SettingsAccess.Settings.lastbonquetfile)
+        Assert.Equal("0,1", String.Join(",", Saved.Tables("lŪɧͧѹ").Select("key = 'userbouquet.regional.tv' OR key = 'userbouquet.favourites.tv'", "key DESC").Select(Function(Row) Row("index"))))
+    End Sub
+
     ' Format change: FormFormat stores the version chosen in the cached list; Save then writes the list in that version.
     <Fact>
     Public Sub ChosenFormatIsStoredInTheCacheAndSaved()

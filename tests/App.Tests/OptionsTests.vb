@@ -23,6 +23,44 @@ Public Class OptionsTests
         Assert.False(AppServices.Forms.FormOptions.Mode)
     End Sub
 
+    ' The Options dialog with the main window's language, as its Load sets it (Load itself stops at LocalizeUi's hidden strings).
+    Private Shared Function LanguageSetOptions() As FormOptions
+        IO.Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory)
+        Dim Main As FormMain = AppServices.Forms.FormMain
+        If Main.Language Is Nothing Then Main.LoadLanguage(SettingsAccess.Settings.languagefile, StringDecoder.Decode("vŬɤͭ"), 16)
+        GetType(FormOptions).GetField("Language", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(AppServices.Forms.FormOptions, Main.Language)
+        Return AppServices.Forms.FormOptions
+    End Function
+
+    ' A picon size box left with a new size "width:height", as LoadSettings shows it: accepted, and a restart is asked for.
+    <Fact>
+    Public Sub PiconSizeBoxTakesANewSize()
+        Dim Options As FormOptions = LanguageSetOptions()
+        Dim Restart As Reflection.FieldInfo = GetType(FormOptions).GetField("Restart", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Restart.SetValue(Options, "False")
+        Options.TB_HDPiconSize.Text = "400:240"
+        Dim Leave As Reflection.MethodInfo = GetType(Windows.Forms.Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Assert.Empty(MessageBoxes.Closed(Sub() Leave.Invoke(Options.TB_HDPiconSize, {EventArgs.Empty})))
+        Assert.Equal(Drawing.Color.White, Options.TB_HDPiconSize.BackColor)
+        Assert.True(CBool(Restart.GetValue(Options)))
+    End Sub
+
+    ' First start: the settings fill in with the folders under Documents before the picons folder exists there.
+    <Fact>
+    Public Sub FirstStartFillsTheSettingsBeforeThePiconsFolderExists()
+        Dim Options As FormOptions = LanguageSetOptions()
+        Dim Folder As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Picons"
+        Assert.False(IO.Directory.Exists(Folder), Folder & " exists: a first start would empty it")
+        Dim FirstStart As Boolean = SettingsAccess.Settings.firststart
+        SettingsAccess.Settings.firststart = True
+        Try
+            Assert.Empty(MessageBoxes.Closed(AddressOf Options.LoadSettings))
+        Finally
+            SettingsAccess.Settings.firststart = FirstStart
+        End Try
+        Assert.Equal(Folder, Options.TB_ExportPath.Text)
+    End Sub
+
     <Fact>
     Public Sub SettingsBackupRestoresTheStoredSettings()
         Dim Main As FormMain = AppServices.Forms.FormMain
