@@ -60,12 +60,12 @@ Partial Public Class FormMain
                         End Select
 
                         SortSource.RemoveFilter()
-                        SortSource.Filter = "provider='" & SelectedData & "&" & TypeFilter & "("
+                        SortSource.Filter = "provider='" & SelectedData.Replace("'", "''") & "&" & TypeFilter & "("
 
                     Else
 
                         SortSource.RemoveFilter()
-                        SortSource.Filter = "provider='" & SelectedData & "&"
+                        SortSource.Filter = "provider='" & SelectedData.Replace("'", "''") & "&"
 
                     End If
 
