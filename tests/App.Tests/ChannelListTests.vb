@@ -121,6 +121,7 @@ Public Class ChannelListTests
     ' Open: the window that opens with the list grows to its full height, then its timer stops.
     <Fact>
     Public Sub OpenedWindowStopsGrowingAtItsFullHeight()
+        SettingsAccess.Settings.firststart = False
         Dim Main As FormMain = AppServices.Forms.FormMain
         Main.Show()
         Main.Height = 75
