@@ -9,7 +9,7 @@ Public Class FormAbout
         Call ApplyLanguage()
 
         ' Ecriture Credit(s)
-        RTB_Credits.Rtf = Imaging.Cache.AppResources.about
+        RTB_Credits.Rtf = My.Resources.about
     End Sub
 
 

@@ -1,6 +1,4 @@
 Imports System.IO
-Imports App.Configuration
-Imports App.Imaging.Cache
 
 Partial Public Class FormMain
     Inherits Form
@@ -78,31 +76,31 @@ Partial Public Class FormMain
     End Sub
 
     Private Sub PiconNameClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P_ToReference.Click
-        ProcessPiconFile(P_PiconName.Tag, AppResources.NAMETYPE)
+        ProcessPiconFile(P_PiconName.Tag, My.Resources.NAMETYPE)
     End Sub
 
     Private Sub NameMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        HandlePiconMouseUp(e, AppResources.NAMETYPE, AppResources.TRANSPARENT, S_Name)
+        HandlePiconMouseUp(e, My.Resources.NAMETYPE, My.Resources.TRANSPARENT, S_Name)
     End Sub
 
     Private Sub NameMouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        HandlePiconMouseUp(e, AppResources.NAMETYPE, AppResources.BLACK, S_Name)
+        HandlePiconMouseUp(e, My.Resources.NAMETYPE, My.Resources.BLACK, S_Name)
     End Sub
 
     Private Sub NameMouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        HandlePiconMouseUp(e, AppResources.NAMETYPE, AppResources.WHITEALPHA, S_Name)
+        HandlePiconMouseUp(e, My.Resources.NAMETYPE, My.Resources.WHITEALPHA, S_Name)
     End Sub
 
     Private Sub ReferenceMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        HandlePiconMouseUp(e, "", AppResources.TRANSPARENT, S_Reference)
+        HandlePiconMouseUp(e, "", My.Resources.TRANSPARENT, S_Reference)
     End Sub
 
     Private Sub ReferenceMouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        HandlePiconMouseUp(e, "", AppResources.BLACK, S_Reference)
+        HandlePiconMouseUp(e, "", My.Resources.BLACK, S_Reference)
     End Sub
 
     Private Sub ReferenceMouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        HandlePiconMouseUp(e, "", AppResources.WHITEALPHA, S_Reference)
+        HandlePiconMouseUp(e, "", My.Resources.WHITEALPHA, S_Reference)
     End Sub
 
     Private Sub ChannelSelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_Save.Click
@@ -121,7 +119,7 @@ Partial Public Class FormMain
             .InitialDirectory = Application.StartupPath
             .Filter = "Bouquets TV|*.tv|Bouquets Radio|*.radio"
             .FileName = ""
-            Select Case SettingsAccess.Settings.mainservice
+            Select Case My.Settings.mainservice
                 Case "Gİ" : .FilterIndex = 1
                 Case "Gĳ" : .FilterIndex = 2
             End Select
@@ -131,9 +129,9 @@ Partial Public Class FormMain
                         Case 1 : BoxType = "Gİ"
                         Case 2 : BoxType = "Gĳ"
                     End Select
-                    SettingsAccess.Settings.lastsourcefile = .FileName
-                    SettingsAccess.Settings.lastprofil = "local"
-                    OpenProfile(SettingsAccess.Settings.lastsourcefile, False)
+                    My.Settings.lastsourcefile = .FileName
+                    My.Settings.lastprofil = "local"
+                    OpenProfile(My.Settings.lastsourcefile, False)
                     Me.Text = "PiconManager " + Language.GetString("local")
             End Select
         End With
@@ -144,13 +142,13 @@ Partial Public Class FormMain
     End Sub
 
     Private Sub RunProgressForLastProfile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_Save.Click
-        If SettingsAccess.Settings.lastprofil = "local" Then
-            AppServices.Forms.FormProgress.SelectType = "TSRestore"
-            AppServices.Forms.FormProgress.ShowDialog()
+        If My.Settings.lastprofil = "local" Then
+            My.Forms.FormProgress.SelectType = "TSRestore"
+            My.Forms.FormProgress.ShowDialog()
         Else
-            AppServices.Forms.FormProgress.SelectType = "SymLink"
-            Profile = SettingsAccess.Settings.lastprofil
-            AppServices.Forms.FormProgress.ShowDialog()
+            My.Forms.FormProgress.SelectType = "SymLink"
+            Profile = My.Settings.lastprofil
+            My.Forms.FormProgress.ShowDialog()
         End If
     End Sub
 
@@ -159,7 +157,7 @@ Partial Public Class FormMain
             .Title = Language.GetString("title.save")
             .InitialDirectory = Application.StartupPath
             .Filter = "Bouquets TV|*.tv|Bouquets Radio|*.radio"
-            Select Case SettingsAccess.Settings.mainservice
+            Select Case My.Settings.mainservice
                 Case "Gİ" : .FilterIndex = 1
                 Case "Gĳ" : .FilterIndex = 2
             End Select
@@ -169,85 +167,85 @@ Partial Public Class FormMain
             End Select
             Select Case .ShowDialog()
                 Case Windows.Forms.DialogResult.OK
-                    Profile = SettingsAccess.Settings.profile
-                    AppServices.Forms.FormProgress.SelectType = "TSRestore"
-                    AppServices.Forms.FormProgress.ShowDialog()
+                    Profile = My.Settings.profile
+                    My.Forms.FormProgress.SelectType = "TSRestore"
+                    My.Forms.FormProgress.ShowDialog()
             End Select
         End With
     End Sub
 
     Public Sub SelectProfileFromMenu(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        AppServices.Forms.FormProgress.SelectType = "SymLink"
+        My.Forms.FormProgress.SelectType = "SymLink"
         Profile = DirectCast(sender, ToolStripMenuItem).Text
-        AppServices.Forms.FormProgress.ShowDialog()
+        My.Forms.FormProgress.ShowDialog()
     End Sub
 
     Private Sub ShowSelectForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_ExportLocal.Click
-        AppServices.Forms.FormSelect.SelectType = "TCLBackup"
-        AppServices.Forms.FormSelect.ShowDialog()
+        My.Forms.FormSelect.SelectType = "TCLBackup"
+        My.Forms.FormSelect.ShowDialog()
     End Sub
 
     Public Sub SelectMenuItemAndShowForm(ByVal sender As System.Object, ByVal e As System.EventArgs)
         LoadNetworkProfile(DirectCast(sender, ToolStripMenuItem).Text)
-        AppServices.Forms.FormSelect.SelectType = "TCLBilder"
-        AppServices.Forms.FormSelect.ShowDialog()
+        My.Forms.FormSelect.SelectType = "TCLBilder"
+        My.Forms.FormSelect.ShowDialog()
     End Sub
 
     Private Sub ImportAndSelect(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_ImportLocal.Click
         Select Case F_Import.ShowDialog()
             Case Windows.Forms.DialogResult.OK
-                AppServices.Forms.FormSelect.SelectType = "TCLIcons"
-                Select Case AppServices.Forms.FormSelect.ShowDialog
+                My.Forms.FormSelect.SelectType = "TCLIcons"
+                Select Case My.Forms.FormSelect.ShowDialog
                 End Select
         End Select
     End Sub
 
     Public Sub OpenSelectFromMenu(ByVal sender As System.Object, ByVal e As System.EventArgs)
         LoadNetworkProfile(DirectCast(sender, ToolStripMenuItem).Text)
-        AppServices.Forms.FormSelect.SelectType = "TCLLogos"
-        AppServices.Forms.FormSelect.ShowDialog()
+        My.Forms.FormSelect.SelectType = "TCLLogos"
+        My.Forms.FormSelect.ShowDialog()
     End Sub
 
     Private Sub ShowSelectFormSatellite(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_CheckPicons.Click
-        AppServices.Forms.FormSelect.SelectType = "Check"
-        AppServices.Forms.FormSelect.ShowDialog()
+        My.Forms.FormSelect.SelectType = "Check"
+        My.Forms.FormSelect.ShowDialog()
     End Sub
 
     Private Sub ShowSelectFormCable(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_CheckUnusedPicons.Click
-        AppServices.Forms.FormSelect.SelectType = "ImportE1"
-        AppServices.Forms.FormSelect.ShowDialog()
+        My.Forms.FormSelect.SelectType = "ImportE1"
+        My.Forms.FormSelect.ShowDialog()
     End Sub
 
     Private Sub ShowSelectFormTerrestrial(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_RestoreUnusedPicons.Click
-        AppServices.Forms.FormSelect.SelectType = "ImportFTP"
-        AppServices.Forms.FormSelect.ShowDialog()
+        My.Forms.FormSelect.SelectType = "ImportFTP"
+        My.Forms.FormSelect.ShowDialog()
     End Sub
 
     Private Sub ShowSelectFormRadio(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_DeleteUnusedPicons.Click
-        AppServices.Forms.FormSelect.SelectType = "ImportClean"
-        AppServices.Forms.FormSelect.ShowDialog()
+        My.Forms.FormSelect.SelectType = "ImportClean"
+        My.Forms.FormSelect.ShowDialog()
     End Sub
 
     Private Sub ShowSelectFormData(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_CheckSymlinks.Click
-        AppServices.Forms.FormSelect.SelectType = "ImportTCL"
-        AppServices.Forms.FormSelect.ShowDialog()
+        My.Forms.FormSelect.SelectType = "ImportTCL"
+        My.Forms.FormSelect.ShowDialog()
     End Sub
 
     Private Sub ShowSelectFormOther(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_CreatePicons.Click
-        AppServices.Forms.FormSelect.SelectType = "ImportTuxbox"
-        AppServices.Forms.FormSelect.ShowDialog()
+        My.Forms.FormSelect.SelectType = "ImportTuxbox"
+        My.Forms.FormSelect.ShowDialog()
     End Sub
 
     Private Sub ShowConvertForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_ConvertPicons.Click
-        AppServices.Forms.FormConvert.ShowDialog()
+        My.Forms.FormConvert.ShowDialog()
     End Sub
 
     Private Sub ShowBouquetForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_BouquetSort.Click
-        AppServices.Forms.FormBouquet.ShowDialog()
+        My.Forms.FormBouquet.ShowDialog()
     End Sub
 
     Private Sub ShowFormatForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_FormatChange.Click
-        AppServices.Forms.FormFormat.ShowDialog()
+        My.Forms.FormFormat.ShowDialog()
     End Sub
 
     Private Sub HideWindowFadeOut(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_SettingEdit.Click
@@ -256,9 +254,9 @@ Partial Public Class FormMain
     End Sub
 
     Private Sub ResetSettingsAndRestart(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_SettingDelete.Click
-        SettingsAccess.Settings.Reset()
-        SettingsAccess.Settings.settingreset = True
-        SettingsAccess.Settings.Save()
+        My.Settings.Reset()
+        My.Settings.settingreset = True
+        My.Settings.Save()
         MsgBox(Language.GetString("mi.settingdelete.message").Replace(vbNewLine, ""), MsgBoxStyle.Information, Language.GetString("mi.settingdelete.title"))
         Application.Restart()
     End Sub
@@ -311,7 +309,7 @@ Partial Public Class FormMain
     Private Sub SelectPiconFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_Add.Click
         With F_Open
             .Title = Language.GetString("add.title")
-            .InitialDirectory = SettingsAccess.Settings.piconpath
+            .InitialDirectory = My.Settings.piconpath
             .Filter = "PNG-Bild|*.png"
             .FileName = ""
             Select Case .ShowDialog()
@@ -324,7 +322,7 @@ Partial Public Class FormMain
     Private Sub SelectPiconFileAndStore(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_AddLink.Click
         With F_Open
             .Title = Language.GetString("add.title")
-            .InitialDirectory = SettingsAccess.Settings.piconpath
+            .InitialDirectory = My.Settings.piconpath
             .Filter = "PNG-Bild|*.png"
             .FileName = ""
             Select Case .ShowDialog()
@@ -337,7 +335,7 @@ Partial Public Class FormMain
     Private Sub ApplyPicon(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_Delete.Click
         Dim DeleteToRestore As String = String.Empty
         Select Case PiconType
-            Case AppResources.NAMETYPE
+            Case My.Resources.NAMETYPE
                 DeleteToRestore = S_Name
             Case ""
                 DeleteToRestore = S_Reference
@@ -373,20 +371,20 @@ Partial Public Class FormMain
     End Sub
 
     Private Sub RestoreWindowHeight(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TI_Close.Tick
-        If SettingsAccess.Settings.formeffect = True Then
+        If My.Settings.formeffect = True Then
             Me.Height = Me.Height - 20
         Else : Me.Height = 51 + SystemInformation.CaptionHeight
         End If
         Select Case Me.Height
-            Case Is <= 51 + SystemInformation.CaptionHeight : Me.Height = 51 + SystemInformation.CaptionHeight : TI_Close.Enabled = False : LoadServiceData(SettingsAccess.Settings.lastsourcefile, True)
+            Case Is <= 51 + SystemInformation.CaptionHeight : Me.Height = 51 + SystemInformation.CaptionHeight : TI_Close.Enabled = False : LoadServiceData(My.Settings.lastsourcefile, True)
         End Select
     End Sub
 
     Private Sub FadeInWindow(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TI_FadeIn.Tick
         CM_Show.Text = Language.GetString("cm.hide")
-        CM_Show.Image = AppResources.Hide
+        CM_Show.Image = My.Resources.Hide
         Me.Activate()
-        If SettingsAccess.Settings.formeffect = True Then
+        If My.Settings.formeffect = True Then
             Me.Opacity += 0.05
         Else : Me.Opacity = 1
         End If

@@ -1,8 +1,6 @@
 Imports System.Resources
 Imports System.Runtime.InteropServices
 
-Imports App.Configuration
-Imports App.Imaging.Cache
 
 Partial Public Class FormMain
     Inherits System.Windows.Forms.Form
@@ -14,8 +12,8 @@ Partial Public Class FormMain
 
     Private Sub ConfigureTrayMenu(i As Object, e As EventArgs) Handles TI_FadeOut.Tick
         CM_Show.Text = Language.GetString("formsshow")
-        CM_Show.Image = AppResources.Show
-        If SettingsAccess.Settings.formeffect Then
+        CM_Show.Image = My.Resources.Show
+        If My.Settings.formeffect Then
             Me.Opacity -= 0.1
         Else
             Me.Opacity = 0
@@ -24,11 +22,11 @@ Partial Public Class FormMain
             TI_FadeOut.Enabled = False
             Select Case ShowForm
                 Case "FormOptions"
-                    FormList.Add(AppServices.Forms.FormOptions)
-                    AppServices.Forms.FormOptions.ShowDialog()
+                    FormList.Add(My.Forms.FormOptions)
+                    My.Forms.FormOptions.ShowDialog()
                 Case "FormAbout"
-                    FormList.Add(AppServices.Forms.FormAbout)
-                    AppServices.Forms.FormAbout.ShowDialog()
+                    FormList.Add(My.Forms.FormAbout)
+                    My.Forms.FormAbout.ShowDialog()
             End Select
         End If
     End Sub
@@ -66,10 +64,10 @@ Partial Public Class FormMain
         If files.Length > 0 Then
             Dim Image As Image = LoadImageFromFile(files(0))
             If Image.RawFormat.Equals(System.Drawing.Imaging.ImageFormat.Png) Then
-                If SettingsAccess.Settings.iconnamereference Then
-                    ImportPicture(files(0), i.name, SettingsAccess.Settings.path_icon, False)
+                If My.Settings.iconnamereference Then
+                    ImportPicture(files(0), i.name, My.Settings.path_icon, False)
                 Else
-                    ImportPicture(files(0), CStr(i.Tag), SettingsAccess.Settings.path_icon, False)
+                    ImportPicture(files(0), CStr(i.Tag), My.Settings.path_icon, False)
                 End If
             Else
                 MsgBox(Language.GetString("pngformaterror"), MsgBoxStyle.Critical, Language.GetString("error"))

@@ -4,8 +4,6 @@ Imports System.Xml
 Imports System.Resources
 Imports System.Security.Cryptography
 Imports System.Reflection
-Imports App.Configuration
-Imports App.Imaging.Cache
 
 Partial Public Class FormMain
     Inherits System.Windows.Forms.Form
@@ -82,7 +80,7 @@ Partial Public Class FormMain
             S_XMLWriter.WriteStartElement("push")
             S_XMLWriter.WriteStartElement("pop")
             S_XMLWriter.WriteAttributeString("filename", myfile)
-            S_XMLWriter.WriteAttributeString("oldsource", ComputeFileMd5(SettingsAccess.Settings.lastsourcefile))
+            S_XMLWriter.WriteAttributeString("oldsource", ComputeFileMd5(My.Settings.lastsourcefile))
             S_XMLWriter.WriteAttributeString("sourcetype", tmpType)
             S_XMLWriter.WriteAttributeString("createtime", Date.Now)
             S_XMLWriter.WriteEndElement()
@@ -377,15 +375,15 @@ Partial Public Class FormMain
                 Me.BouquetData.Reset()
                 Me.ChannelData.Reset()
             End If
-            Dim servicepath As String = SettingsAccess.Settings.servicepath & "\" & ComputeFileMd5(myfile) & "\"
+            Dim servicepath As String = My.Settings.servicepath & "\" & ComputeFileMd5(myfile) & "\"
             Me.ServiceData.ReadXml(servicepath & "lamedb.xml")
-            SettingsAccess.Settings.lastservicefile = servicepath & "lamedb.xml"
+            My.Settings.lastservicefile = servicepath & "lamedb.xml"
             IO.File.SetLastAccessTime(servicepath & "lamedb.xml", Date.Now)
-            Me.BouquetData.ReadXmlSchema(New StringReader(AppResources.bouquetschema))
+            Me.BouquetData.ReadXmlSchema(New StringReader(My.Resources.bouquetschema))
             Me.BouquetData.ReadXml(servicepath & "bougetsdata.xml")
-            SettingsAccess.Settings.lastbonquetfile = servicepath & "bougetsdata.xml"
+            My.Settings.lastbonquetfile = servicepath & "bougetsdata.xml"
             IO.File.SetLastAccessTime(servicepath & "bougetsdata.xml", Date.Now)
-            SettingsAccess.Settings.Save()
+            My.Settings.Save()
             Me.ChannelData = Me.ServiceData.Copy
             Me.ServiceInfo = Me.ServiceData.Copy
             Me.ChannelData.CaseSensitive = True
@@ -393,7 +391,7 @@ Partial Public Class FormMain
             Me.BouquetData.CaseSensitive = True
             Me.ServiceInfo.CaseSensitive = True
             LoadServices()
-            If SettingsAccess.Settings.formeffect = True Then
+            If My.Settings.formeffect = True Then
                 Me.TI_Open.Enabled = True
             Else
                 Me.Height = 475
@@ -403,9 +401,9 @@ Partial Public Class FormMain
             Else
                 Me.TI_Open.Enabled = False
                 Me.Height = 75
-                If SettingsAccess.Settings.showtype = "TV" Then
+                If My.Settings.showtype = "TV" Then
                     Me.ST_Status.Text = Language.GetString("notvchannels")
-                ElseIf SettingsAccess.Settings.showtype = "Radio" Then
+                ElseIf My.Settings.showtype = "Radio" Then
                     Me.ST_Status.Text = Language.GetString("noradiochannels")
                 End If
             End If
@@ -418,7 +416,7 @@ Partial Public Class FormMain
         Catch ex As Exception
             WriteErrorLog("Error: ", ex.ToString)
             MsgBox(Language.GetString("XMLerror"), MsgBoxStyle.Critical, Language.GetString("error"))
-            Directory.Delete(SettingsAccess.Settings.servicepath & "\" & ComputeFileMd5(myfile) & "\", True)
+            Directory.Delete(My.Settings.servicepath & "\" & ComputeFileMd5(myfile) & "\", True)
             Environment.Exit(0)
         End Try
     End Sub
@@ -431,11 +429,11 @@ Partial Public Class FormMain
         Me.ST_Status.Text = Language.GetString("StartConfig")
         Application.DoEvents()
 
-        Dim savepath As String = SettingsAccess.Settings.servicepath & "\" & ComputeFileMd5(myfile) & "\"
+        Dim savepath As String = My.Settings.servicepath & "\" & ComputeFileMd5(myfile) & "\"
 
         Dim dir0 As Boolean = Directory.Exists(savepath)
         If dir0 = False Then Directory.CreateDirectory(savepath)
-        If SettingsAccess.Settings.lastprofil = "doNothing" Then
+        If My.Settings.lastprofil = "doNothing" Then
             File.Copy(myfile, savepath & Path.GetFileName(myfile), True)
         End If
         Dim file0 As Boolean = File.Exists(savepath & "lamedb.xml")

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports App.Configuration
 
 Partial Class FormMain
     Inherits Form
@@ -116,14 +115,14 @@ Partial Class FormMain
                 If ServiceInfo.Tables(i).TableName = "pop" Then SortInfo.DataSource = ServiceInfo.Tables(i)
             Next
             FileType = CStr(CallByName(SortInfo(0), StringDecoder.agl("qŭɶ"), CallType.Get, 2))
-            Select Case SettingsAccess.Settings.showtype
+            Select Case My.Settings.showtype
                 Case ""
                     For i = 0 To ServiceData.Tables.Count - 1
                         If ServiceData.Tables(i).TableName = "service" Then SortSource.DataSource = ServiceData.Tables(i)
                     Next
-                    If SettingsAccess.Settings.channelfilter Then
+                    If My.Settings.channelfilter Then
                         TypeFilter = "("
-                        Dim FilterStrings() As String = SettingsAccess.Settings.servicetypes.Split(","c)
+                        Dim FilterStrings() As String = My.Settings.servicetypes.Split(","c)
                         For i = 0 To FilterStrings.Length - 1
                             ServiceTypes.Add("service_type='" & FilterStrings(i) & StringDecoder.agl("&"))
                         Next
@@ -154,9 +153,9 @@ Partial Class FormMain
                     For i = 0 To BouquetData.Tables.Count - 1
                         If BouquetData.Tables(i).TableName = "-SjǮPGp" Then BouquetSort.DataSource = BouquetData.Tables(i)
                     Next
-                    If SettingsAccess.Settings.channelfilter Then
+                    If My.Settings.channelfilter Then
                         TypeFilter = "("
-                        Dim FilterStrings() As String = SettingsAccess.Settings.servicetypes.Split(","c)
+                        Dim FilterStrings() As String = My.Settings.servicetypes.Split(","c)
                         For i = 0 To FilterStrings.Length - 1
                             ServiceTypes.Add("type='" & LongToHex(CLng(FilterStrings(i))) & StringDecoder.agl("&"))
                         Next

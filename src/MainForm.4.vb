@@ -1,6 +1,4 @@
 Imports System.Text.RegularExpressions
-Imports App.Configuration
-Imports App.Imaging.Cache
 
 Partial Public Class FormMain
     Inherits System.Windows.Forms.Form
@@ -15,8 +13,8 @@ Partial Public Class FormMain
             ServiceTypes.Clear()
 
             ' Set the Image list sizes
-            If SettingsAccess.Settings.thumbnailsize.Width <> 0 Or SettingsAccess.Settings.thumbnailsize.Width = 0 Then
-                IL_MiniPicons.ImageSize = SettingsAccess.Settings.thumbnailsize
+            If My.Settings.thumbnailsize.Width <> 0 Or My.Settings.thumbnailsize.Width = 0 Then
+                IL_MiniPicons.ImageSize = My.Settings.thumbnailsize
             End If
 
             ' Set Bindingsource to correct data
@@ -30,17 +28,17 @@ Partial Public Class FormMain
             WorkingUpdate = True
 
             ' Start listing
-            Select Case SettingsAccess.Settings.showtype
+            Select Case My.Settings.showtype
 
                 ' #####################################################################################
                 '  Channels from the service list
                 ' #####################################################################################
                 Case ""
 
-                    If SettingsAccess.Settings.channelfilter Then
+                    If My.Settings.channelfilter Then
 
                         TypeFilter = " AND ("
-                        Dim TypeList As String() = SettingsAccess.Settings.servicetypes.Split(","c)
+                        Dim TypeList As String() = My.Settings.servicetypes.Split(","c)
                         For j As Integer = 0 To TypeList.Length - 1
                             ServiceTypes.Add("service_type='" & TypeList(j) & "&")
                         Next
@@ -95,10 +93,10 @@ Partial Public Class FormMain
                         ST_Status.Text = Language.GetString("") & " " & ChannelCount & "" & MaxChannels
 
                         ' main thumbnail style
-                        If SettingsAccess.Settings.mainpicontype = "" Then
-                            ImagePath = SettingsAccess.Settings.piconpath & "" & SettingsAccess.Settings.thumbnailstyle & "" & Regex.Replace(ListChannelname, "", SettingsAccess.Settings.replacechar) & ""
+                        If My.Settings.mainpicontype = "" Then
+                            ImagePath = My.Settings.piconpath & "" & My.Settings.thumbnailstyle & "" & Regex.Replace(ListChannelname, "", My.Settings.replacechar) & ""
                         Else
-                            ImagePath = SettingsAccess.Settings.piconpath & "" & SettingsAccess.Settings.thumbnailstyle & "" & S_Reference & ""
+                            ImagePath = My.Settings.piconpath & "" & My.Settings.thumbnailstyle & "" & S_Reference & ""
                         End If
 
                         ' If no Image found use the default image
@@ -106,7 +104,7 @@ Partial Public Class FormMain
                             ' Add new picon to the thumbnailview
                             IL_MiniPicons.Images.Add(LoadImageFromFile(ImagePath))
                         Else
-                            IL_MiniPicons.Images.Add(AppResources.None)
+                            IL_MiniPicons.Images.Add(My.Resources.None)
                         End If
 
                         Application.DoEvents()
@@ -118,10 +116,10 @@ Partial Public Class FormMain
                 ' #####################################################################################
                 Case Else
 
-                    If SettingsAccess.Settings.channelfilter Then
+                    If My.Settings.channelfilter Then
 
                         TypeFilter = " AND ("
-                        Dim TypeList As String() = SettingsAccess.Settings.servicetypes.Split(","c)
+                        Dim TypeList As String() = My.Settings.servicetypes.Split(","c)
                         For j As Integer = 0 To TypeList.Length - 1
                             ServiceTypes.Add("type='" & LongToHex(CLng(TypeList(j))) & "&")
                         Next
@@ -191,10 +189,10 @@ Partial Public Class FormMain
                             ST_Status.Text = Language.GetString("") & " " & ChannelCount & "" & MaxChannels
 
                             ' main thumbnail style
-                            If SettingsAccess.Settings.mainpicontype = "" Then
-                                ImagePath = SettingsAccess.Settings.piconpath & "" & SettingsAccess.Settings.thumbnailstyle & "" & Regex.Replace(ReSeason, "", SettingsAccess.Settings.replacechar) & ""
+                            If My.Settings.mainpicontype = "" Then
+                                ImagePath = My.Settings.piconpath & "" & My.Settings.thumbnailstyle & "" & Regex.Replace(ReSeason, "", My.Settings.replacechar) & ""
                             Else
-                                ImagePath = SettingsAccess.Settings.piconpath & "" & SettingsAccess.Settings.thumbnailstyle & "" & S_Reference & ""
+                                ImagePath = My.Settings.piconpath & "" & My.Settings.thumbnailstyle & "" & S_Reference & ""
                             End If
 
                             ' If no Image found use the default image
@@ -202,7 +200,7 @@ Partial Public Class FormMain
                                 ' Add new picon to the thumbnailview
                                 IL_MiniPicons.Images.Add(LoadImageFromFile(ImagePath))
                             Else
-                                IL_MiniPicons.Images.Add(AppResources.None)
+                                IL_MiniPicons.Images.Add(My.Resources.None)
                             End If
 
                             Application.DoEvents()
@@ -242,10 +240,10 @@ Partial Public Class FormMain
                                 ST_Status.Text = Language.GetString("") & " " & ChannelCount & "" & MaxChannels
 
                                 ' main thumbnail style
-                                If SettingsAccess.Settings.mainpicontype = "" Then
-                                    ImagePath = SettingsAccess.Settings.piconpath & "" & SettingsAccess.Settings.thumbnailstyle & "" & Regex.Replace(ReSeason, "", SettingsAccess.Settings.replacechar) & ""
+                                If My.Settings.mainpicontype = "" Then
+                                    ImagePath = My.Settings.piconpath & "" & My.Settings.thumbnailstyle & "" & Regex.Replace(ReSeason, "", My.Settings.replacechar) & ""
                                 Else
-                                    ImagePath = SettingsAccess.Settings.piconpath & "" & SettingsAccess.Settings.thumbnailstyle & "" & S_Reference & ""
+                                    ImagePath = My.Settings.piconpath & "" & My.Settings.thumbnailstyle & "" & S_Reference & ""
                                 End If
 
                                 ' If no Image found use the default image
@@ -253,7 +251,7 @@ Partial Public Class FormMain
                                     ' Add new picon to the thumbnailview
                                     IL_MiniPicons.Images.Add(LoadImageFromFile(ImagePath))
                                 Else
-                                    IL_MiniPicons.Images.Add(AppResources.None)
+                                    IL_MiniPicons.Images.Add(My.Resources.None)
                                 End If
 
                                 Application.DoEvents()

@@ -1,4 +1,3 @@
-Imports App.Configuration
 Imports System.Text
 Imports System.Drawing.Drawing2D
 Partial Public Class FormMain
@@ -23,7 +22,7 @@ Partial Public Class FormMain
 
                 End If
             Next
-            If SettingsAccess.Settings.showtype = StringDecoder.Decode("") Then
+            If My.Settings.showtype = StringDecoder.Decode("") Then
                 SortChannel.Filter = StringDecoder.Decode("hŤɩͦпԦ") & Na.Replace("'", "''") & StringDecoder.Decode("") & Parts(0) & StringDecoder.Decode("") & Parts(1) & StringDecoder.Decode("") & Parts(2) & StringDecoder.Decode("") & Parts(3) & StringDecoder.Decode("") & Parts(4) & StringDecoder.Decode("&")
                 If SortChannel.Count > 0 Then
 

@@ -16,8 +16,8 @@ Partial Public Class FormMain
 #Region " Profil laden "
     Public Function LoadNetworkProfile(ByVal profileName As String) As Boolean
         Try
-            For i As Integer = 0 To Configuration.SettingsAccess.Settings.networkprofiles.Count - 1
-                Dim x As String = Configuration.SettingsAccess.Settings.networkprofiles.Item(i)
+            For i As Integer = 0 To My.Settings.networkprofiles.Count - 1
+                Dim x As String = My.Settings.networkprofiles.Item(i)
                 Dim trennzeichen As Char = ","
                 Dim Text As String() = x.Split(trennzeichen)
                 If Text(0) = profileName Then

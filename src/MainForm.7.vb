@@ -1,4 +1,3 @@
-Imports App.Configuration
 
 Partial Public Class FormMain
     Inherits Form
@@ -31,7 +30,7 @@ Partial Public Class FormMain
             Dim sdiv As String()
             sdiv = services.Split(",")
 
-            If SettingsAccess.Settings.showtype = "" Then
+            If My.Settings.showtype = "" Then
                 SortChannel.RemoveFilter()
                 SortChannel.Filter = "key LIKE '" & newname.Replace("&", "%&").Replace("'", "''") & "' AND service_id LIKE '" & sdiv(0) & "' AND namespace LIKE '" & sdiv(1) & "' AND transponder_id LIKE '" & sdiv(2) & "' AND network_id LIKE '" & sdiv(3) & "'"
                 BouquetSort.RemoveFilter()
@@ -64,7 +63,7 @@ Partial Public Class FormMain
                         S_ServiceType = TB_ServiceType.Text
                         sdata(4) = LongToHex(CLng(TB_ServiceType.Text))
                         Dim sd() As String
-                        sd = SettingsAccess.Settings.servicetypes.Split(",")
+                        sd = My.Settings.servicetypes.Split(",")
                         Dim match As Boolean = False
                         For s As Integer = 0 To sd.Length - 1
 
@@ -129,7 +128,7 @@ Partial Public Class FormMain
                     End If
                     If OP <> NewProvider Then
                         SortChannel(0).Row(7) = NewProvider
-                        If SettingsAccess.Settings.showtype = "" Then
+                        If My.Settings.showtype = "" Then
                             If LV_Channel.Items.Count <> 1 Then
                                 If LV_Channel.Items.Count - 1 = ai Then
                                     LV_Channel.Items(ai - 1).Selected = True
@@ -139,7 +138,7 @@ Partial Public Class FormMain
                             End If
                             remove = True
                             Dim ServiceTypes() As String
-                            ServiceTypes = SettingsAccess.Settings.servicetypes.Split(",")
+                            ServiceTypes = My.Settings.servicetypes.Split(",")
                             Dim ok As Boolean = False
                             For t As Integer = 0 To ServiceTypes.Length - 1
 
@@ -177,10 +176,10 @@ Partial Public Class FormMain
                         RefreshChannels(CB_Provider.SelectedItem)
                     End If
 
-                    Dim str As IO.FileStream = New IO.FileStream(SettingsAccess.Settings.lastservicefile, IO.FileMode.Create)
+                    Dim str As IO.FileStream = New IO.FileStream(My.Settings.lastservicefile, IO.FileMode.Create)
                     ChannelData.WriteXml(str)
                     str.Close()
-                    Dim str1 As IO.FileStream = New IO.FileStream(SettingsAccess.Settings.lastbonquetfile, IO.FileMode.Create)
+                    Dim str1 As IO.FileStream = New IO.FileStream(My.Settings.lastbonquetfile, IO.FileMode.Create)
                     BouquetData.WriteXml(str1)
                     str1.Close()
                     ChannelData.AcceptChanges()
@@ -217,7 +216,7 @@ Partial Public Class FormMain
                         S_ServiceType = TB_ServiceType.Text
                         sdata(6) = LongToHex(CLng(TB_ServiceType.Text))
                         Dim sd() As String
-                        sd = SettingsAccess.Settings.servicetypes.Split(",")
+                        sd = My.Settings.servicetypes.Split(",")
                         Dim match As Boolean = False
                         For s As Integer = 0 To sd.Length - 1
                             If sd(s) = TB_ServiceType.Text Then
@@ -280,7 +279,7 @@ Partial Public Class FormMain
                     End If
                     If OP <> NewProvider Then
                         SortChannel(0).Row(7) = NewProvider
-                        If SettingsAccess.Settings.showtype = "" Then
+                        If My.Settings.showtype = "" Then
                             If LV_Channel.Items.Count <> 1 Then
                                 If LV_Channel.Items.Count - 1 = ai Then
                                     LV_Channel.Items(ai - 1).Selected = True
@@ -290,7 +289,7 @@ Partial Public Class FormMain
                             End If
                             remove = True
                             Dim ServiceTypes() As String
-                            ServiceTypes = SettingsAccess.Settings.servicetypes.Split(",")
+                            ServiceTypes = My.Settings.servicetypes.Split(",")
                             Dim ok As Boolean = False
                             For t As Integer = 0 To ServiceTypes.Length - 1
 
@@ -327,10 +326,10 @@ Partial Public Class FormMain
                     LV_Channel.Items(ai).Tag = sub1
 
 
-                    Dim str As IO.FileStream = New IO.FileStream(SettingsAccess.Settings.lastservicefile, IO.FileMode.Create)
+                    Dim str As IO.FileStream = New IO.FileStream(My.Settings.lastservicefile, IO.FileMode.Create)
                     ChannelData.WriteXml(str)
                     str.Close()
-                    Dim str1 As IO.FileStream = New IO.FileStream(SettingsAccess.Settings.lastbonquetfile, IO.FileMode.Create)
+                    Dim str1 As IO.FileStream = New IO.FileStream(My.Settings.lastbonquetfile, IO.FileMode.Create)
                     BouquetData.WriteXml(str1)
                     str1.Close()
                     ChannelData.AcceptChanges()

@@ -1,7 +1,5 @@
 Imports System.IO
 Imports System.Security.Cryptography
-Imports App.Configuration
-Imports App.Imaging.Cache
 Imports App.Parsing
 
 Partial Public Class FormMain
@@ -35,34 +33,34 @@ Partial Public Class FormMain
 
     Public Sub UpdatePiconDisplay(ByVal styleName As String, ByVal kind As String, ByVal itemName As String, Optional ByVal notify As Boolean = False)
         Try
-            ImagePath = SettingsAccess.Settings.piconpath & g.x(1107) & styleName & g.x(1107) & kind & g.x(1107) & System.Text.RegularExpressions.Regex.Replace(itemName, g.x(1108), SettingsAccess.Settings.replacechar) & g.x(1109)
+            ImagePath = My.Settings.piconpath & g.x(1107) & styleName & g.x(1107) & kind & g.x(1107) & System.Text.RegularExpressions.Regex.Replace(itemName, g.x(1108), My.Settings.replacechar) & g.x(1109)
             Dim SearchPiconFile As String = g.x(1107) & styleName & g.x(1107) & kind & g.x(1107) & itemName.Replace(g.x(1106), g.x(1110)) & g.x(1109)
             If IO.File.Exists(ImagePath) Then
                 Dim PiconInfo As New FileInfo(ImagePath)
                 Select Case kind
                     Case g.x(1103)
                         P_PiconName.Image = LoadImageFromFile(ImagePath) : P_PiconName.Tag = styleName
-                        CType(Me.Controls.Item(g.x(1111) & styleName & kind & g.x(1112)), PictureBox).Image = AppResources.Bullet
+                        CType(Me.Controls.Item(g.x(1111) & styleName & kind & g.x(1112)), PictureBox).Image = My.Resources.Bullet
                         For Each otherStyle As String In g.x(1112).Split(","c)
                             If otherStyle <> styleName Then CType(Me.Controls.Item(g.x(1111) & otherStyle & kind & g.x(1112)), PictureBox).Image = Nothing
                         Next
                         SymlinkBindData.RemoveFilter() : SymlinkBindData.Filter = g.x(1113) & kind & g.x(1114) & styleName & g.x(1112) & SearchPiconFile & g.x(1106)
                         If SymlinkBindData.Count = 1 Then
-                            P_LinkName.Image = AppResources.Link
-                            TT_Details.SetToolTip(P_LinkName, Language.GetString(g.x(1115)) & g.x(1116) & SettingsAccess.Settings.piconpath & CallByName(SymlinkBindData.Item(0), g.x(1117), CallType.Get, 4))
+                            P_LinkName.Image = My.Resources.Link
+                            TT_Details.SetToolTip(P_LinkName, Language.GetString(g.x(1115)) & g.x(1116) & My.Settings.piconpath & CallByName(SymlinkBindData.Item(0), g.x(1117), CallType.Get, 4))
                         Else
                             P_LinkName.Image = Nothing : TT_Details.SetToolTip(P_LinkName, g.x(1112))
                         End If
                     Case g.x(1118)
                         P_PiconReference.Image = LoadImageFromFile(ImagePath) : P_PiconReference.Tag = styleName
-                        CType(Me.Controls.Item(g.x(1111) & styleName & kind & g.x(1112)), PictureBox).Image = AppResources.Bullet
+                        CType(Me.Controls.Item(g.x(1111) & styleName & kind & g.x(1112)), PictureBox).Image = My.Resources.Bullet
                         For Each otherStyle As String In g.x(1112).Split(","c)
                             If otherStyle <> styleName Then CType(Me.Controls.Item(g.x(1111) & otherStyle & kind & g.x(1112)), PictureBox).Image = Nothing
                         Next
                         SymlinkBindData.RemoveFilter() : SymlinkBindData.Filter = g.x(1113) & kind & g.x(1114) & styleName & g.x(1112) & SearchPiconFile & g.x(1106)
                         If SymlinkBindData.Count = 1 Then
-                            P_LinkReference.Image = AppResources.Link
-                            TT_Details.SetToolTip(P_LinkReference, Language.GetString(g.x(1115)) & g.x(1116) & SettingsAccess.Settings.piconpath & CallByName(SymlinkBindData.Item(0), g.x(1117), CallType.Get, 4))
+                            P_LinkReference.Image = My.Resources.Link
+                            TT_Details.SetToolTip(P_LinkReference, Language.GetString(g.x(1115)) & g.x(1116) & My.Settings.piconpath & CallByName(SymlinkBindData.Item(0), g.x(1117), CallType.Get, 4))
                         Else
                             P_LinkReference.Image = Nothing : TT_Details.SetToolTip(P_LinkReference, g.x(1112))
                         End If
@@ -70,15 +68,15 @@ Partial Public Class FormMain
             ElseIf notify = False Then
                 Select Case kind
                     Case g.x(1103)
-                        P_PiconName.Image = AppResources.None : P_PiconName.Tag = styleName
-                        CType(Me.Controls.Item(g.x(1111) & styleName & kind & g.x(1112)), PictureBox).Image = AppResources.Bullet
+                        P_PiconName.Image = My.Resources.None : P_PiconName.Tag = styleName
+                        CType(Me.Controls.Item(g.x(1111) & styleName & kind & g.x(1112)), PictureBox).Image = My.Resources.Bullet
                         For Each otherStyle As String In g.x(1112).Split(","c)
                             If otherStyle <> styleName Then CType(Me.Controls.Item(g.x(1111) & otherStyle & kind & g.x(1112)), PictureBox).Image = Nothing
                         Next
                         P_LinkName.Image = Nothing : TT_Details.SetToolTip(P_LinkName, g.x(1112))
                     Case g.x(1118)
-                        P_PiconReference.Image = AppResources.None : P_PiconReference.Tag = styleName
-                        CType(Me.Controls.Item(g.x(1111) & styleName & kind & g.x(1112)), PictureBox).Image = AppResources.Bullet
+                        P_PiconReference.Image = My.Resources.None : P_PiconReference.Tag = styleName
+                        CType(Me.Controls.Item(g.x(1111) & styleName & kind & g.x(1112)), PictureBox).Image = My.Resources.Bullet
                         For Each otherStyle As String In g.x(1112).Split(","c)
                             If otherStyle <> styleName Then CType(Me.Controls.Item(g.x(1111) & otherStyle & kind & g.x(1112)), PictureBox).Image = Nothing
                         Next
@@ -100,31 +98,31 @@ Partial Public Class FormMain
 
     ''' <summary>The picon file of the channel shown, in a style and kind folder.</summary>
     Private Function ChannelPiconFile(ByVal style As String, ByVal kind As String) As String
-        Dim Item As String = If(kind = AppResources.NAMETYPE, S_Name, S_Reference)
-        Return IO.Path.Combine(SettingsAccess.Settings.piconpath, style, kind, Item & ".png")
+        Dim Item As String = If(kind = My.Resources.NAMETYPE, S_Name, S_Reference)
+        Return IO.Path.Combine(My.Settings.piconpath, style, kind, Item & ".png")
     End Function
 
     ''' <summary>Marks each style by name and by reference as present in its size, present in another size, or missing; then shows the main style.</summary>
     Public Sub RefreshPiconSizes()
         If S_Name Is Nothing Then Exit Sub
         Try
-            Dim Styles As String() = {AppResources.TRANSPARENT, AppResources.BLACK, AppResources.WHITEALPHA}
-            Dim Sizes As Size() = {SettingsAccess.Settings.hdpiconsize, SettingsAccess.Settings.sdpiconsize, SettingsAccess.Settings.d3piconsize}
+            Dim Styles As String() = {My.Resources.TRANSPARENT, My.Resources.BLACK, My.Resources.WHITEALPHA}
+            Dim Sizes As Size() = {My.Settings.hdpiconsize, My.Settings.sdpiconsize, My.Settings.d3piconsize}
             For index As Integer = 0 To Styles.Length - 1
-                For Each kind As String In New String() {AppResources.NAMETYPE, ""}
+                For Each kind As String In New String() {My.Resources.NAMETYPE, ""}
                     Dim Check As Control = Me.Controls.Find("P_" & New String() {"HD", "SD", "3D"}(index) & If(kind = "", "Reference", "Name") & "Check", True)(0)
                     Dim PiconFile As String = ChannelPiconFile(Styles(index), kind)
                     If Not IO.File.Exists(PiconFile) Then
-                        CType(Check, PictureBox).Image = AppResources.None
+                        CType(Check, PictureBox).Image = My.Resources.None
                     Else
                         Using Picon As Image = LoadImageFromFile(PiconFile)
-                            CType(Check, PictureBox).Image = If(Picon.Size = Sizes(index), AppResources.Check, AppResources._Error)
+                            CType(Check, PictureBox).Image = If(Picon.Size = Sizes(index), My.Resources.Check, My.Resources._Error)
                         End Using
                     End If
                 Next
             Next
-            UpdatePiconDisplay(SettingsAccess.Settings.mainpiconstyle, AppResources.NAMETYPE, S_Name)
-            UpdatePiconDisplay(SettingsAccess.Settings.mainpiconstyle, "", S_Reference)
+            UpdatePiconDisplay(My.Settings.mainpiconstyle, My.Resources.NAMETYPE, S_Name)
+            UpdatePiconDisplay(My.Settings.mainpiconstyle, "", S_Reference)
         Catch ex As Exception
             WriteErrorLog("RefreshPiconSizes", ex.ToString)
         End Try
@@ -140,10 +138,10 @@ Partial Public Class FormMain
                 SymlinkBindData.AddNew()
                 SymlinkBindData.Current("pźɲͤ") = kind
                 SymlinkBindData.Current("vŰɺͮѤ") = style
-                SymlinkBindData.Current("jŢɯͤ") = Target.Replace(SettingsAccess.Settings.piconpath, "")
-                SymlinkBindData.Current("qŧɧ") = source.Replace(SettingsAccess.Settings.piconpath, "")
+                SymlinkBindData.Current("jŢɯͤ") = Target.Replace(My.Settings.piconpath, "")
+                SymlinkBindData.Current("qŧɧ") = source.Replace(My.Settings.piconpath, "")
                 SymlinkBindData.EndEdit()
-                SymlinkData.WriteXml(SettingsAccess.Settings.piconpath & "\symlink.xml")
+                SymlinkData.WriteXml(My.Settings.piconpath & "\symlink.xml")
             End If
             RefreshPiconSizes()
         Catch ex As Exception
@@ -155,7 +153,7 @@ Partial Public Class FormMain
     ''' <summary>Deletes the channel's picon of a style and kind.</summary>
     Public Sub RemovePicture(ByVal item As String, ByVal style As String, ByVal kind As String)
         Try
-            Dim Target As String = IO.Path.Combine(SettingsAccess.Settings.piconpath, style, kind, item & ".png")
+            Dim Target As String = IO.Path.Combine(My.Settings.piconpath, style, kind, item & ".png")
             If IO.File.Exists(Target) Then IO.File.Delete(Target)
             RefreshPiconSizes()
         Catch ex As Exception
@@ -167,7 +165,7 @@ Partial Public Class FormMain
     Public Sub ProcessPiconFile(ByVal style As String, ByVal kind As String)
         Try
             Dim Source As String = ChannelPiconFile(style, kind)
-            Dim Target As String = ChannelPiconFile(style, If(kind = AppResources.NAMETYPE, "", AppResources.NAMETYPE))
+            Dim Target As String = ChannelPiconFile(style, If(kind = My.Resources.NAMETYPE, "", My.Resources.NAMETYPE))
             If IO.File.Exists(Source) Then
                 IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(Target))
                 IO.File.Copy(Source, Target, True)
@@ -186,16 +184,16 @@ Partial Public Class FormMain
                 Dim EditBoxID As Integer = CInt(TB_ServiceID.Text) : NewReference = S_Reference
                 Select Case kind
                     Case g.x(1103)
-                        Dim OldPicon As String = SettingsAccess.Settings.piconpath & g.x(1107) & style & g.x(1119) & System.Text.RegularExpressions.Regex.Replace(S_Name, g.x(1108), SettingsAccess.Settings.replacechar) & g.x(1109)
-                        Dim NewPicon As String = SettingsAccess.Settings.piconpath & g.x(1107) & style & g.x(1119) & System.Text.RegularExpressions.Regex.Replace(TB_Name.Text, g.x(1108), SettingsAccess.Settings.replacechar) & g.x(1109)
+                        Dim OldPicon As String = My.Settings.piconpath & g.x(1107) & style & g.x(1119) & System.Text.RegularExpressions.Regex.Replace(S_Name, g.x(1108), My.Settings.replacechar) & g.x(1109)
+                        Dim NewPicon As String = My.Settings.piconpath & g.x(1107) & style & g.x(1119) & System.Text.RegularExpressions.Regex.Replace(TB_Name.Text, g.x(1108), My.Settings.replacechar) & g.x(1109)
                         If OldPicon <> NewPicon Then
                             If IO.File.Exists(OldPicon) Then IO.File.Copy(OldPicon, NewPicon, True) : IO.File.Delete(OldPicon)
                         End If
                     Case g.x(1118)
-                        Dim OldPicon As String = SettingsAccess.Settings.piconpath & g.x(1107) & style & g.x(1112) & TB_Reference.Text & g.x(1109)
+                        Dim OldPicon As String = My.Settings.piconpath & g.x(1107) & style & g.x(1112) & TB_Reference.Text & g.x(1109)
                         NewReference = S_ServiceType & g.x(1149) & EditBoxID & g.x(1149) & S_TransponderID & g.x(1149) & S_NetworkID & g.x(1149) & LongToHex(CLng(S_Namespace))
                         NewReference = BuildReferenceKey(NewReference.Split(":"c))
-                        Dim NewPicon As String = SettingsAccess.Settings.piconpath & g.x(1107) & style & g.x(1112) & NewReference & g.x(1109)
+                        Dim NewPicon As String = My.Settings.piconpath & g.x(1107) & style & g.x(1112) & NewReference & g.x(1109)
                         If OldPicon <> NewPicon Then
                             If IO.File.Exists(OldPicon) Then IO.File.Copy(OldPicon, NewPicon, True) : IO.File.Delete(OldPicon)
                         End If
@@ -211,7 +209,7 @@ Partial Public Class FormMain
     Public Function ComputeFileMd5(ByVal path As String) As String
         Dim Hash As String
         Try
-            Dim ServiceBin As Byte() = AppServices.Computer.FileSystem.ReadAllBytes(path)
+            Dim ServiceBin As Byte() = My.Computer.FileSystem.ReadAllBytes(path)
             Dim Prov As New MD5CryptoServiceProvider()
             Prov.ComputeHash(ServiceBin)
             Hash = BitConverter.ToString(Prov.Hash).Replace(g.x(1123), g.x(1112)).ToLower
@@ -246,11 +244,11 @@ Partial Public Class FormMain
 
     Public Sub CleanOldServiceFolders()
         Try
-            If SettingsAccess.Settings.lastsourcefile <> g.x(1112) Then
-                For Each folder As String In IO.Directory.GetDirectories(SettingsAccess.Settings.servicepath)
-                    If IO.Path.GetFileNameWithoutExtension(folder) = ComputeFileMd5(SettingsAccess.Settings.lastsourcefile) Then Continue For
+            If My.Settings.lastsourcefile <> g.x(1112) Then
+                For Each folder As String In IO.Directory.GetDirectories(My.Settings.servicepath)
+                    If IO.Path.GetFileNameWithoutExtension(folder) = ComputeFileMd5(My.Settings.lastsourcefile) Then Continue For
                     Select Case (Now.Date - IO.File.GetLastAccessTime(folder).Date).Days
-                        Case Is < SettingsAccess.Settings.listdelete
+                        Case Is < My.Settings.listdelete
                         Case Else : IO.Directory.Delete(folder, True)
                     End Select
                 Next
@@ -265,30 +263,30 @@ Partial Public Class FormMain
         Try
             Dim FTP As New FtpClient : Application.DoEvents()
             LoadNetworkProfile(profile) : FTP.PassiveMode = Mode
-            FTP.Connect(SettingsAccess.Settings.ftptimeout, HostAddress, Port)
-            FTP.Login(SettingsAccess.Settings.ftptimeout, UserName, Password)
+            FTP.Connect(My.Settings.ftptimeout, HostAddress, Port)
+            FTP.Login(My.Settings.ftptimeout, UserName, Password)
             If FTP.IsConnected Then
                 Dim TempFile As String = IO.Path.GetTempFileName()
                 Select Case BoxType
                     Case g.x(1129) : Servicefile = g.x(1112)
                     Case g.x(1130) : Servicefile = g.x(1112)
                 End Select
-                FTP.DownloadImageFile(SettingsAccess.Settings.ftptimeout, TempFile, ServicePath & Servicefile)
-                Dim TargetData As String = SettingsAccess.Settings.servicepath & g.x(1107) & ComputeFileMd5(TempFile) & g.x(1107)
+                FTP.DownloadImageFile(My.Settings.ftptimeout, TempFile, ServicePath & Servicefile)
+                Dim TargetData As String = My.Settings.servicepath & g.x(1107) & ComputeFileMd5(TempFile) & g.x(1107)
                 If IO.Directory.Exists(TargetData) = False Then
                     IO.Directory.CreateDirectory(TargetData) : IO.File.Move(TempFile, TargetData & Servicefile) : IO.File.Delete(TempFile)
-                    For Each entry As FtpFileEntry In FTP.GetSubContent(SettingsAccess.Settings.ftptimeout, BouquetPath)
-                        If (entry.Name.Contains(g.x(1132)) Or entry.Name.Contains(g.x(1131))) AndAlso IsInsideFolder(TargetData, TargetData & entry.Name) Then FTP.DownloadImageFile(SettingsAccess.Settings.ftptimeout, TargetData & entry.Name, BouquetPath & entry.Name)
+                    For Each entry As FtpFileEntry In FTP.GetSubContent(My.Settings.ftptimeout, BouquetPath)
+                        If (entry.Name.Contains(g.x(1132)) Or entry.Name.Contains(g.x(1131))) AndAlso IsInsideFolder(TargetData, TargetData & entry.Name) Then FTP.DownloadImageFile(My.Settings.ftptimeout, TargetData & entry.Name, BouquetPath & entry.Name)
                     Next
                 Else
                     IO.File.Delete(TempFile)
                 End If 'directory exist
-                SettingsAccess.Settings.lastsourcefile = TargetData & Servicefile
-                SettingsAccess.Settings.lastprofil = ProfilName : OpenProfile(SettingsAccess.Settings.lastsourcefile, False) : Text = g.x(1128) & ProfilName
-                FTP.Close(SettingsAccess.Settings.ftptimeout)
+                My.Settings.lastsourcefile = TargetData & Servicefile
+                My.Settings.lastprofil = ProfilName : OpenProfile(My.Settings.lastsourcefile, False) : Text = g.x(1128) & ProfilName
+                FTP.Close(My.Settings.ftptimeout)
             End If
         Catch ex As Exception
-            ST_Status.Text = Language.GetString(g.x(1133)).Replace(g.x(1134), SettingsAccess.Settings.lastprofil)
+            ST_Status.Text = Language.GetString(g.x(1133)).Replace(g.x(1134), My.Settings.lastprofil)
             WriteErrorLog(g.x(1105), ex.ToString)
             MsgBox(Language.GetString(g.x(1122)), MsgBoxStyle.Critical, Language.GetString(g.x(1121)))
         End Try

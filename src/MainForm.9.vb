@@ -317,7 +317,7 @@ Partial Public Class FormMain
             With OpenItem
                 .Name = "OPT_#" & i.ToString
                 .Text = profilitem(0)
-                .Image = Imaging.Cache.AppResources.Box
+                .Image = My.Resources.Box
             End With
             If MI_Open.DropDownItems.Contains(OpenItem) = False Then
                 MI_Open.DropDownItems.Add(OpenItem)
@@ -328,7 +328,7 @@ Partial Public Class FormMain
             With ExportItem
                 .Name = "OPT_#" & i.ToString
                 .Text = profilitem(0)
-                .Image = Imaging.Cache.AppResources.Box
+                .Image = My.Resources.Box
             End With
             If MI_ExportPicons.DropDownItems.Contains(ExportItem) = False Then
                 MI_ExportPicons.DropDownItems.Add(ExportItem)
@@ -339,7 +339,7 @@ Partial Public Class FormMain
             With ImportItem
                 .Name = "OPT_#" & i.ToString
                 .Text = profilitem(0)
-                .Image = Imaging.Cache.AppResources.Box
+                .Image = My.Resources.Box
             End With
             If MI_ImportPicons.DropDownItems.Contains(ImportItem) = False Then
                 MI_ImportPicons.DropDownItems.Add(ImportItem)
@@ -350,7 +350,7 @@ Partial Public Class FormMain
             With SaveAsItem
                 .Name = "OPT_#" & i.ToString
                 .Text = profilitem(0)
-                .Image = Imaging.Cache.AppResources.Box
+                .Image = My.Resources.Box
             End With
             If MI_SaveAs.DropDownItems.Contains(SaveAsItem) = False Then
                 MI_SaveAs.DropDownItems.Add(SaveAsItem)
@@ -376,11 +376,11 @@ Partial Public Class FormMain
         P_LinkName.Location = New Point(0, P_PiconName.Height - 16)
 
         If File.Exists(My.Settings.piconpath & "\symlink.xml") Then
-            SymlinkData.ReadXmlSchema(New System.IO.StringReader(Imaging.Cache.AppResources.symlinkschema))
+            SymlinkData.ReadXmlSchema(New System.IO.StringReader(My.Resources.symlinkschema))
             SymlinkData.ReadXml(My.Settings.piconpath & "\symlink.xml")
             SymlinkBindData.DataSource = SymlinkData.Tables(0)
         Else
-            SymlinkData.ReadXmlSchema(New System.IO.StringReader(Imaging.Cache.AppResources.symlinkschema))
+            SymlinkData.ReadXmlSchema(New System.IO.StringReader(My.Resources.symlinkschema))
             SymlinkBindData.DataSource = SymlinkData.Tables(0)
         End If
 

@@ -261,7 +261,7 @@ Partial Class FormMain
         Me.CM_Tray.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.CM_Tray.Size = New System.Drawing.Size(146, 76)
         'CM_Show
-        Me.CM_Show.Image = Global.App.Imaging.Cache.AppResources.Hide
+        Me.CM_Show.Image = Global.App.My.Resources.Hide
         Me.CM_Show.Name = "CM_Show"
         Me.CM_Show.Size = New System.Drawing.Size(145, 22)
         Me.CM_Show.Text = "Show Manager"
@@ -274,7 +274,7 @@ Partial Class FormMain
         Me.CM_Seperator.Name = "CM_Seperator"
         Me.CM_Seperator.Size = New System.Drawing.Size(142, 6)
         'CM_Close
-        Me.CM_Close.Image = Global.App.Imaging.Cache.AppResources.Close
+        Me.CM_Close.Image = Global.App.My.Resources.Close
         Me.CM_Close.Name = "CM_Close"
         Me.CM_Close.Size = New System.Drawing.Size(145, 22)
         Me.CM_Close.Text = "Close Manager"
@@ -410,7 +410,7 @@ Partial Class FormMain
         Me.TP_Service.UseVisualStyleBackColor = True
         'P_SubChannel
         Me.P_SubChannel.BackColor = System.Drawing.Color.Transparent
-        Me.P_SubChannel.Image = Global.App.Imaging.Cache.AppResources.SubBitmap
+        Me.P_SubChannel.Image = Global.App.My.Resources.SubBitmap
         Me.P_SubChannel.Location = New System.Drawing.Point(143, 96)
         Me.P_SubChannel.Name = "P_SubChannel"
         Me.P_SubChannel.Size = New System.Drawing.Size(16, 16)
@@ -672,30 +672,30 @@ Partial Class FormMain
         Me.MI_File.Text = "File"
         'MI_Open
         Me.MI_Open.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MI_OpenLocal})
-        Me.MI_Open.Image = Global.App.Imaging.Cache.AppResources.Open
+        Me.MI_Open.Image = Global.App.My.Resources.Open
         Me.MI_Open.Name = "MI_Open"
         Me.MI_Open.Size = New System.Drawing.Size(166, 22)
         Me.MI_Open.Text = "Open List"
         'MI_OpenLocal
-        Me.MI_OpenLocal.Image = Global.App.Imaging.Cache.AppResources.Local
+        Me.MI_OpenLocal.Image = Global.App.My.Resources.Local
         Me.MI_OpenLocal.Name = "MI_OpenLocal"
         Me.MI_OpenLocal.Size = New System.Drawing.Size(102, 22)
         Me.MI_OpenLocal.Text = "Local"
         'MI_Save
         Me.MI_Save.Enabled = False
-        Me.MI_Save.Image = Global.App.Imaging.Cache.AppResources.Save
+        Me.MI_Save.Image = Global.App.My.Resources.Save
         Me.MI_Save.Name = "MI_Save"
         Me.MI_Save.Size = New System.Drawing.Size(166, 22)
         Me.MI_Save.Text = "Save List"
         'MI_SaveAs
         Me.MI_SaveAs.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MI_SaveAsLocal})
         Me.MI_SaveAs.Enabled = False
-        Me.MI_SaveAs.Image = Global.App.Imaging.Cache.AppResources.SaveAs
+        Me.MI_SaveAs.Image = Global.App.My.Resources.SaveAs
         Me.MI_SaveAs.Name = "MI_SaveAs"
         Me.MI_SaveAs.Size = New System.Drawing.Size(166, 22)
         Me.MI_SaveAs.Text = "Save Copy As..."
         'MI_SaveAsLocal
-        Me.MI_SaveAsLocal.Image = Global.App.Imaging.Cache.AppResources.Local
+        Me.MI_SaveAsLocal.Image = Global.App.My.Resources.Local
         Me.MI_SaveAsLocal.Name = "MI_SaveAsLocal"
         Me.MI_SaveAsLocal.Size = New System.Drawing.Size(102, 22)
         Me.MI_SaveAsLocal.Text = "Local"
@@ -706,22 +706,22 @@ Partial Class FormMain
         Me.MI_Options.Size = New System.Drawing.Size(166, 22)
         Me.MI_Options.Text = "Options"
         'MI_SettingEdit
-        Me.MI_SettingEdit.Image = Global.App.Imaging.Cache.AppResources.OptionsEdit
+        Me.MI_SettingEdit.Image = Global.App.My.Resources.OptionsEdit
         Me.MI_SettingEdit.Name = "MI_SettingEdit"
         Me.MI_SettingEdit.Size = New System.Drawing.Size(136, 22)
         Me.MI_SettingEdit.Text = "Settings"
         'MI_SettingImport
-        Me.MI_SettingImport.Image = Global.App.Imaging.Cache.AppResources.OptionsImport
+        Me.MI_SettingImport.Image = Global.App.My.Resources.OptionsImport
         Me.MI_SettingImport.Name = "MI_SettingImport"
         Me.MI_SettingImport.Size = New System.Drawing.Size(136, 22)
         Me.MI_SettingImport.Text = "Import"
         'MI_SettingExport
-        Me.MI_SettingExport.Image = Global.App.Imaging.Cache.AppResources.OptionsExport
+        Me.MI_SettingExport.Image = Global.App.My.Resources.OptionsExport
         Me.MI_SettingExport.Name = "MI_SettingExport"
         Me.MI_SettingExport.Size = New System.Drawing.Size(136, 22)
         Me.MI_SettingExport.Text = "Export"
         'MI_SettingDelete
-        Me.MI_SettingDelete.Image = Global.App.Imaging.Cache.AppResources.OptionsDelete
+        Me.MI_SettingDelete.Image = Global.App.My.Resources.OptionsDelete
         Me.MI_SettingDelete.Name = "MI_SettingDelete"
         Me.MI_SettingDelete.Size = New System.Drawing.Size(136, 22)
         Me.MI_SettingDelete.Text = "Delete"
@@ -729,7 +729,7 @@ Partial Class FormMain
         Me.MI_Seperator.Name = "MI_Seperator"
         Me.MI_Seperator.Size = New System.Drawing.Size(163, 6)
         'MI_Close
-        Me.MI_Close.Image = Global.App.Imaging.Cache.AppResources.Close
+        Me.MI_Close.Image = Global.App.My.Resources.Close
         Me.MI_Close.Name = "MI_Close"
         Me.MI_Close.Size = New System.Drawing.Size(166, 22)
         Me.MI_Close.Text = "Close"
@@ -741,92 +741,92 @@ Partial Class FormMain
         Me.MI_Functions.Text = "Functions"
         'MI_Symlinks
         Me.MI_Symlinks.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MI_CheckSymlinks})
-        Me.MI_Symlinks.Image = Global.App.Imaging.Cache.AppResources.Symlink
+        Me.MI_Symlinks.Image = Global.App.My.Resources.Symlink
         Me.MI_Symlinks.Name = "MI_Symlinks"
         Me.MI_Symlinks.Size = New System.Drawing.Size(161, 22)
         Me.MI_Symlinks.Text = "Symlinks"
         'MI_CheckSymlinks
-        Me.MI_CheckSymlinks.Image = Global.App.Imaging.Cache.AppResources.Check
+        Me.MI_CheckSymlinks.Image = Global.App.My.Resources.Check
         Me.MI_CheckSymlinks.Name = "MI_CheckSymlinks"
         Me.MI_CheckSymlinks.Size = New System.Drawing.Size(183, 22)
         Me.MI_CheckSymlinks.Text = "Check existing symlinks"
         'MI_Picons
         Me.MI_Picons.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MI_CheckPicons, Me.MI_CreatePicons, Me.MI_ConvertPicons, Me.MI_ClearPicons, Me.MI_ImportPicons, Me.MI_ExportPicons})
-        Me.MI_Picons.Image = Global.App.Imaging.Cache.AppResources.Images
+        Me.MI_Picons.Image = Global.App.My.Resources.Images
         Me.MI_Picons.Name = "MI_Picons"
         Me.MI_Picons.Size = New System.Drawing.Size(161, 22)
         Me.MI_Picons.Text = "Picons"
         'MI_CheckPicons
-        Me.MI_CheckPicons.Image = Global.App.Imaging.Cache.AppResources.Check
+        Me.MI_CheckPicons.Image = Global.App.My.Resources.Check
         Me.MI_CheckPicons.Name = "MI_CheckPicons"
         Me.MI_CheckPicons.Size = New System.Drawing.Size(178, 22)
         Me.MI_CheckPicons.Text = "Check available picons"
         'MI_CreatePicons
-        Me.MI_CreatePicons.Image = Global.App.Imaging.Cache.AppResources.Create
+        Me.MI_CreatePicons.Image = Global.App.My.Resources.Create
         Me.MI_CreatePicons.Name = "MI_CreatePicons"
         Me.MI_CreatePicons.Size = New System.Drawing.Size(178, 22)
         Me.MI_CreatePicons.Text = "Create missing picons"
         'MI_ConvertPicons
-        Me.MI_ConvertPicons.Image = Global.App.Imaging.Cache.AppResources.Convert
+        Me.MI_ConvertPicons.Image = Global.App.My.Resources.Convert
         Me.MI_ConvertPicons.Name = "MI_ConvertPicons"
         Me.MI_ConvertPicons.Size = New System.Drawing.Size(178, 22)
         Me.MI_ConvertPicons.Text = "Convert"
         'MI_ClearPicons
         Me.MI_ClearPicons.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MI_CheckUnusedPicons, Me.MI_RestoreUnusedPicons, Me.MI_DeleteUnusedPicons})
-        Me.MI_ClearPicons.Image = Global.App.Imaging.Cache.AppResources.Check2
+        Me.MI_ClearPicons.Image = Global.App.My.Resources.Check2
         Me.MI_ClearPicons.Name = "MI_ClearPicons"
         Me.MI_ClearPicons.Size = New System.Drawing.Size(178, 22)
         Me.MI_ClearPicons.Text = "Clear unused picons"
         'MI_CheckUnusedPicons
-        Me.MI_CheckUnusedPicons.Image = Global.App.Imaging.Cache.AppResources.PiconExport
+        Me.MI_CheckUnusedPicons.Image = Global.App.My.Resources.PiconExport
         Me.MI_CheckUnusedPicons.Name = "MI_CheckUnusedPicons"
         Me.MI_CheckUnusedPicons.Size = New System.Drawing.Size(162, 22)
         Me.MI_CheckUnusedPicons.Text = "Check unused picons"
         'MI_RestoreUnusedPicons
-        Me.MI_RestoreUnusedPicons.Image = Global.App.Imaging.Cache.AppResources.PiconImport
+        Me.MI_RestoreUnusedPicons.Image = Global.App.My.Resources.PiconImport
         Me.MI_RestoreUnusedPicons.Name = "MI_RestoreUnusedPicons"
         Me.MI_RestoreUnusedPicons.Size = New System.Drawing.Size(162, 22)
         Me.MI_RestoreUnusedPicons.Text = "Restore used picons"
         'MI_DeleteUnusedPicons
-        Me.MI_DeleteUnusedPicons.Image = Global.App.Imaging.Cache.AppResources.Image_Delete
+        Me.MI_DeleteUnusedPicons.Image = Global.App.My.Resources.Image_Delete
         Me.MI_DeleteUnusedPicons.Name = "MI_DeleteUnusedPicons"
         Me.MI_DeleteUnusedPicons.Size = New System.Drawing.Size(162, 22)
         Me.MI_DeleteUnusedPicons.Text = "Delete unused picons"
         'MI_ImportPicons
         Me.MI_ImportPicons.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MI_ImportLocal})
-        Me.MI_ImportPicons.Image = Global.App.Imaging.Cache.AppResources.Export
+        Me.MI_ImportPicons.Image = Global.App.My.Resources.Export
         Me.MI_ImportPicons.Name = "MI_ImportPicons"
         Me.MI_ImportPicons.Size = New System.Drawing.Size(178, 22)
         Me.MI_ImportPicons.Text = "Import from"
         'MI_ImportLocal
-        Me.MI_ImportLocal.Image = Global.App.Imaging.Cache.AppResources.Local
+        Me.MI_ImportLocal.Image = Global.App.My.Resources.Local
         Me.MI_ImportLocal.Name = "MI_ImportLocal"
         Me.MI_ImportLocal.Size = New System.Drawing.Size(102, 22)
         Me.MI_ImportLocal.Text = "Local"
         'MI_ExportPicons
         Me.MI_ExportPicons.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MI_ExportLocal})
-        Me.MI_ExportPicons.Image = Global.App.Imaging.Cache.AppResources.Import
+        Me.MI_ExportPicons.Image = Global.App.My.Resources.Import
         Me.MI_ExportPicons.Name = "MI_ExportPicons"
         Me.MI_ExportPicons.Size = New System.Drawing.Size(178, 22)
         Me.MI_ExportPicons.Text = "Export to"
         'MI_ExportLocal
-        Me.MI_ExportLocal.Image = Global.App.Imaging.Cache.AppResources.Local
+        Me.MI_ExportLocal.Image = Global.App.My.Resources.Local
         Me.MI_ExportLocal.Name = "MI_ExportLocal"
         Me.MI_ExportLocal.Size = New System.Drawing.Size(102, 22)
         Me.MI_ExportLocal.Text = "Local"
         'MI_ServiceBouquet
         Me.MI_ServiceBouquet.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MI_BouquetSort, Me.MI_FormatChange})
-        Me.MI_ServiceBouquet.Image = Global.App.Imaging.Cache.AppResources.Service
+        Me.MI_ServiceBouquet.Image = Global.App.My.Resources.Service
         Me.MI_ServiceBouquet.Name = "MI_ServiceBouquet"
         Me.MI_ServiceBouquet.Size = New System.Drawing.Size(161, 22)
         Me.MI_ServiceBouquet.Text = "Service and Bouquet"
         'MI_BouquetSort
-        Me.MI_BouquetSort.Image = Global.App.Imaging.Cache.AppResources.Sort
+        Me.MI_BouquetSort.Image = Global.App.My.Resources.Sort
         Me.MI_BouquetSort.Name = "MI_BouquetSort"
         Me.MI_BouquetSort.Size = New System.Drawing.Size(169, 22)
         Me.MI_BouquetSort.Text = "Bouquet sort"
         'MI_FormatChange
-        Me.MI_FormatChange.Image = Global.App.Imaging.Cache.AppResources.Format
+        Me.MI_FormatChange.Image = Global.App.My.Resources.Format
         Me.MI_FormatChange.Name = "MI_FormatChange"
         Me.MI_FormatChange.Size = New System.Drawing.Size(169, 22)
         Me.MI_FormatChange.Text = "Service format change"
@@ -836,7 +836,7 @@ Partial Class FormMain
         Me.MI_Help.Size = New System.Drawing.Size(44, 20)
         Me.MI_Help.Text = "Help"
         'MI_About
-        Me.MI_About.Image = Global.App.Imaging.Cache.AppResources.Information
+        Me.MI_About.Image = Global.App.My.Resources.Information
         Me.MI_About.Name = "MI_About"
         Me.MI_About.Size = New System.Drawing.Size(95, 22)
         Me.MI_About.Text = "About"
@@ -973,17 +973,17 @@ Partial Class FormMain
         Me.CM_Picons.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.CM_Picons.Size = New System.Drawing.Size(168, 70)
         'MI_Add
-        Me.MI_Add.Image = Global.App.Imaging.Cache.AppResources.Add
+        Me.MI_Add.Image = Global.App.My.Resources.Add
         Me.MI_Add.Name = "MI_Add"
         Me.MI_Add.Size = New System.Drawing.Size(167, 22)
         Me.MI_Add.Text = "Add picon source"
         'MI_AddLink
-        Me.MI_AddLink.Image = Global.App.Imaging.Cache.AppResources.Add
+        Me.MI_AddLink.Image = Global.App.My.Resources.Add
         Me.MI_AddLink.Name = "MI_AddLink"
         Me.MI_AddLink.Size = New System.Drawing.Size(167, 22)
         Me.MI_AddLink.Text = "Add link"
         'MI_Delete
-        Me.MI_Delete.Image = Global.App.Imaging.Cache.AppResources._Error
+        Me.MI_Delete.Image = Global.App.My.Resources._Error
         Me.MI_Delete.Name = "MI_Delete"
         Me.MI_Delete.Size = New System.Drawing.Size(167, 22)
         Me.MI_Delete.Text = "Delete picon"
@@ -991,7 +991,7 @@ Partial Class FormMain
         Me.F_Import.ShowNewFolderButton = False
         'P_LinkName
         Me.P_LinkName.BackColor = System.Drawing.Color.Transparent
-        Me.P_LinkName.Image = Global.App.Imaging.Cache.AppResources.Link
+        Me.P_LinkName.Image = Global.App.My.Resources.Link
         Me.P_LinkName.Location = New System.Drawing.Point(217, 98)
         Me.P_LinkName.Name = "P_LinkName"
         Me.P_LinkName.Size = New System.Drawing.Size(16, 16)
@@ -1000,7 +1000,7 @@ Partial Class FormMain
         Me.P_LinkName.TabStop = False
         'P_LinkReference
         Me.P_LinkReference.BackColor = System.Drawing.Color.Transparent
-        Me.P_LinkReference.Image = Global.App.Imaging.Cache.AppResources.Link
+        Me.P_LinkReference.Image = Global.App.My.Resources.Link
         Me.P_LinkReference.Location = New System.Drawing.Point(357, 98)
         Me.P_LinkReference.Name = "P_LinkReference"
         Me.P_LinkReference.Size = New System.Drawing.Size(16, 16)

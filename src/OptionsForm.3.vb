@@ -1,6 +1,5 @@
 Option Strict On
 Option Explicit On
-Imports App.Configuration
 
 Partial Public Class FormOptions
     Inherits System.Windows.Forms.Form
@@ -16,45 +15,45 @@ Partial Public Class FormOptions
     Public Sub LoadSettings()
         Try
             '#Region "Profile"
-            LoadNetworkProfile(SettingsAccess.Settings.profile)
-            For i As Integer = 0 To SettingsAccess.Settings.networkprofiles.Count - 1
-                Dim networkprofile As String = SettingsAccess.Settings.networkprofiles(i)
+            LoadNetworkProfile(My.Settings.profile)
+            For i As Integer = 0 To My.Settings.networkprofiles.Count - 1
+                Dim networkprofile As String = My.Settings.networkprofiles(i)
                 Dim profileparts As String() = networkprofile.Split(New Char() {","c})
                 If Not C_Profil.Items.Contains(profileparts(0)) Then
                     C_Profil.Items.Add(profileparts(0))
                 End If
             Next
-            C_Profil.SelectedIndex = C_Profil.FindString(SettingsAccess.Settings.profile)
-            TB_ListDelete.Text = CStr(SettingsAccess.Settings.listdelete)
-            If SettingsAccess.Settings.formeffect = True Then
+            C_Profil.SelectedIndex = C_Profil.FindString(My.Settings.profile)
+            TB_ListDelete.Text = CStr(My.Settings.listdelete)
+            If My.Settings.formeffect = True Then
                 CB_FormEffects.Checked = True
             Else
                 CB_FormEffects.Checked = False
             End If
-            If SettingsAccess.Settings.autoload = True Then
+            If My.Settings.autoload = True Then
                 CB_AutoLoad.Checked = True
             Else
                 CB_AutoLoad.Checked = False
             End If
-            If SettingsAccess.Settings.telnetlogin = True Then
+            If My.Settings.telnetlogin = True Then
                 CB_TelnetUser.Checked = True
                 TB_TelnetUser.Enabled = True
             Else
                 CB_TelnetUser.Checked = False
                 TB_TelnetUser.Enabled = False
             End If
-            If SettingsAccess.Settings.telnetlogin2 = True Then
+            If My.Settings.telnetlogin2 = True Then
                 CB_TelnetPassword.Checked = True
                 TB_TelnetPassword.Enabled = True
             Else
                 CB_TelnetPassword.Checked = False
                 TB_TelnetPassword.Enabled = False
             End If
-            TB_TelnetUser.Text = SettingsAccess.Settings.telnetuser
-            TB_TelnetPassword.Text = SettingsAccess.Settings.telnetpassword
-            TB_TelnetPort.Text = CStr(SettingsAccess.Settings.telnetport)
-            TB_LoginDelay.Text = CStr(SettingsAccess.Settings.telnetconnect)
-            TB_CommandDelay.Text = CStr(SettingsAccess.Settings.telnetcommand)
+            TB_TelnetUser.Text = My.Settings.telnetuser
+            TB_TelnetPassword.Text = My.Settings.telnetpassword
+            TB_TelnetPort.Text = CStr(My.Settings.telnetport)
+            TB_LoginDelay.Text = CStr(My.Settings.telnetconnect)
+            TB_CommandDelay.Text = CStr(My.Settings.telnetcommand)
 
             C_BoxTypeSoftware.SelectedIndex = C_BoxTypeSoftware.FindString(BoxTypeSoftware)
             Select Case BoxType
@@ -83,21 +82,21 @@ Partial Public Class FormOptions
                     C_PiconsType.SelectedIndex = C_PiconsType.FindString(Language.GetString(StringDecoder.agl("JŰɫͧѳ")))
             End Select
 
-            Select Case SettingsAccess.Settings.mainservice
+            Select Case My.Settings.mainservice
                 Case StringDecoder.agl("Gİ")
                     C_MainService.SelectedIndex = C_MainService.FindString(Language.GetString(StringDecoder.agl("Gİ")))
                 Case StringDecoder.agl("Gĳ")
                     C_MainService.SelectedIndex = C_MainService.FindString(Language.GetString(StringDecoder.agl("Gĳ")))
             End Select
 
-            Select Case SettingsAccess.Settings.showtype
+            Select Case My.Settings.showtype
                 Case "int"
                     C_ShowType.SelectedIndex = C_ShowType.FindString(Language.GetString("SID"))
                 Case "hex"
                     C_ShowType.SelectedIndex = C_ShowType.FindString(Language.GetString("hex"))
             End Select
 
-            Select Case SettingsAccess.Settings.sorting
+            Select Case My.Settings.sorting
                 Case StringDecoder.agl("JŬɬͤ")
                     C_Sorting.SelectedIndex = C_Sorting.FindString(Language.GetString(StringDecoder.agl("JŬɬͤ")))
                 Case "dm7025"
@@ -106,7 +105,7 @@ Partial Public Class FormOptions
                     C_Sorting.SelectedIndex = C_Sorting.FindString(Language.GetString("dreambox"))
             End Select
 
-            If SettingsAccess.Settings.firststart = True Then
+            If My.Settings.firststart = True Then
                 TB_ServicePath.Text = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Picons"
                 If System.IO.Directory.Exists(TB_ServicePath.Text) Then
                     Dim deleteservicepaths As String() = System.IO.Directory.GetDirectories(TB_ServicePath.Text)
@@ -115,10 +114,10 @@ Partial Public Class FormOptions
                     Next
                 End If
             Else
-                TB_ServicePath.Text = SettingsAccess.Settings.servicepath
+                TB_ServicePath.Text = My.Settings.servicepath
             End If
 
-            If SettingsAccess.Settings.channelfilter = True Then
+            If My.Settings.channelfilter = True Then
                 CB_ServiceFilter.Checked = True
                 LB_ServiceTypes.Enabled = True
                 TB_ServiceTypes.Enabled = True
@@ -127,21 +126,21 @@ Partial Public Class FormOptions
                 LB_ServiceTypes.Enabled = False
                 TB_ServiceTypes.Enabled = False
             End If
-            If CBool(SettingsAccess.Settings.autoreload) = True Then
+            If CBool(My.Settings.autoreload) = True Then
                 CB_AutoReload.Checked = True
             Else
                 CB_AutoReload.Checked = False
             End If
 
-            TB_ServiceTypes.Text = SettingsAccess.Settings.servicetypes
-            Select Case SettingsAccess.Settings.mainpicontype
+            TB_ServiceTypes.Text = My.Settings.servicetypes
+            Select Case My.Settings.mainpicontype
                 Case StringDecoder.agl("JŢɯͤ")
                     C_PiconType.SelectedIndex = C_PiconType.FindString(Language.GetString(StringDecoder.agl("JŢɯͤ")))
                 Case "Name"
                     C_PiconType.SelectedIndex = C_PiconType.FindString(Language.GetString("Name"))
             End Select
 
-            Select Case SettingsAccess.Settings.mainpiconstyle
+            Select Case My.Settings.mainpiconstyle
                 Case StringDecoder.agl("1Ņ")
                     C_PiconStyle.SelectedIndex = C_PiconStyle.FindString(Language.GetString(StringDecoder.agl("1Ņ")))
                 Case StringDecoder.agl("JŅ")
@@ -149,8 +148,8 @@ Partial Public Class FormOptions
                 Case StringDecoder.agl("QŅ")
                     C_PiconStyle.SelectedIndex = C_PiconStyle.FindString(Language.GetString(StringDecoder.agl("QŅ")))
             End Select
-            TB_PiconSize.Text = CStr(SettingsAccess.Settings.piconsize.Width) & StringDecoder.agl(":") & CStr(SettingsAccess.Settings.piconsize.Height)
-            Select Case SettingsAccess.Settings.thumbnailstyle
+            TB_PiconSize.Text = CStr(My.Settings.piconsize.Width) & StringDecoder.agl(":") & CStr(My.Settings.piconsize.Height)
+            Select Case My.Settings.thumbnailstyle
                 Case StringDecoder.agl("1Ņ")
                     C_ThumbnailStyle.SelectedIndex = C_ThumbnailStyle.FindString(Language.GetString(StringDecoder.agl("1Ņ")))
                 Case StringDecoder.agl("JŅ")
@@ -158,37 +157,37 @@ Partial Public Class FormOptions
                 Case StringDecoder.agl("QŅ")
                     C_ThumbnailStyle.SelectedIndex = C_ThumbnailStyle.FindString(Language.GetString(StringDecoder.agl("QŅ")))
             End Select
-            TB_SpecialChar.Text = SettingsAccess.Settings.replacechar
-            TB_ThumbnailSize.Text = CStr(SettingsAccess.Settings.thumbnailsize.Width) & StringDecoder.agl(":") & CStr(SettingsAccess.Settings.thumbnailsize.Height)
-            TB_HDPiconSize.Text = CStr(SettingsAccess.Settings.hdpiconsize.Width) & StringDecoder.agl(":") & CStr(SettingsAccess.Settings.hdpiconsize.Height)
-            TB_SDPiconSize.Text = CStr(SettingsAccess.Settings.sdpiconsize.Width) & StringDecoder.agl(":") & CStr(SettingsAccess.Settings.sdpiconsize.Height)
-            TB_3DPiconSize.Text = CStr(SettingsAccess.Settings.d3piconsize.Width) & StringDecoder.agl(":") & CStr(SettingsAccess.Settings.d3piconsize.Height)
-            If SettingsAccess.Settings.winsymlinks = True Then
+            TB_SpecialChar.Text = My.Settings.replacechar
+            TB_ThumbnailSize.Text = CStr(My.Settings.thumbnailsize.Width) & StringDecoder.agl(":") & CStr(My.Settings.thumbnailsize.Height)
+            TB_HDPiconSize.Text = CStr(My.Settings.hdpiconsize.Width) & StringDecoder.agl(":") & CStr(My.Settings.hdpiconsize.Height)
+            TB_SDPiconSize.Text = CStr(My.Settings.sdpiconsize.Width) & StringDecoder.agl(":") & CStr(My.Settings.sdpiconsize.Height)
+            TB_3DPiconSize.Text = CStr(My.Settings.d3piconsize.Width) & StringDecoder.agl(":") & CStr(My.Settings.d3piconsize.Height)
+            If My.Settings.winsymlinks = True Then
                 CB_Symlinks.Checked = True
             Else
                 CB_Symlinks.Checked = False
             End If
-            If SettingsAccess.Settings.symlinktype = True Then
+            If My.Settings.symlinktype = True Then
                 CB_SymlinksType.Checked = True
             Else
                 CB_SymlinksType.Checked = False
             End If
-            If SettingsAccess.Settings.firststart = True Then
+            If My.Settings.firststart = True Then
                 TB_PiconPath.Text = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Picons"
             Else
-                TB_PiconPath.Text = SettingsAccess.Settings.piconpath
+                TB_PiconPath.Text = My.Settings.piconpath
             End If
 
-            If SettingsAccess.Settings.firststart = True Then
+            If My.Settings.firststart = True Then
                 TB_TemplatePath.Text = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Picons"
             Else
-                TB_TemplatePath.Text = SettingsAccess.Settings.templatepath
+                TB_TemplatePath.Text = My.Settings.templatepath
             End If
 
-            If SettingsAccess.Settings.firststart = True Then
+            If My.Settings.firststart = True Then
                 TB_ExportPath.Text = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Picons"
             Else
-                TB_ExportPath.Text = SettingsAccess.Settings.exportpath
+                TB_ExportPath.Text = My.Settings.exportpath
             End If
             TB_ServicePath.SelectionStart = TB_ServicePath.Text.Length
             TB_PiconPath.SelectionStart = TB_PiconPath.Text.Length
@@ -196,7 +195,7 @@ Partial Public Class FormOptions
             TB_TemplatePath.SelectionStart = TB_TemplatePath.Text.Length
             Exit Try
         Catch ex As Exception
-            AppServices.Forms.FormMain.WriteErrorLog("Masterbox_Error", ex.ToString)
+            My.Forms.FormMain.WriteErrorLog("Masterbox_Error", ex.ToString)
             MsgBox(Language.GetString("Settings_Error_Text"), MsgBoxStyle.Critical, Language.GetString(StringDecoder.agl("@Ŷɱͭѳ")))
         End Try
     End Sub

@@ -3,7 +3,6 @@ Imports System.Security.Cryptography
 Imports System.Text
 Imports System.Reflection
 Imports System.Resources
-Imports App.Configuration
 
 Partial Public Class FormOptions
     Inherits Form
@@ -11,135 +10,135 @@ Partial Public Class FormOptions
 #Region "Save"
     Public Sub ApplySettings()
         Try
-            SettingsAccess.Settings.languagefile = Application.StartupPath & StringDecoder.Decode("") & Path.GetFileName(Languages.Item(C_Language.SelectedIndex))
-            SettingsAccess.Settings.listdelete = TB_ListDelete.Text
+            My.Settings.languagefile = Application.StartupPath & StringDecoder.Decode("") & Path.GetFileName(Languages.Item(C_Language.SelectedIndex))
+            My.Settings.listdelete = TB_ListDelete.Text
             If CB_FormEffects.Checked = True Then
-                SettingsAccess.Settings.formeffect = True
+                My.Settings.formeffect = True
             Else
-                SettingsAccess.Settings.formeffect = False
+                My.Settings.formeffect = False
             End If
             If CB_AutoLoad.Checked = True Then
-                SettingsAccess.Settings.autoload = True
+                My.Settings.autoload = True
             Else
-                SettingsAccess.Settings.autoload = False
+                My.Settings.autoload = False
             End If
             If CB_TelnetUser.Checked = True Then
-                SettingsAccess.Settings.telnetlogin = True
+                My.Settings.telnetlogin = True
             Else
-                SettingsAccess.Settings.telnetlogin = False
+                My.Settings.telnetlogin = False
             End If
             If CB_TelnetPassword.Checked = True Then
-                SettingsAccess.Settings.telnetlogin2 = True
+                My.Settings.telnetlogin2 = True
             Else
-                SettingsAccess.Settings.telnetlogin2 = False
+                My.Settings.telnetlogin2 = False
             End If
-            SettingsAccess.Settings.telnetpassword = TB_TelnetPassword.Text
-            SettingsAccess.Settings.telnetuser = TB_TelnetUser.Text
-            SettingsAccess.Settings.telnetport = TB_TelnetPort.Text
-            SettingsAccess.Settings.telnetconnect = TB_LoginDelay.Text
-            SettingsAccess.Settings.telnetcommand = TB_CommandDelay.Text
+            My.Settings.telnetpassword = TB_TelnetPassword.Text
+            My.Settings.telnetuser = TB_TelnetUser.Text
+            My.Settings.telnetport = TB_TelnetPort.Text
+            My.Settings.telnetconnect = TB_LoginDelay.Text
+            My.Settings.telnetcommand = TB_CommandDelay.Text
 
             SaveNetworkProfile()
 
             Select Case C_MainService.Text
                 Case Language.GetString(StringDecoder.Decode("Gİ"))
-                    SettingsAccess.Settings.mainservice = StringDecoder.Decode("Gİ")
+                    My.Settings.mainservice = StringDecoder.Decode("Gİ")
                 Case Language.GetString(StringDecoder.Decode("Gĳ"))
-                    SettingsAccess.Settings.mainservice = StringDecoder.Decode("Gĳ")
+                    My.Settings.mainservice = StringDecoder.Decode("Gĳ")
             End Select
 
             Select Case C_ShowType.Text
                 Case Language.GetString(StringDecoder.Decode(""))
-                    SettingsAccess.Settings.showtype = StringDecoder.Decode("")
+                    My.Settings.showtype = StringDecoder.Decode("")
                 Case Language.GetString(StringDecoder.Decode(""))
-                    SettingsAccess.Settings.showtype = StringDecoder.Decode("")
+                    My.Settings.showtype = StringDecoder.Decode("")
             End Select
             Select Case C_Sorting.Text
                 Case Language.GetString(StringDecoder.Decode(""))
-                    SettingsAccess.Settings.sorting = StringDecoder.Decode("")
+                    My.Settings.sorting = StringDecoder.Decode("")
                 Case Language.GetString(StringDecoder.Decode(""))
-                    SettingsAccess.Settings.sorting = StringDecoder.Decode("")
+                    My.Settings.sorting = StringDecoder.Decode("")
                 Case Language.GetString(StringDecoder.Decode("JŬɬͤ"))
-                    SettingsAccess.Settings.sorting = StringDecoder.Decode("JŬɬͤ")
+                    My.Settings.sorting = StringDecoder.Decode("JŬɬͤ")
             End Select
 
-            SettingsAccess.Settings.servicepath = TB_ServicePath.Text
-            If Directory.Exists(SettingsAccess.Settings.servicepath) = False Then Directory.CreateDirectory(SettingsAccess.Settings.servicepath)
+            My.Settings.servicepath = TB_ServicePath.Text
+            If Directory.Exists(My.Settings.servicepath) = False Then Directory.CreateDirectory(My.Settings.servicepath)
             If CB_ServiceFilter.Checked = True Then
-                SettingsAccess.Settings.channelfilter = True
+                My.Settings.channelfilter = True
             Else
-                SettingsAccess.Settings.channelfilter = False
+                My.Settings.channelfilter = False
             End If
-            SettingsAccess.Settings.servicetypes = TB_ServiceTypes.Text
+            My.Settings.servicetypes = TB_ServiceTypes.Text
             If CB_AutoReload.Checked = True Then
-                SettingsAccess.Settings.autoreload = True
+                My.Settings.autoreload = True
             Else
-                SettingsAccess.Settings.autoreload = False
+                My.Settings.autoreload = False
             End If
 
             Select Case C_PiconType.Text
                 Case Language.GetString(StringDecoder.Decode("JŢɯͤ"))
-                    SettingsAccess.Settings.mainpicontype = StringDecoder.Decode("JŢɯͤ")
+                    My.Settings.mainpicontype = StringDecoder.Decode("JŢɯͤ")
                 Case Language.GetString(StringDecoder.Decode(""))
-                    SettingsAccess.Settings.mainpicontype = StringDecoder.Decode("")
+                    My.Settings.mainpicontype = StringDecoder.Decode("")
             End Select
 
             Select Case C_PiconStyle.Text
                 Case Language.GetString(StringDecoder.Decode("JŅ"))
-                    SettingsAccess.Settings.mainpiconstyle = StringDecoder.Decode("JŅ")
+                    My.Settings.mainpiconstyle = StringDecoder.Decode("JŅ")
                 Case Language.GetString(StringDecoder.Decode("1Ņ"))
-                    SettingsAccess.Settings.mainpiconstyle = StringDecoder.Decode("1Ņ")
+                    My.Settings.mainpiconstyle = StringDecoder.Decode("1Ņ")
                 Case Language.GetString(StringDecoder.Decode("QŅ"))
-                    SettingsAccess.Settings.mainpiconstyle = StringDecoder.Decode("QŅ")
+                    My.Settings.mainpiconstyle = StringDecoder.Decode("QŅ")
             End Select
             Dim TMPS() As String = TB_PiconSize.Text.Split(":"c)
-            SettingsAccess.Settings.piconsize = New Size(TMPS(0), TMPS(1))
-            SettingsAccess.Settings.replacechar = TB_SpecialChar.Text
+            My.Settings.piconsize = New Size(TMPS(0), TMPS(1))
+            My.Settings.replacechar = TB_SpecialChar.Text
             Select Case C_ThumbnailStyle.Text
                 Case Language.GetString(StringDecoder.Decode("JŅ"))
-                    SettingsAccess.Settings.thumbnailstyle = StringDecoder.Decode("JŅ")
+                    My.Settings.thumbnailstyle = StringDecoder.Decode("JŅ")
                 Case Language.GetString(StringDecoder.Decode("1Ņ"))
-                    SettingsAccess.Settings.thumbnailstyle = StringDecoder.Decode("1Ņ")
+                    My.Settings.thumbnailstyle = StringDecoder.Decode("1Ņ")
                 Case Language.GetString(StringDecoder.Decode("QŅ"))
-                    SettingsAccess.Settings.thumbnailstyle = StringDecoder.Decode("QŅ")
+                    My.Settings.thumbnailstyle = StringDecoder.Decode("QŅ")
             End Select
             TMPS = TB_ThumbnailSize.Text.Split(":"c)
-            SettingsAccess.Settings.thumbnailsize = New Size(TMPS(0), TMPS(1))
-            SettingsAccess.Settings.piconpath = TB_PiconPath.Text
-            SettingsAccess.Settings.exportpath = TB_ExportPath.Text
-            SettingsAccess.Settings.templatepath = TB_TemplatePath.Text
-            If Directory.Exists(SettingsAccess.Settings.piconpath) = False Then Directory.CreateDirectory(SettingsAccess.Settings.piconpath)
-            If Directory.Exists(SettingsAccess.Settings.exportpath) = False Then Directory.CreateDirectory(SettingsAccess.Settings.exportpath)
+            My.Settings.thumbnailsize = New Size(TMPS(0), TMPS(1))
+            My.Settings.piconpath = TB_PiconPath.Text
+            My.Settings.exportpath = TB_ExportPath.Text
+            My.Settings.templatepath = TB_TemplatePath.Text
+            If Directory.Exists(My.Settings.piconpath) = False Then Directory.CreateDirectory(My.Settings.piconpath)
+            If Directory.Exists(My.Settings.exportpath) = False Then Directory.CreateDirectory(My.Settings.exportpath)
             TMPS = TB_HDPiconSize.Text.Split(":"c)
-            SettingsAccess.Settings.hdpiconsize = New Size(TMPS(0), TMPS(1))
+            My.Settings.hdpiconsize = New Size(TMPS(0), TMPS(1))
             TMPS = TB_SDPiconSize.Text.Split(":"c)
-            SettingsAccess.Settings.sdpiconsize = New Size(TMPS(0), TMPS(1))
+            My.Settings.sdpiconsize = New Size(TMPS(0), TMPS(1))
             TMPS = TB_3DPiconSize.Text.Split(":"c)
-            SettingsAccess.Settings.d3piconsize = New Size(TMPS(0), TMPS(1))
+            My.Settings.d3piconsize = New Size(TMPS(0), TMPS(1))
             If CB_Symlinks.Checked = True Then
-                SettingsAccess.Settings.winsymlinks = True
+                My.Settings.winsymlinks = True
             Else
-                SettingsAccess.Settings.winsymlinks = False
+                My.Settings.winsymlinks = False
             End If
             If CB_SymlinksType.Checked = True Then
-                SettingsAccess.Settings.symlinktype = True
+                My.Settings.symlinktype = True
             Else
-                SettingsAccess.Settings.symlinktype = False
+                My.Settings.symlinktype = False
             End If
-            With SettingsAccess.Settings
+            With My.Settings
                 If .firststart = True Then .firststart = False
                 .Save()
             End With
             If Restart Then
                 If MsgBox(Language.GetString(StringDecoder.Decode("")), MsgBoxStyle.Information, Language.GetString(StringDecoder.Decode(""))) = MsgBoxResult.Ok Then
-                    SettingsAccess.Settings.restart = True
-                    SettingsAccess.Settings.Save()
-                    AppServices.Forms.FormMain.NI_Tray.Dispose()
+                    My.Settings.restart = True
+                    My.Settings.Save()
+                    My.Forms.FormMain.NI_Tray.Dispose()
                     Application.Restart()
                 End If
             End If
         Catch ex As Exception
-            AppServices.Forms.FormMain.WriteErrorLog(StringDecoder.Decode(""), ex.ToString)
+            My.Forms.FormMain.WriteErrorLog(StringDecoder.Decode(""), ex.ToString)
             MsgBox(Language.GetString(StringDecoder.Decode("")), MsgBoxStyle.Critical, Language.GetString(StringDecoder.Decode("@Ŷɱͭѳ")))
         End Try
     End Sub
@@ -189,7 +188,7 @@ Partial Public Class FormOptions
             Next
             C_Language.SelectedIndex = C_Language.FindString(Language.GetString(StringDecoder.Decode("")))
         Catch ex As Exception
-            AppServices.Forms.FormMain.WriteErrorLog(StringDecoder.Decode(""), ex.ToString)
+            My.Forms.FormMain.WriteErrorLog(StringDecoder.Decode(""), ex.ToString)
             MsgBox(Language.GetString(StringDecoder.Decode("")), MsgBoxStyle.Critical, Language.GetString(StringDecoder.Decode("@Ŷɱͭѳ")))
         End Try
     End Sub
@@ -206,7 +205,7 @@ Partial Public Class FormOptions
         C_ShowType.Items.Clear()
         C_Sorting.Items.Clear()
         C_BoxTypeSoftware.Items.Clear()
-        Language = AppServices.Forms.FormMain.Language
+        Language = My.Forms.FormMain.Language
         Me.Text = Language.GetString(StringDecoder.Decode(""))
         TAB_General.Text = Language.GetString(StringDecoder.Decode(""))
         GB_General.Text = Language.GetString(StringDecoder.Decode(""))

@@ -1,7 +1,6 @@
 Imports System.IO
 Imports System.Resources
 Imports System.Text.RegularExpressions
-Imports App.Configuration
 Imports App.Parsing
 
 Partial Public Class FormOptions
@@ -9,18 +8,18 @@ Partial Public Class FormOptions
 
 #Region "Function and Subs"
     Public Sub OpenLanguageFile(ByVal LanguageFile As String)
-        AppServices.Forms.FormMain.LoadLanguage(LanguageFile, StringDecoder.Decode("vŬɤͭ"), 16)
+        My.Forms.FormMain.LoadLanguage(LanguageFile, StringDecoder.Decode("vŬɤͭ"), 16)
         LocalizeUi()
         LoadSettings()
 
-        If AppServices.Forms.FormMain.Visible = True Then AppServices.Forms.FormMain.ApplyMenuTexts()
-        If AppServices.Forms.FormLog.Visible = True Then AppServices.Forms.FormLog.ApplyLanguageText()
-        If AppServices.Forms.FormSelect.Visible = True Then AppServices.Forms.FormSelect.ApplyLanguage()
+        If My.Forms.FormMain.Visible = True Then My.Forms.FormMain.ApplyMenuTexts()
+        If My.Forms.FormLog.Visible = True Then My.Forms.FormLog.ApplyLanguageText()
+        If My.Forms.FormSelect.Visible = True Then My.Forms.FormSelect.ApplyLanguage()
     End Sub
     Public Sub LoadNetworkProfile(ByVal Name As String)
         Try
-            For i = 0 To SettingsAccess.Settings.networkprofiles.Count - 1
-                Dim Current = SettingsAccess.Settings.networkprofiles(i)
+            For i = 0 To My.Settings.networkprofiles.Count - 1
+                Dim Current = My.Settings.networkprofiles(i)
                 Dim StringSplit() As String
                 StringSplit = Current.Split(",")
                 If StringSplit.Length > 1 Then
@@ -44,14 +43,14 @@ Partial Public Class FormOptions
                 End If
             Next
         Catch ex As Exception
-            AppServices.Forms.FormMain.WriteErrorLog("", ex.ToString())
+            My.Forms.FormMain.WriteErrorLog("", ex.ToString())
             MsgBox(Language.GetString(""), MsgBoxStyle.Critical, Language.GetString(StringDecoder.Decode("@Ŷɱͭѳ")))
         End Try
     End Sub
     Public Sub SaveNetworkProfile()
         Try
-            For i = 0 To SettingsAccess.Settings.networkprofiles.Count - 1
-                Dim Current = SettingsAccess.Settings.networkprofiles(i)
+            For i = 0 To My.Settings.networkprofiles.Count - 1
+                Dim Current = My.Settings.networkprofiles(i)
                 Dim StringSplit() As String
                 StringSplit = Current.Split(",")
                 If StringSplit(0) = C_Profil.SelectedItem Then
@@ -83,14 +82,14 @@ Partial Public Class FormOptions
                         TB_PiconsPath.Text = TB_PiconsPath.Text + StringDecoder.Decode(".")
                     End If
 
-                    SettingsAccess.Settings.networkprofiles(i) = C_Profil.SelectedItem & StringDecoder.Decode("-") & IpTextBox.Text & StringDecoder.Decode("-") & TB_Port.Text & StringDecoder.Decode("-") & TB_UserName.Text & StringDecoder.Decode("-") & TB_Password.Text & StringDecoder.Decode("-") & RB_Passive.Checked & StringDecoder.Decode("-") & C_BoxTypeSoftware.SelectedItem & StringDecoder.Decode("-") & BoxType & StringDecoder.Decode("-") & TB_ServicesPath.Text & StringDecoder.Decode("-") & TB_BonquetPath.Text & StringDecoder.Decode("-") & SaveType & StringDecoder.Decode("-") & TB_PiconsPath.Text
-                    SettingsAccess.Settings.profile = C_Profil.SelectedItem
-                    SettingsAccess.Settings.Save()
+                    My.Settings.networkprofiles(i) = C_Profil.SelectedItem & StringDecoder.Decode("-") & IpTextBox.Text & StringDecoder.Decode("-") & TB_Port.Text & StringDecoder.Decode("-") & TB_UserName.Text & StringDecoder.Decode("-") & TB_Password.Text & StringDecoder.Decode("-") & RB_Passive.Checked & StringDecoder.Decode("-") & C_BoxTypeSoftware.SelectedItem & StringDecoder.Decode("-") & BoxType & StringDecoder.Decode("-") & TB_ServicesPath.Text & StringDecoder.Decode("-") & TB_BonquetPath.Text & StringDecoder.Decode("-") & SaveType & StringDecoder.Decode("-") & TB_PiconsPath.Text
+                    My.Settings.profile = C_Profil.SelectedItem
+                    My.Settings.Save()
                 End If
             Next
 
         Catch ex As Exception
-            AppServices.Forms.FormMain.WriteErrorLog("", ex.ToString())
+            My.Forms.FormMain.WriteErrorLog("", ex.ToString())
             MsgBox(Language.GetString(""), MsgBoxStyle.Critical, Language.GetString(StringDecoder.Decode("@Ŷɱͭѳ")))
         End Try
     End Sub
@@ -261,13 +260,13 @@ Partial Public Class FormOptions
                 TestFTP.PassiveMode = True
             End If
 
-            TestFTP.Connect(CInt(SettingsAccess.Settings.ftptimeout), IpTextBox.Text, CInt(TB_Port.Text))
-            TestFTP.Login(CInt(SettingsAccess.Settings.ftptimeout), TB_UserName.Text, TB_Password.Text)
+            TestFTP.Connect(CInt(My.Settings.ftptimeout), IpTextBox.Text, CInt(TB_Port.Text))
+            TestFTP.Login(CInt(My.Settings.ftptimeout), TB_UserName.Text, TB_Password.Text)
 
             If TestFTP.IsConnected = True Then
                 MsgBox(Language.GetString(StringDecoder.Decode("CŐɓ͍ъ")), MsgBoxStyle.Information, Language.GetString(""))
             End If
-            TestFTP.Dispose(CInt(SettingsAccess.Settings.ftptimeout))
+            TestFTP.Dispose(CInt(My.Settings.ftptimeout))
 
         Catch ex As Exception
             MsgBox(Language.GetString(""), MsgBoxStyle.Information, Language.GetString(""))
@@ -277,28 +276,28 @@ Partial Public Class FormOptions
 
 #Region "Changes"
     Private Sub OnExportPathChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_ExportPath.TextChanged
-        If TB_ExportPath.Text <> SettingsAccess.Settings.exportpath Then
+        If TB_ExportPath.Text <> My.Settings.exportpath Then
             Restart = True
         Else
             Restart = False
         End If
     End Sub
     Private Sub OnPiconPathChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_PiconPath.TextChanged
-        If TB_PiconPath.Text <> SettingsAccess.Settings.piconpath Then
+        If TB_PiconPath.Text <> My.Settings.piconpath Then
             Restart = True
         Else
             Restart = False
         End If
     End Sub
     Private Sub OnServicePathChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_ServicePath.TextChanged
-        If TB_ServicePath.Text <> SettingsAccess.Settings.servicepath Then
+        If TB_ServicePath.Text <> My.Settings.servicepath Then
             Restart = True
         Else
             Restart = False
         End If
     End Sub
     Private Sub OnServiceTypesChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_ServiceTypes.TextChanged
-        If TB_ServiceTypes.Text <> SettingsAccess.Settings.servicetypes Then
+        If TB_ServiceTypes.Text <> My.Settings.servicetypes Then
             Restart = True
         Else
             Restart = False

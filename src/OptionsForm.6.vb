@@ -1,4 +1,3 @@
-Imports App.Configuration
 
 Partial Public Class FormOptions
     Inherits System.Windows.Forms.Form
@@ -159,15 +158,15 @@ Partial Public Class FormOptions
             Dim parts As String() = DirectCast(sender, TextBox).Text.Split(":"c)
             Dim newSize As New Size(CInt(parts(0)), CInt(parts(1)))
             If DirectCast(sender, TextBox).Name = "" Then
-                oldSize = SettingsAccess.Settings.piconsize
+                oldSize = My.Settings.piconsize
             ElseIf DirectCast(sender, TextBox).Name = "" Then
-                oldSize = SettingsAccess.Settings.thumbnailsize
+                oldSize = My.Settings.thumbnailsize
             ElseIf DirectCast(sender, TextBox).Name = "" Then
-                oldSize = SettingsAccess.Settings.hdpiconsize
+                oldSize = My.Settings.hdpiconsize
             ElseIf DirectCast(sender, TextBox).Name = "" Then
-                oldSize = SettingsAccess.Settings.sdpiconsize
+                oldSize = My.Settings.sdpiconsize
             ElseIf DirectCast(sender, TextBox).Name = "" Then
-                oldSize = SettingsAccess.Settings.d3piconsize
+                oldSize = My.Settings.d3piconsize
             End If
 
             If newSize <> oldSize Then
@@ -181,25 +180,25 @@ Partial Public Class FormOptions
     End Sub
 
     Private Sub TelnetUserChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TB_TelnetUser.TextChanged
-        Restart = If(TB_TelnetUser.Text = SettingsAccess.Settings.telnetuser, False, True)
+        Restart = If(TB_TelnetUser.Text = My.Settings.telnetuser, False, True)
     End Sub
 
     Private Sub TelnetPasswordChanged(ByVal sender As Object, ByVal e As EventArgs) _
         Handles TB_TelnetPassword.TextChanged
-        Restart = If(TB_TelnetPassword.Text = SettingsAccess.Settings.telnetpassword, False, True)
+        Restart = If(TB_TelnetPassword.Text = My.Settings.telnetpassword, False, True)
     End Sub
 #End Region
 
     Private Sub PiconStyleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles C_PiconStyle.SelectedIndexChanged
-        Restart = If(C_PiconStyle.SelectedItem <> SettingsAccess.Settings.mainpiconstyle, True, False)
+        Restart = If(C_PiconStyle.SelectedItem <> My.Settings.mainpiconstyle, True, False)
     End Sub
 
     Private Sub ThumbnailStyleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles C_ThumbnailStyle.SelectedIndexChanged
-        Restart = If(C_ThumbnailStyle.SelectedItem <> SettingsAccess.Settings.thumbnailstyle, True, False)
+        Restart = If(C_ThumbnailStyle.SelectedItem <> My.Settings.thumbnailstyle, True, False)
     End Sub
 
     Private Sub PiconTypeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles C_PiconType.SelectedIndexChanged
-        Restart = If(C_PiconType.SelectedItem <> SettingsAccess.Settings.mainpicontype, True, False)
+        Restart = If(C_PiconType.SelectedItem <> My.Settings.mainpicontype, True, False)
     End Sub
 
     Private Sub OnRefreshClick(ByVal sender As Object, ByVal e As EventArgs) Handles C_BoxType.SelectedIndexChanged
@@ -207,11 +206,11 @@ Partial Public Class FormOptions
     End Sub
 
     Private Sub SortingChanged(ByVal sender As Object, ByVal e As EventArgs) Handles C_Sorting.SelectedIndexChanged
-        Restart = If(C_Sorting.SelectedItem <> SettingsAccess.Settings.sorting, True, False)
+        Restart = If(C_Sorting.SelectedItem <> My.Settings.sorting, True, False)
     End Sub
 
     Private Sub ShowTypeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles C_ShowType.SelectedIndexChanged
-        Restart = If(C_ShowType.SelectedItem <> SettingsAccess.Settings.showtype, True, False)
+        Restart = If(C_ShowType.SelectedItem <> My.Settings.showtype, True, False)
     End Sub
 
     Private Sub PiconsTypeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles C_PiconsType.SelectedIndexChanged

@@ -1,4 +1,3 @@
-Imports App.Configuration
 
 Partial Public Class FormOptions
     Inherits Form
@@ -44,7 +43,7 @@ Partial Public Class FormOptions
     End Sub
 
     Private Sub OnServiceFilterChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CB_ServiceFilter.CheckedChanged
-        If CB_ServiceFilter.Checked <> SettingsAccess.Settings.channelfilter Then
+        If CB_ServiceFilter.Checked <> My.Settings.channelfilter Then
             Restart = True
         Else
             Restart = False
@@ -63,7 +62,7 @@ Partial Public Class FormOptions
     End Sub
 
     Private Sub OnWinSymlinksChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CB_Symlinks.CheckedChanged
-        If CB_Symlinks.Checked <> SettingsAccess.Settings.winsymlinks Then
+        If CB_Symlinks.Checked <> My.Settings.winsymlinks Then
             Restart = True
         Else
             Restart = False
@@ -71,7 +70,7 @@ Partial Public Class FormOptions
     End Sub
 
     Private Sub OnSymlinksTypeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CB_SymlinksType.CheckedChanged
-        If CB_SymlinksType.Checked <> SettingsAccess.Settings.symlinktype Then
+        If CB_SymlinksType.Checked <> My.Settings.symlinktype Then
             Restart = True
         Else
             Restart = False
@@ -79,7 +78,7 @@ Partial Public Class FormOptions
     End Sub
 
     Private Sub OnTelnetUserChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CB_TelnetUser.CheckedChanged
-        If CB_TelnetUser.Checked <> SettingsAccess.Settings.telnetlogin Then
+        If CB_TelnetUser.Checked <> My.Settings.telnetlogin Then
             Restart = True
         Else
             Restart = False
@@ -92,7 +91,7 @@ Partial Public Class FormOptions
     End Sub
 
     Private Sub OnTelnetPasswordChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CB_TelnetPassword.CheckedChanged
-        If CB_TelnetPassword.Checked <> SettingsAccess.Settings.telnetlogin2 Then
+        If CB_TelnetPassword.Checked <> My.Settings.telnetlogin2 Then
             Restart = True
         Else
             Restart = False
@@ -105,26 +104,26 @@ Partial Public Class FormOptions
     End Sub
 
     Private Sub OnOpenProfilesClick(ByVal sender As Object, ByVal e As EventArgs) Handles P_AddProfil.Click
-        AppServices.Forms.FormProfil.ShowDialog()
+        My.Forms.FormProfil.ShowDialog()
     End Sub
 
     Private Sub OnDeleteProfileClick(ByVal sender As Object, ByVal e As EventArgs) Handles P_RemoveProfil.Click
         Try
             Select Case MsgBox(Language.GetString("Remove profile").Replace(StringDecoder.Decode("'ő"), C_Profil.Text), vbOKCancel, Language.GetString("Confirm"))
                 Case vbOK
-                    For i As Integer = 0 To SettingsAccess.Settings.networkprofiles.Count - 1
+                    For i As Integer = 0 To My.Settings.networkprofiles.Count - 1
                         If Not C_Profil.SelectedItem = "Default" Then
-                            If SettingsAccess.Settings.networkprofiles(i).Contains(C_Profil.SelectedItem) Then
-                                For j As Integer = 0 To AppServices.Forms.FormMain.MI_Open.DropDownItems.Count - 1
-                                    If AppServices.Forms.FormMain.MI_Open.DropDownItems(j).Text = C_Profil.SelectedItem Then
-                                        AppServices.Forms.FormMain.MI_Open.DropDownItems.RemoveAt(j)
-                                        AppServices.Forms.FormMain.MI_SaveAs.DropDownItems.RemoveAt(j)
-                                        AppServices.Forms.FormMain.MI_ExportPicons.DropDownItems.RemoveAt(j)
-                                        AppServices.Forms.FormMain.MI_ImportPicons.DropDownItems.RemoveAt(j)
+                            If My.Settings.networkprofiles(i).Contains(C_Profil.SelectedItem) Then
+                                For j As Integer = 0 To My.Forms.FormMain.MI_Open.DropDownItems.Count - 1
+                                    If My.Forms.FormMain.MI_Open.DropDownItems(j).Text = C_Profil.SelectedItem Then
+                                        My.Forms.FormMain.MI_Open.DropDownItems.RemoveAt(j)
+                                        My.Forms.FormMain.MI_SaveAs.DropDownItems.RemoveAt(j)
+                                        My.Forms.FormMain.MI_ExportPicons.DropDownItems.RemoveAt(j)
+                                        My.Forms.FormMain.MI_ImportPicons.DropDownItems.RemoveAt(j)
                                         Exit For
                                     End If
                                 Next
-                                SettingsAccess.Settings.networkprofiles.RemoveAt(i)
+                                My.Settings.networkprofiles.RemoveAt(i)
                                 C_Profil.Items.RemoveAt(C_Profil.SelectedIndex)
                                 C_Profil.SelectedIndex = 0
                                 Exit Sub
@@ -136,7 +135,7 @@ Partial Public Class FormOptions
                     Next
             End Select
         Catch ex As Exception
-            AppServices.Forms.FormMain.WriteErrorLog("P_RemoveProfil_Click: ", ex.ToString)
+            My.Forms.FormMain.WriteErrorLog("P_RemoveProfil_Click: ", ex.ToString)
             MsgBox(Language.GetString("Default network profile removal failed."), vbCritical, Language.GetString(StringDecoder.Decode("@Ŷɱͭѳ")))
         End Try
     End Sub

@@ -950,7 +950,7 @@ Partial Class FormOptions
         '
         'P_RemoveProfil
         '
-        Me.P_RemoveProfil.Image = Global.App.Imaging.Cache.AppResources._Error
+        Me.P_RemoveProfil.Image = Global.App.My.Resources._Error
         Me.P_RemoveProfil.Location = New System.Drawing.Point(299, 18)
         Me.P_RemoveProfil.Name = StringDecoder.Decode("")
         Me.P_RemoveProfil.Size = New System.Drawing.Size(16, 16)
@@ -960,7 +960,7 @@ Partial Class FormOptions
         '
         'P_AddProfil
         '
-        Me.P_AddProfil.Image = Global.App.Imaging.Cache.AppResources.Add
+        Me.P_AddProfil.Image = Global.App.My.Resources.Add
         Me.P_AddProfil.Location = New System.Drawing.Point(277, 18)
         Me.P_AddProfil.Name = StringDecoder.Decode("")
         Me.P_AddProfil.Size = New System.Drawing.Size(16, 16)

@@ -1,5 +1,3 @@
-Imports App.Configuration
-Imports App.Imaging.Cache
 
 Public Class FormConvert
 #Region "Public Variables"
@@ -15,13 +13,13 @@ Public Class FormConvert
         'extract pngquant.exe to the temp folder
         pngquant = System.IO.Path.GetTempPath() & "pngquant.exe"
         Dim objStream As New System.IO.FileStream(pngquant, System.IO.FileMode.Create)
-        objStream.Write(AppResources.pngquant, 0, AppResources.pngquant.Length)
+        objStream.Write(My.Resources.pngquant, 0, My.Resources.pngquant.Length)
         objStream.Close()
         System.IO.File.SetAttributes(pngquant, CType(&H80000000, System.IO.FileAttributes)) 'Mono: sets the Unix executable bit
 
         Me.RefreshLocalizedText()
 
-        For Each File As String In System.IO.Directory.GetFiles(SettingsAccess.Settings.templatepath, "*.png")
+        For Each File As String In System.IO.Directory.GetFiles(My.Settings.templatepath, "*.png")
             If Not Me.C_Template.Items.Contains(System.IO.Path.GetFileNameWithoutExtension(File)) Then
                 Select Case System.IO.Path.GetFileNameWithoutExtension(File)
                     Case "Overlay-JU"
@@ -34,14 +32,14 @@ Public Class FormConvert
         tmpPath = System.IO.Path.GetTempFileName
         Format = System.Drawing.Imaging.ImageFormat.Png
         Extension = "*.png"
-        Style = SettingsAccess.Settings.mainpiconstyle
-        Type = SettingsAccess.Settings.mainpicontype
+        Style = My.Settings.mainpiconstyle
+        Type = My.Settings.mainpicontype
         Call PickRandomThumbnail()
         Me.C_Template.SelectedIndex = 0
-        Me.C_Source.SelectedIndex = Me.C_Source.FindString(SettingsAccess.Settings.mainpiconstyle)
+        Me.C_Source.SelectedIndex = Me.C_Source.FindString(My.Settings.mainpiconstyle)
         Me.C_Destination.SelectedIndex = 0
         Me.C_ColorDepth.SelectedIndex = 0
-        Select Case SettingsAccess.Settings.mainpicontype
+        Select Case My.Settings.mainpicontype
             Case "HD"
                 Me.C_SourceType.SelectedIndex = Me.C_SourceType.FindString(Language.GetString("HD"))
             Case "SD"
@@ -77,7 +75,7 @@ Public Class FormConvert
         Me.C_ColorDepth.Items.Clear()
         Me.C_Destination.Items.Clear()
 
-        Language = AppServices.Forms.FormMain.Language
+        Language = My.Forms.FormMain.Language
 
         Me.Text = Language.GetString("Converter")
 
@@ -121,7 +119,7 @@ Public Class FormConvert
     Public Sub PickRandomThumbnail()
         Try
             FileList.Clear()
-            If System.IO.Directory.Exists(SettingsAccess.Settings.piconpath & "/" & Style & "/" & Type & "/") Then FileList.AddRange(System.IO.Directory.GetFiles(SettingsAccess.Settings.piconpath & "/" & Style & "/" & Type & "/", "*.png", System.IO.SearchOption.AllDirectories))
+            If System.IO.Directory.Exists(My.Settings.piconpath & "/" & Style & "/" & Type & "/") Then FileList.AddRange(System.IO.Directory.GetFiles(My.Settings.piconpath & "/" & Style & "/" & Type & "/", "*.png", System.IO.SearchOption.AllDirectories))
             Randomize()
             Dim randomGenerator As New Random
             Dim Rnd_Picon As Integer = randomGenerator.Next(0, Me.FileList.Count)
@@ -131,7 +129,7 @@ Public Class FormConvert
             End If
             Me.ThumbnailFile = ""
         Catch ex As Exception
-            AppServices.Forms.FormMain.WriteErrorLog("NextPicon", ex.ToString)
+            My.Forms.FormMain.WriteErrorLog("NextPicon", ex.ToString)
             MsgBox(Language.GetString("NextPiconFail"), MsgBoxStyle.Critical, Language.GetString("Error"))
         End Try
     End Sub
@@ -140,14 +138,14 @@ Public Class FormConvert
     Public Sub RenderPreview(ByVal Imagename As String, ByVal templateName As String, ByVal Preview As Boolean)
         Try
             If System.IO.File.Exists(Imagename) Then
-                Me.Picon = AppServices.Forms.FormMain.LoadImageFromFile(Imagename)
+                Me.Picon = My.Forms.FormMain.LoadImageFromFile(Imagename)
             Else
-                Me.Picon = AppResources.None
+                Me.Picon = My.Resources.None
             End If
-            If System.IO.File.Exists(SettingsAccess.Settings.templatepath & "." & templateName) Then
-                Me.Template = AppServices.Forms.FormMain.LoadImageFromFile(SettingsAccess.Settings.templatepath & "." & templateName)
+            If System.IO.File.Exists(My.Settings.templatepath & "." & templateName) Then
+                Me.Template = My.Forms.FormMain.LoadImageFromFile(My.Settings.templatepath & "." & templateName)
             Else
-                Me.Template = AppServices.Forms.FormMain.LoadImageFromFile(SettingsAccess.Settings.templatepath)
+                Me.Template = My.Forms.FormMain.LoadImageFromFile(My.Settings.templatepath)
             End If
             Dim t() As String = Me.TB_Size.Text.Split(":"c)
             Dim previewSize As New Size(CInt(t(0)), CInt(t(1)))
@@ -179,11 +177,11 @@ Public Class FormConvert
             End If
             myProcess.WaitForExit()
             If myProcess.HasExited Then
-                Me.P_Edited.Image = AppServices.Forms.FormMain.LoadImageFromFile(Me.tmpPath & ".png")
+                Me.P_Edited.Image = My.Forms.FormMain.LoadImageFromFile(Me.tmpPath & ".png")
             End If
             myProcess.Dispose()
         Catch ex As Exception
-            AppServices.Forms.FormMain.WriteErrorLog("ConvertPicon", ex.ToString)
+            My.Forms.FormMain.WriteErrorLog("ConvertPicon", ex.ToString)
             MsgBox(Language.GetString("GetimageFail"), MsgBoxStyle.Critical, Language.GetString("Error"))
         End Try
     End Sub
@@ -196,11 +194,11 @@ Public Class FormConvert
     Private Sub C_Source_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles C_Source.SelectedIndexChanged
         Me.Style = Me.C_Source.SelectedItem
         If Me.C_Source.SelectedItem = "HD" Then
-            Me.TB_Size.Text = SettingsAccess.Settings.hdpiconsize.Width & ":" & SettingsAccess.Settings.hdpiconsize.Height
+            Me.TB_Size.Text = My.Settings.hdpiconsize.Width & ":" & My.Settings.hdpiconsize.Height
         ElseIf Me.C_Source.SelectedItem = "SD" Then
-            Me.TB_Size.Text = SettingsAccess.Settings.sdpiconsize.Width & ":" & SettingsAccess.Settings.sdpiconsize.Height
+            Me.TB_Size.Text = My.Settings.sdpiconsize.Width & ":" & My.Settings.sdpiconsize.Height
         ElseIf Me.C_Source.SelectedItem = "3D" Then
-            Me.TB_Size.Text = SettingsAccess.Settings.d3piconsize.Width & ":" & SettingsAccess.Settings.d3piconsize.Height
+            Me.TB_Size.Text = My.Settings.d3piconsize.Width & ":" & My.Settings.d3piconsize.Height
         End If
         PickRandomThumbnail()
         RenderPreview(Me.ThumbnailFile, Me.C_Template.SelectedItem & ".png", False)
@@ -260,11 +258,11 @@ Public Class FormConvert
     End Sub
 
     Private Sub B_Convert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_Convert.Click
-        AppServices.Forms.FormProgress.SelectType = "TSBackup"
+        My.Forms.FormProgress.SelectType = "TSBackup"
         Me.Convert = True
         Me.Opacity = 0
         Me.Close()
-        AppServices.Forms.FormProgress.ShowDialog()
+        My.Forms.FormProgress.ShowDialog()
     End Sub
 
     Private Sub P_Color_Click(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles P_Color.Click

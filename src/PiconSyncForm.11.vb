@@ -6,8 +6,8 @@ Partial Public Class FormProgress
 
     Sub CopyPiconFile(ByVal BouquetFile As String, ByVal ServiceFile As String)
         Try
-            Dim BouquetFileName As String = Configuration.SettingsAccess.Settings.piconpath & Regex.Replace(BouquetFile, StringDecoder.agl("CVn?"), Configuration.SettingsAccess.Settings.replacechar)
-            Dim ServiceFileName As String = Configuration.SettingsAccess.Settings.piconpath & Regex.Replace(ServiceFile, StringDecoder.agl("CVn?"), Configuration.SettingsAccess.Settings.replacechar)
+            Dim BouquetFileName As String = My.Settings.piconpath & Regex.Replace(BouquetFile, StringDecoder.agl("CVn?"), My.Settings.replacechar)
+            Dim ServiceFileName As String = My.Settings.piconpath & Regex.Replace(ServiceFile, StringDecoder.agl("CVn?"), My.Settings.replacechar)
             If Not System.IO.Directory.Exists(System.IO.Path.GetDirectoryName(BouquetFileName)) Then
                 System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(BouquetFileName))
             End If
@@ -15,7 +15,7 @@ Partial Public Class FormProgress
                 System.IO.File.Delete(BouquetFileName)
             End If
             If (System.IO.File.Exists(ServiceFileName)) Then
-                If Configuration.SettingsAccess.Settings.winsymlinks = True Then
+                If My.Settings.winsymlinks = True Then
                     CreateSymbolicLinkA(BouquetFileName, ServiceFileName, 0)
                 Else
                     System.IO.File.Copy(ServiceFileName, BouquetFileName, True)
@@ -24,52 +24,52 @@ Partial Public Class FormProgress
             End If
 
         Catch ex As Exception
-            App.Configuration.AppServices.Forms.FormMain.WriteErrorLog(StringDecoder.agl("CVnN\dIr"), ex.ToString)
+            App.My.Forms.FormMain.WriteErrorLog(StringDecoder.agl("CVnN\dIr"), ex.ToString)
             MsgBox(Language.GetString(StringDecoder.agl("CUn.h[cN_NVn=TnCcNWdIr")), MsgBoxStyle.Critical, Language.GetString(StringDecoder.agl("@Ŷɱͭѳ")))
         End Try
     End Sub
     Sub LoadBouquetFiles()
         Try
 
-            App.Configuration.AppServices.Forms.FormMain.BouquetFileList.Clear()
+            App.My.Forms.FormMain.BouquetFileList.Clear()
             Maximum = 0
-            For I = 0 To App.Configuration.AppServices.Forms.FormMain.ServiceData.Tables.Count - 1
-                Select Case App.Configuration.AppServices.Forms.FormMain.ServiceData.Tables(I).TableName
+            For I = 0 To App.My.Forms.FormMain.ServiceData.Tables.Count - 1
+                Select Case App.My.Forms.FormMain.ServiceData.Tables(I).TableName
                     Case StringDecoder.agl("fťɡͮѤ")
-                        App.Configuration.AppServices.Forms.FormMain.SortChannel.RemoveFilter()
-                        App.Configuration.AppServices.Forms.FormMain.SortChannel.DataSource = App.Configuration.AppServices.Forms.FormMain.ServiceData.Tables(I)
-                        App.Configuration.AppServices.Forms.FormMain.SortChannel.Filter = StringDecoder.agl("")
-                        Maximum += App.Configuration.AppServices.Forms.FormMain.SortChannel.Count
+                        App.My.Forms.FormMain.SortChannel.RemoveFilter()
+                        App.My.Forms.FormMain.SortChannel.DataSource = App.My.Forms.FormMain.ServiceData.Tables(I)
+                        App.My.Forms.FormMain.SortChannel.Filter = StringDecoder.agl("")
+                        Maximum += App.My.Forms.FormMain.SortChannel.Count
                     Case StringDecoder.agl("pţɵ")
-                        App.Configuration.AppServices.Forms.FormMain.SortChannel.RemoveFilter()
-                        App.Configuration.AppServices.Forms.FormMain.SortChannel.DataSource = App.Configuration.AppServices.Forms.FormMain.ServiceData.Tables(I)
-                        App.Configuration.AppServices.Forms.FormMain.SortChannel.Filter = StringDecoder.agl("")
-                        Maximum += App.Configuration.AppServices.Forms.FormMain.SortChannel.Count
+                        App.My.Forms.FormMain.SortChannel.RemoveFilter()
+                        App.My.Forms.FormMain.SortChannel.DataSource = App.My.Forms.FormMain.ServiceData.Tables(I)
+                        App.My.Forms.FormMain.SortChannel.Filter = StringDecoder.agl("")
+                        Maximum += App.My.Forms.FormMain.SortChannel.Count
                     Case StringDecoder.agl("dPG")
-                        App.Configuration.AppServices.Forms.FormMain.SortChannel.RemoveFilter()
-                        App.Configuration.AppServices.Forms.FormMain.SortChannel.DataSource = App.Configuration.AppServices.Forms.FormMain.ServiceData.Tables(I)
-                        App.Configuration.AppServices.Forms.FormMain.SortChannel.Filter = StringDecoder.agl("")
-                        Maximum += App.Configuration.AppServices.Forms.FormMain.SortChannel.Count
+                        App.My.Forms.FormMain.SortChannel.RemoveFilter()
+                        App.My.Forms.FormMain.SortChannel.DataSource = App.My.Forms.FormMain.ServiceData.Tables(I)
+                        App.My.Forms.FormMain.SortChannel.Filter = StringDecoder.agl("")
+                        Maximum += App.My.Forms.FormMain.SortChannel.Count
                     Case StringDecoder.agl("nPG")
-                        App.Configuration.AppServices.Forms.FormMain.SortChannel.RemoveFilter()
-                        App.Configuration.AppServices.Forms.FormMain.SortChannel.DataSource = App.Configuration.AppServices.Forms.FormMain.ServiceData.Tables(I)
-                        App.Configuration.AppServices.Forms.FormMain.SortChannel.Filter = StringDecoder.agl("")
-                        Maximum += App.Configuration.AppServices.Forms.FormMain.SortChannel.Count
+                        App.My.Forms.FormMain.SortChannel.RemoveFilter()
+                        App.My.Forms.FormMain.SortChannel.DataSource = App.My.Forms.FormMain.ServiceData.Tables(I)
+                        App.My.Forms.FormMain.SortChannel.Filter = StringDecoder.agl("")
+                        Maximum += App.My.Forms.FormMain.SortChannel.Count
                 End Select
             Next
-            App.Configuration.AppServices.Forms.FormMain.BouquetSort.RemoveFilter()
-            For j = 0 To App.Configuration.AppServices.Forms.FormMain.BouquetData.Tables.Count - 1
+            App.My.Forms.FormMain.BouquetSort.RemoveFilter()
+            For j = 0 To App.My.Forms.FormMain.BouquetData.Tables.Count - 1
 
 
-                Select Case App.Configuration.AppServices.Forms.FormMain.BouquetData.Tables(j).TableName
+                Select Case App.My.Forms.FormMain.BouquetData.Tables(j).TableName
                     Case StringDecoder.agl("-SjǮPGp")
-                        App.Configuration.AppServices.Forms.FormMain.BouquetSort.DataSource = App.Configuration.AppServices.Forms.FormMain.BouquetData.Tables(j)
-                        App.Configuration.AppServices.Forms.FormMain.BouquetSort.RemoveFilter()
-                        Maximum += App.Configuration.AppServices.Forms.FormMain.BouquetSort.Count
-                        For i = 0 To App.Configuration.AppServices.Forms.FormMain.BouquetSort.Count - 1
-                            Dim BouquetFileName As String = CStr(CallByName(App.Configuration.AppServices.Forms.FormMain.BouquetSort.Item(i), StringDecoder.agl("qŭɶ"), CallType.Get, 9))
-                            If Not App.Configuration.AppServices.Forms.FormMain.BouquetFileList.Contains(BouquetFileName) Then
-                                App.Configuration.AppServices.Forms.FormMain.BouquetFileList.Add(BouquetFileName)
+                        App.My.Forms.FormMain.BouquetSort.DataSource = App.My.Forms.FormMain.BouquetData.Tables(j)
+                        App.My.Forms.FormMain.BouquetSort.RemoveFilter()
+                        Maximum += App.My.Forms.FormMain.BouquetSort.Count
+                        For i = 0 To App.My.Forms.FormMain.BouquetSort.Count - 1
+                            Dim BouquetFileName As String = CStr(CallByName(App.My.Forms.FormMain.BouquetSort.Item(i), StringDecoder.agl("qŭɶ"), CallType.Get, 9))
+                            If Not App.My.Forms.FormMain.BouquetFileList.Contains(BouquetFileName) Then
+                                App.My.Forms.FormMain.BouquetFileList.Add(BouquetFileName)
 
                             End If
                         Next
@@ -78,16 +78,16 @@ Partial Public Class FormProgress
             P_Status.Value = 0
             P_Status.Maximum = Maximum + 2
         Catch ex As Exception
-            App.Configuration.AppServices.Forms.FormMain.WriteErrorLog(StringDecoder.agl("CVnN\dIr"), ex.ToString)
+            App.My.Forms.FormMain.WriteErrorLog(StringDecoder.agl("CVnN\dIr"), ex.ToString)
             MsgBox(Language.GetString(StringDecoder.agl("CUn.h[cN_NVn=TnCcNWdIr")), MsgBoxStyle.Critical, Language.GetString(StringDecoder.agl("@Ŷɱͭѳ")))
         End Try
     End Sub
     Sub ResetProgress()
         Try
             P_Status.Value = 0
-            P_Status.Maximum = App.Configuration.AppServices.Forms.FormMain.BouquetFileList.Count + 2
+            P_Status.Maximum = App.My.Forms.FormMain.BouquetFileList.Count + 2
         Catch ex As Exception
-            App.Configuration.AppServices.Forms.FormMain.WriteErrorLog(StringDecoder.agl("CVnN\dIr"), ex.ToString)
+            App.My.Forms.FormMain.WriteErrorLog(StringDecoder.agl("CVnN\dIr"), ex.ToString)
             MsgBox(Language.GetString(StringDecoder.agl("CUn.h[cN_NVn=TnCcNWdIr")), MsgBoxStyle.Critical, Language.GetString(StringDecoder.agl("@Ŷɱͭѳ")))
         End Try
     End Sub

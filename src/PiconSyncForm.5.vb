@@ -1,5 +1,4 @@
 Imports System.IO
-Imports App.Configuration
 
 Partial Public Class FormProgress
     Inherits System.Windows.Forms.Form
@@ -10,14 +9,14 @@ Partial Public Class FormProgress
             _processedCount = 0
             LanguageString = Language.GetString("700_PROG4")
             LanguageString = LanguageString.Replace("33TICKET33", ticket)
-            AppServices.Forms.FormLog.TB_Log.Text += "" + vbCrLf
-            AppServices.Forms.FormLog.TB_Log.Text += LanguageString + "103_LOG" + category + "104_LOG" + vbCrLf
-            AppServices.Forms.FormLog.TB_Log.Text += "" + vbCrLf
+            My.Forms.FormLog.TB_Log.Text += "" + vbCrLf
+            My.Forms.FormLog.TB_Log.Text += LanguageString + "103_LOG" + category + "104_LOG" + vbCrLf
+            My.Forms.FormLog.TB_Log.Text += "" + vbCrLf
 
             P_Status.Value = 0
 
-            Dim Path1 = SettingsAccess.Settings.piconpath + "]" + ticket + "]" + category + "]"
-            Dim Path2 = SettingsAccess.Settings.piconpath + "]" + ticket + "" + category + "]"
+            Dim Path1 = My.Settings.piconpath + "]" + ticket + "]" + category + "]"
+            Dim Path2 = My.Settings.piconpath + "]" + ticket + "" + category + "]"
 
             If Not Directory.Exists(Path2) Then Directory.CreateDirectory(Path2)
 
@@ -53,7 +52,7 @@ Partial Public Class FormProgress
                         LanguageString = Language.GetString("910_LOG_73")
                         LanguageString = LanguageString.Replace("44PARAMETER44", dln)
 
-                        AppServices.Forms.FormLog.TB_Log.Text += LanguageString + "" + vbCrLf
+                        My.Forms.FormLog.TB_Log.Text += LanguageString + "" + vbCrLf
                         dif = dif + 1
                     Case "32CAT_TAG"
                         Dim tmp As String = sourceFile
@@ -81,7 +80,7 @@ Partial Public Class FormProgress
                         LanguageString = Language.GetString("910_LOG_73")
                         LanguageString = LanguageString.Replace("44PARAMETER44", dln)
 
-                        AppServices.Forms.FormLog.TB_Log.Text += LanguageString + "" + vbCrLf
+                        My.Forms.FormLog.TB_Log.Text += LanguageString + "" + vbCrLf
                         dif = dif + 1
                 End Select
                 P_Status.PerformStep()
@@ -90,18 +89,18 @@ Partial Public Class FormProgress
                 _processedCount = _processedCount + 1
             Next
             If dif > 0 Then
-                AppServices.Forms.FormLog.TB_Log.Text += "" + vbCrLf
+                My.Forms.FormLog.TB_Log.Text += "" + vbCrLf
                 LanguageString = Language.GetString("905_LOG_69")
                 LanguageString = LanguageString.Replace("33TICKET33", dif)
-                AppServices.Forms.FormLog.TB_Log.Text += LanguageString + "" + vbCrLf
-                AppServices.Forms.FormLog.TB_Log.Text += "" + vbCrLf
+                My.Forms.FormLog.TB_Log.Text += LanguageString + "" + vbCrLf
+                My.Forms.FormLog.TB_Log.Text += "" + vbCrLf
             Else
                 LanguageString = Language.GetString("91_LOG_74")
-                AppServices.Forms.FormLog.TB_Log.Text += LanguageString + "" + vbCrLf
-                AppServices.Forms.FormLog.TB_Log.Text += "" + vbCrLf
+                My.Forms.FormLog.TB_Log.Text += LanguageString + "" + vbCrLf
+                My.Forms.FormLog.TB_Log.Text += "" + vbCrLf
             End If
         Catch ex As Exception
-            AppServices.Forms.FormMain.WriteErrorLog("Error", ex.ToString)
+            My.Forms.FormMain.WriteErrorLog("Error", ex.ToString)
             MsgBox(Language.GetString("740_MSG2"), MsgBoxStyle.Critical, Language.GetString("5ERROR_NAME"))
         End Try
     End Sub
@@ -112,14 +111,14 @@ Partial Public Class FormProgress
             _processedCount = 0
             LanguageString = Language.GetString("700_PROG4")
             LanguageString = LanguageString.Replace("33TICKET33", ticket)
-            AppServices.Forms.FormLog.TB_Log.Text += "" + vbCrLf
-            AppServices.Forms.FormLog.TB_Log.Text += LanguageString + "103_LOG" + category + "104_LOG" + vbCrLf
-            AppServices.Forms.FormLog.TB_Log.Text += "" + vbCrLf
+            My.Forms.FormLog.TB_Log.Text += "" + vbCrLf
+            My.Forms.FormLog.TB_Log.Text += LanguageString + "103_LOG" + category + "104_LOG" + vbCrLf
+            My.Forms.FormLog.TB_Log.Text += "" + vbCrLf
 
             P_Status.Value = 0
 
-            Dim Path1 = SettingsAccess.Settings.piconpath + "]" + ticket + "]" + category + "]"
-            Dim Path2 = SettingsAccess.Settings.piconpath + "]" + ticket + "" + category + "]"
+            Dim Path1 = My.Settings.piconpath + "]" + ticket + "]" + category + "]"
+            Dim Path2 = My.Settings.piconpath + "]" + ticket + "" + category + "]"
 
             If Not Directory.Exists(Path2) Then
                 Directory.CreateDirectory(Path2)
@@ -138,25 +137,25 @@ Partial Public Class FormProgress
                 LanguageString = Language.GetString("910_LOG_73")
                 LanguageString = LanguageString.Replace("44PARAMETER44", dln)
 
-                AppServices.Forms.FormLog.TB_Log.Text += LanguageString + "" + vbCrLf
+                My.Forms.FormLog.TB_Log.Text += LanguageString + "" + vbCrLf
                 dif = dif + 1
                 P_Status.PerformStep()
                 Application.DoEvents()
                 _processedCount = _processedCount + 1
             Next
             If dif > 0 Then
-                AppServices.Forms.FormLog.TB_Log.Text += "" + vbCrLf
+                My.Forms.FormLog.TB_Log.Text += "" + vbCrLf
                 LanguageString = Language.GetString("905_LOG_69")
                 LanguageString = LanguageString.Replace("33TICKET33", dif)
-                AppServices.Forms.FormLog.TB_Log.Text += LanguageString + "" + vbCrLf
-                AppServices.Forms.FormLog.TB_Log.Text += "" + vbCrLf
+                My.Forms.FormLog.TB_Log.Text += LanguageString + "" + vbCrLf
+                My.Forms.FormLog.TB_Log.Text += "" + vbCrLf
             Else
                 LanguageString = Language.GetString("91_LOG_74")
-                AppServices.Forms.FormLog.TB_Log.Text += LanguageString + "" + vbCrLf
-                AppServices.Forms.FormLog.TB_Log.Text += "" + vbCrLf
+                My.Forms.FormLog.TB_Log.Text += LanguageString + "" + vbCrLf
+                My.Forms.FormLog.TB_Log.Text += "" + vbCrLf
             End If
         Catch ex As Exception
-            AppServices.Forms.FormMain.WriteErrorLog("Error", ex.ToString)
+            My.Forms.FormMain.WriteErrorLog("Error", ex.ToString)
             MsgBox(Language.GetString("740_MSG2"), MsgBoxStyle.Critical, Language.GetString("5ERROR_NAME"))
         End Try
     End Sub

@@ -4,7 +4,6 @@ Imports System.Windows.Forms
 Imports System.Resources
 Imports System.IO
 Imports System.Runtime.InteropServices
-Imports App.Configuration
 
 Partial Public Class FormProgress
     Inherits System.Windows.Forms.Form
@@ -15,12 +14,12 @@ Partial Public Class FormProgress
             LanguageString = Language.GetString("TheFound")
             LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Folder)
 
-            AppServices.Forms.FormLog.TB_Log.Text &= vbNewLine
-            AppServices.Forms.FormLog.TB_Log.Text &= LanguageString & StringDecoder.agl("""ĩ") & art & StringDecoder.agl("-ģȯ̡") & Language.GetString(StringDecoder.agl("Iūɠͣѭ")) & vbNewLine
-            AppServices.Forms.FormLog.TB_Log.Text &= vbNewLine
+            My.Forms.FormLog.TB_Log.Text &= vbNewLine
+            My.Forms.FormLog.TB_Log.Text &= LanguageString & StringDecoder.agl("""ĩ") & art & StringDecoder.agl("-ģȯ̡") & Language.GetString(StringDecoder.agl("Iūɠͣѭ")) & vbNewLine
+            My.Forms.FormLog.TB_Log.Text &= vbNewLine
 
             P_Status.Value = 0
-            For Each FileData In Directory.GetFiles(AppServices.Forms.FormMain.F_Import.SelectedPath, StringDecoder.agl("/ĪɳͬѦ"), SearchOption.AllDirectories)
+            For Each FileData In Directory.GetFiles(My.Forms.FormMain.F_Import.SelectedPath, StringDecoder.agl("/ĪɳͬѦ"), SearchOption.AllDirectories)
                 If art = StringDecoder.agl("JŢɯͤ") Then
                     If IO.Path.GetFileName(FileData).StartsWith(StringDecoder.agl("5ŜȲ͞")) = False Then
                         PiconCount += 1
@@ -34,11 +33,11 @@ Partial Public Class FormProgress
 
             P_Status.Maximum = PiconCount
 
-            For Each FileData In Directory.GetFiles(AppServices.Forms.FormMain.F_Import.SelectedPath, StringDecoder.agl("/ĪɳͬѦ"), SearchOption.AllDirectories)
+            For Each FileData In Directory.GetFiles(My.Forms.FormMain.F_Import.SelectedPath, StringDecoder.agl("/ĪɳͬѦ"), SearchOption.AllDirectories)
                 Dim Filename As String
                 LanguageString = Language.GetString("TheFound")
                 LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Folder)
-                Filename = SettingsAccess.Settings.piconpath & StringDecoder.agl("]") & Folder & StringDecoder.agl("]") & art & FileData.Replace(AppServices.Forms.FormMain.F_Import.SelectedPath, "")
+                Filename = My.Settings.piconpath & StringDecoder.agl("]") & Folder & StringDecoder.agl("]") & art & FileData.Replace(My.Forms.FormMain.F_Import.SelectedPath, "")
 
                 If FileData = Filename Then Continue For
 
@@ -76,11 +75,11 @@ Partial Public Class FormProgress
                 End If
             Next
 
-            AppServices.Forms.FormLog.TB_Log.Text &= (Language.GetString("CoversRestore").Replace(StringDecoder.agl("'ő"), CStr(_processedCount)))
-            AppServices.Forms.FormLog.TB_Log.Text &= vbNewLine
+            My.Forms.FormLog.TB_Log.Text &= (Language.GetString("CoversRestore").Replace(StringDecoder.agl("'ő"), CStr(_processedCount)))
+            My.Forms.FormLog.TB_Log.Text &= vbNewLine
 
         Catch ex As Exception
-            AppServices.Forms.FormMain.WriteErrorLog(vbNewLine & "Error while restoring Cover(s):" & vbNewLine, ex.ToString)
+            My.Forms.FormMain.WriteErrorLog(vbNewLine & "Error while restoring Cover(s):" & vbNewLine, ex.ToString)
             MsgBox(Language.GetString("En"), MsgBoxStyle.Critical, Language.GetString(StringDecoder.agl("@Ŷɱͭѳ")))
         End Try
 

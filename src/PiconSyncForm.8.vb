@@ -1,6 +1,5 @@
 Imports System.Text.RegularExpressions
 Imports System.IO
-Imports App.Configuration
 
 Partial Public Class FormProgress
     Inherits Form
@@ -12,7 +11,7 @@ Partial Public Class FormProgress
             Dim copy As Integer = 0
             PiconCount = 0
             PiconFiles = 0
-            If SettingsAccess.Settings.showtype = "" Then
+            If My.Settings.showtype = "" Then
                 For i As Integer = 0 To CheckData.Tables.Count - 1
 
                     If CheckData.Tables(i).TableName = "" Then
@@ -20,10 +19,10 @@ Partial Public Class FormProgress
                     End If
 
                 Next i
-                If SettingsAccess.Settings.channelfilter = True Then
+                If My.Settings.channelfilter = True Then
                     TypeFilter = ""
                     ServiceTypes.Clear()
-                    For Each servicetype As String In SettingsAccess.Settings.servicetypes.Split(",")
+                    For Each servicetype As String In My.Settings.servicetypes.Split(",")
                         ServiceTypes.Add("'" + servicetype + "*")
                     Next
 
@@ -44,14 +43,14 @@ Partial Public Class FormProgress
                 End If
                 LanguageString = Language.GetString("U_TB_Log_ExportPicons")
                 LanguageString = LanguageString.Replace("$AnzahlSender", type)
-                AppServices.Forms.FormLog.TB_Log.Text &= Environment.NewLine
-                AppServices.Forms.FormLog.TB_Log.Text &= LanguageString & " " + by & "- " & Language.GetString("Iūɠͣѭ") & ""
-                AppServices.Forms.FormLog.TB_Log.Text &= Environment.NewLine
+                My.Forms.FormLog.TB_Log.Text &= Environment.NewLine
+                My.Forms.FormLog.TB_Log.Text &= LanguageString & " " + by & "- " & Language.GetString("Iūɠͣѭ") & ""
+                My.Forms.FormLog.TB_Log.Text &= Environment.NewLine
                 P_Status.Value = 0
                 P_Status.Maximum = GetCheckData.Count
-                Dim was() As String = SettingsAccess.Settings.lastservicefile.Split("\")
+                Dim was() As String = My.Settings.lastservicefile.Split("\")
                 Dim folderse As String = was(was.Length - 2)
-                Dim ExportPath As String = SettingsAccess.Settings.exportpath & "]" & Date.Today & "]" & folderse & "]" & type & "]" & by & "]"
+                Dim ExportPath As String = My.Settings.exportpath & "]" & Date.Today & "]" & folderse & "]" & type & "]" & by & "]"
                 If Directory.Exists(ExportPath) Then
                     Directory.Delete(ExportPath, True)
                     Directory.CreateDirectory(Path.GetDirectoryName(ExportPath))
@@ -66,11 +65,11 @@ Partial Public Class FormProgress
                     Select Case by
                         Case "Servicename"
                             Dim picon As String = GetCheckData.Item(i).Item(0)
-                            Dim piconrg As String = SettingsAccess.Settings.piconpath & "]" & type & "]" & by & "]" & picon & ".png"
+                            Dim piconrg As String = My.Settings.piconpath & "]" & type & "]" & by & "]" & picon & ".png"
                             LB_Details.Text = Language.GetString("C_ExportCreatingPicon") & "! " & GetCheckData.Item(i).Item(0)
                             LB_Status.Text = CStr(i + 1) + " von " + CStr(P_Status.Maximum)
                             If File.Exists(piconrg) Then
-                                Dim CopyPath As String = SettingsAccess.Settings.exportpath & "]" & Date.Today & "]" & folderse & "]" & type & "]" & by & "]" & picon & ".png"
+                                Dim CopyPath As String = My.Settings.exportpath & "]" & Date.Today & "]" & folderse & "]" & type & "]" & by & "]" & picon & ".png"
                                 If Not Directory.Exists(Path.GetDirectoryName(CopyPath)) Then
                                     Directory.CreateDirectory(Path.GetDirectoryName(CopyPath))
                                 End If
@@ -83,20 +82,20 @@ Partial Public Class FormProgress
                                 LanguageString = Language.GetString("C_PiconNotExisting")
                                 LanguageString = LanguageString.Replace("$ServiceString", type)
                                 LanguageString = LanguageString.Replace("$anylonganddatasting", picon)
-                                AppServices.Forms.FormLog.TB_Log.Text &= LanguageString & Environment.NewLine
+                                My.Forms.FormLog.TB_Log.Text &= LanguageString & Environment.NewLine
                                 fehler += 1
                             End If
                         Case "SNR_NS_ON_ES_TS"
                             Dim piconname As String = GetCheckData.Item(i).Item(0)
                             Dim serviceList() As String = (GetCheckData.Item(i).Item(5) & ";" & GetCheckData.Item(i).Item(1) & ";" & GetCheckData.Item(i).Item(3) & ";" & GetCheckData.Item(i).Item(4) & ";" & ToHexString(GetCheckData.Item(i).Item(2))).Split(";")
-                            Dim picon As String = AppServices.Forms.FormMain.BuildReferenceKey(serviceList)
-                            Dim piconrg As String = SettingsAccess.Settings.piconpath & "]" & type & "]" & by & "]" & picon & ".png"
+                            Dim picon As String = My.Forms.FormMain.BuildReferenceKey(serviceList)
+                            Dim piconrg As String = My.Settings.piconpath & "]" & type & "]" & by & "]" & picon & ".png"
 
                             LB_Details.Text = Language.GetString("C_ExportCreatingPicon") & "! " & picon
                             LB_Status.Text = CStr(i + 1) + " von " + CStr(P_Status.Maximum)
 
                             If File.Exists(piconrg) Then
-                                Dim CopyPath As String = SettingsAccess.Settings.exportpath & "]" & Date.Today & "]" & folderse & "]" & type & "]" & by & "]" & picon & ".png"
+                                Dim CopyPath As String = My.Settings.exportpath & "]" & Date.Today & "]" & folderse & "]" & type & "]" & by & "]" & picon & ".png"
                                 If Not Directory.Exists(Path.GetDirectoryName(CopyPath)) Then
                                     Directory.CreateDirectory(Path.GetDirectoryName(CopyPath))
                                 End If
@@ -110,7 +109,7 @@ Partial Public Class FormProgress
                                 LanguageString = LanguageString.Replace("$ServiceString", type)
                                 LanguageString = LanguageString.Replace("$anylonganddatasting", piconname)
                                 LanguageString = LanguageString.Replace("($PiconrepoZugriff)", picon)
-                                AppServices.Forms.FormLog.TB_Log.Text &= LanguageString & Environment.NewLine
+                                My.Forms.FormLog.TB_Log.Text &= LanguageString & Environment.NewLine
                                 fehler += 1
                             End If
                     End Select
@@ -128,12 +127,12 @@ Partial Public Class FormProgress
                         GetBouquetCheckData.DataSource = CheckBouquetData.Tables(i)
                     End If
                 Next i
-                If SettingsAccess.Settings.channelfilter = True Then
+                If My.Settings.channelfilter = True Then
                     TypeFilter = ""
                     HexTypeFilter = ""
                     ServiceTypes.Clear()
                     HexServiceTypes.Clear()
-                    For Each servicetype As String In SettingsAccess.Settings.servicetypes.Split(",")
+                    For Each servicetype As String In My.Settings.servicetypes.Split(",")
                         ServiceTypes.Add("'" + servicetype + "*")
                         HexServiceTypes.Add("'" + ToUpperHexString(servicetype) + "*")
                     Next
@@ -159,12 +158,12 @@ Partial Public Class FormProgress
                 End If
                 LanguageString = Language.GetString("U_TB_Log_ExportPicons")
                 LanguageString = LanguageString.Replace("$AnzahlSender", type)
-                AppServices.Forms.FormLog.TB_Log.Text &= Environment.NewLine
-                AppServices.Forms.FormLog.TB_Log.Text &= LanguageString & " " + by & "- " & Language.GetString("Iūɠͣѭ") & ""
-                AppServices.Forms.FormLog.TB_Log.Text &= Environment.NewLine
+                My.Forms.FormLog.TB_Log.Text &= Environment.NewLine
+                My.Forms.FormLog.TB_Log.Text &= LanguageString & " " + by & "- " & Language.GetString("Iūɠͣѭ") & ""
+                My.Forms.FormLog.TB_Log.Text &= Environment.NewLine
                 P_Status.Value = 0
                 P_Status.Maximum = GetBouquetCheckData.Count
-                Dim was() As String = SettingsAccess.Settings.lastservicefile.Split("\")
+                Dim was() As String = My.Settings.lastservicefile.Split("\")
                 Dim folderse As String = was(was.Length - 2)
                 For counter As Integer = 0 To GetBouquetCheckData.Count - 1
                     ID = ParseHexString(GetBouquetCheckData.Item(counter).Item(3))
@@ -185,7 +184,7 @@ Partial Public Class FormProgress
                                 Else
                                     piconname = GetBouquetCheckData.Item(counter).Item(8)
                                 End If
-                                piconrg = SettingsAccess.Settings.piconpath & "]" & type & "]" & by & "]" & Regex.Replace(piconname, "[\\\:\*\?""<>\|]", SettingsAccess.Settings.replacechar) & ".png"
+                                piconrg = My.Settings.piconpath & "]" & type & "]" & by & "]" & Regex.Replace(piconname, "[\\\:\*\?""<>\|]", My.Settings.replacechar) & ".png"
 
                             Else
                                 GetCheckData.RemoveFilter()
@@ -196,14 +195,14 @@ Partial Public Class FormProgress
                                     Else
                                         piconname = GetBouquetCheckData.Item(counter).Item(8)
                                     End If
-                                    piconrg = SettingsAccess.Settings.piconpath & "]" & type & "]" & by & "]" & Regex.Replace(piconname, "[\\\:\*\?""<>\|]", SettingsAccess.Settings.replacechar) & ".png"
+                                    piconrg = My.Settings.piconpath & "]" & type & "]" & by & "]" & Regex.Replace(piconname, "[\\\:\*\?""<>\|]", My.Settings.replacechar) & ".png"
 
                                 End If
                             End If
                             LB_Details.Text = Language.GetString("C_ExportCreatingPicon") & "! " & piconname
                             LB_Status.Text = CStr(counter + 1) + " von " + CStr(P_Status.Maximum)
                             If File.Exists(piconrg) Then
-                                Dim CopyPath As String = SettingsAccess.Settings.exportpath & "]" & Date.Today & "]" & folderse & "]" & type & "]" & by & "]" & Regex.Replace(piconname, "[\\\:\*\?""<>\|]", SettingsAccess.Settings.replacechar) & ".png"
+                                Dim CopyPath As String = My.Settings.exportpath & "]" & Date.Today & "]" & folderse & "]" & type & "]" & by & "]" & Regex.Replace(piconname, "[\\\:\*\?""<>\|]", My.Settings.replacechar) & ".png"
                                 If Not Directory.Exists(Path.GetDirectoryName(CopyPath)) Then
                                     Directory.CreateDirectory(Path.GetDirectoryName(CopyPath))
                                 End If
@@ -216,7 +215,7 @@ Partial Public Class FormProgress
                                 LanguageString = Language.GetString("C_PiconNotExisting")
                                 LanguageString = LanguageString.Replace("$ServiceString", type)
                                 LanguageString = LanguageString.Replace("$anylonganddatasting", piconname)
-                                AppServices.Forms.FormLog.TB_Log.Text &= LanguageString & Environment.NewLine
+                                My.Forms.FormLog.TB_Log.Text &= LanguageString & Environment.NewLine
                                 fehler += 1
                             End If
                         Case "SNR_NS_ON_ES_TS"
@@ -228,22 +227,22 @@ Partial Public Class FormProgress
                             If GetCheckData.Count > 0 Then
                                 piconname = GetCheckData.Item(0).Item(0)
                                 Dim serviceList() As String = (GetCheckData.Item(0).Item(5) & ";" & GetCheckData.Item(0).Item(1) & ";" & GetCheckData.Item(0).Item(3) & ";" & GetCheckData.Item(0).Item(4) & ";" & ToHexString(GetCheckData.Item(0).Item(2))).Split(";")
-                                piconsrg = AppServices.Forms.FormMain.BuildReferenceKey(serviceList)
-                                piconrg = SettingsAccess.Settings.piconpath & "]" & type & "]" & by & "]" & piconsrg & ".png"
+                                piconsrg = My.Forms.FormMain.BuildReferenceKey(serviceList)
+                                piconrg = My.Settings.piconpath & "]" & type & "]" & by & "]" & piconsrg & ".png"
                             Else
                                 GetCheckData.RemoveFilter()
                                 GetCheckData.Filter = "" & GetBouquetCheckData.Item(counter).Item(4) & "" & GetBouquetCheckData.Item(counter).Item(5) & "" & GetBouquetCheckData.Item(counter).Item(6) & "&"
                                 If GetCheckData.Count > 0 Then
                                     piconname = GetCheckData.Item(0).Item(0)
                                     Dim serviceList() As String = (GetCheckData.Item(0).Item(5) & ";" & GetCheckData.Item(0).Item(1) & ";" & GetCheckData.Item(0).Item(3) & ";" & GetCheckData.Item(0).Item(4) & ";" & ToHexString(GetCheckData.Item(0).Item(2))).Split(";")
-                                    piconsrg = AppServices.Forms.FormMain.BuildReferenceKey(serviceList)
-                                    piconrg = SettingsAccess.Settings.piconpath & "]" & type & "]" & by & "]" & piconsrg & ".png"
+                                    piconsrg = My.Forms.FormMain.BuildReferenceKey(serviceList)
+                                    piconrg = My.Settings.piconpath & "]" & type & "]" & by & "]" & piconsrg & ".png"
                                 End If
                             End If
                             LB_Details.Text = Language.GetString("C_ExportCreatingPicon") & "! " & piconsrg
                             LB_Status.Text = CStr(counter + 1) + " von " + CStr(P_Status.Maximum)
                             If File.Exists(piconrg) Then
-                                Dim CopyPath As String = SettingsAccess.Settings.exportpath & "]" & Date.Today & "]" & folderse & "]" & type & "]" & by & "]" & piconsrg & ".png"
+                                Dim CopyPath As String = My.Settings.exportpath & "]" & Date.Today & "]" & folderse & "]" & type & "]" & by & "]" & piconsrg & ".png"
                                 If Not Directory.Exists(Path.GetDirectoryName(CopyPath)) Then
                                     Directory.CreateDirectory(Path.GetDirectoryName(CopyPath))
                                 End If
@@ -257,7 +256,7 @@ Partial Public Class FormProgress
                                 LanguageString = LanguageString.Replace("$ServiceString", type)
                                 LanguageString = LanguageString.Replace("$anylonganddatasting", piconname)
                                 LanguageString = LanguageString.Replace("($PiconrepoZugriff)", piconsrg)
-                                AppServices.Forms.FormLog.TB_Log.Text &= LanguageString & Environment.NewLine
+                                My.Forms.FormLog.TB_Log.Text &= LanguageString & Environment.NewLine
                                 fehler += 1
                             End If
                     End Select
@@ -267,19 +266,19 @@ Partial Public Class FormProgress
             End If
 
             If fehler > 0 Then
-                AppServices.Forms.FormLog.TB_Log.Text &= Environment.NewLine
+                My.Forms.FormLog.TB_Log.Text &= Environment.NewLine
                 LanguageString = Language.GetString("U_TB_Log_ExportPiconsOK")
                 LanguageString = LanguageString.Replace("&ŇɆ", PiconFiles)
                 LanguageString = LanguageString.Replace("'ń", PiconFiles - copy - fehler)
-                AppServices.Forms.FormLog.TB_Log.Text += LanguageString & Environment.NewLine
-                AppServices.Forms.FormLog.TB_Log.Text &= Environment.NewLine
+                My.Forms.FormLog.TB_Log.Text += LanguageString & Environment.NewLine
+                My.Forms.FormLog.TB_Log.Text &= Environment.NewLine
             Else
-                AppServices.Forms.FormLog.TB_Log.Text &= Language.GetString("U_TB_Log_ExportPiconsNOTOK").Replace("$Anzahl", PiconFiles) & Environment.NewLine
-                AppServices.Forms.FormLog.TB_Log.Text &= Environment.NewLine
+                My.Forms.FormLog.TB_Log.Text &= Language.GetString("U_TB_Log_ExportPiconsNOTOK").Replace("$Anzahl", PiconFiles) & Environment.NewLine
+                My.Forms.FormLog.TB_Log.Text &= Environment.NewLine
             End If
 
         Catch ex As Exception
-            AppServices.Forms.FormMain.WriteErrorLog("C_Error", ex.ToString())
+            My.Forms.FormMain.WriteErrorLog("C_Error", ex.ToString())
             MsgBox(Language.GetString("U_ExportPiconError"), MsgBoxStyle.Critical, Language.GetString("C_Error"))
         End Try
     End Sub

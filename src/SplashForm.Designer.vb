@@ -33,7 +33,7 @@ Partial Class SplashForm
         '
         Me.P_Splash.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.P_Splash.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.P_Splash.Image = Global.App.Imaging.Cache.AppResources.Splash
+        Me.P_Splash.Image = Global.App.My.Resources.Splash
         Me.P_Splash.Location = New System.Drawing.Point(0, 0)
         Me.P_Splash.Name = "P_Splash"
         Me.P_Splash.Size = New System.Drawing.Size(250, 100)

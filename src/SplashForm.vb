@@ -3,8 +3,8 @@ Public Class SplashForm
     Private Sub SplashForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
 
-            If Configuration.SettingsAccess.Settings.restart Then
-                Configuration.AppServices.Forms.FormMain.ShowDialog()
+            If My.Settings.restart Then
+                My.Forms.FormMain.ShowDialog()
                 Me.Close()
             Else
                 Me.Opacity = 0
@@ -19,7 +19,7 @@ Public Class SplashForm
 #Region "Splash-FadeIn"
 
     Private Sub TI_FadeIn_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TI_FadeIn.Tick
-        If Configuration.SettingsAccess.Settings.formeffect = True Then
+        If My.Settings.formeffect = True Then
             Me.Opacity += 0.03
         Else
             Me.Opacity = 1
@@ -37,15 +37,15 @@ Public Class SplashForm
 #Region "Splash-FadeOut"
 
     Private Sub TI_FadeOut_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TI_FadeOut.Tick
-        If Configuration.SettingsAccess.Settings.formeffect = True Then
+        If My.Settings.formeffect = True Then
             Me.Opacity -= 0.03
         Else
             Me.Opacity = 0
         End If
         If Me.Opacity = 0 Then
             TI_FadeOut.Enabled = False
-            Configuration.AppServices.Forms.FormMain.NI_Tray.Visible = True
-            Configuration.AppServices.Forms.FormMain.ShowDialog()
+            My.Forms.FormMain.NI_Tray.Visible = True
+            My.Forms.FormMain.ShowDialog()
             Me.Close()
         End If
     End Sub

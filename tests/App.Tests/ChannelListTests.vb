@@ -1,8 +1,6 @@
 Imports System.Data
 Imports System.IO
 Imports System.Reflection
-Imports App.Configuration
-Imports App.Imaging.Cache
 
 ' The channel list on data/ (a service list with a satellite, a cable and a terrestrial transponder, two bouquets),
 ' through the forms' own methods from the step after ParseServiceFile, whose format checks go through StringDecoder.
@@ -25,24 +23,24 @@ Public Class ChannelListTests
         SetField(Writer, "tmpType", Lines(0))
         SetField(Writer, "tmpTransponderList", Lines.Skip(2).Take(Services - 3).Where(Function(Line) Line <> "/").ToList())
         SetField(Writer, "tmpServiceList", Lines.Skip(Services + 1).Take(Lines.Length - Services - 3).ToList())
-        SettingsAccess.Settings.lastsourcefile = Path.Combine(Data, "lamedb")
-        SettingsAccess.Settings.lastservicefile = Path.Combine(Work, "lamedb.xml")
-        SettingsAccess.Settings.lastbonquetfile = Path.Combine(Work, "bougetsdata.xml")
-        Writer.WriteChannelFile(SettingsAccess.Settings.lastservicefile)
+        My.Settings.lastsourcefile = Path.Combine(Data, "lamedb")
+        My.Settings.lastservicefile = Path.Combine(Work, "lamedb.xml")
+        My.Settings.lastbonquetfile = Path.Combine(Work, "bougetsdata.xml")
+        Writer.WriteChannelFile(My.Settings.lastservicefile)
         For Each Bouquet As String In Directory.GetFiles(Data, "userbouquet.*").OrderBy(Function(Name) Name)
             GetType(FormMain).GetMethod("ImportBouquetFile", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Writer, {Bouquet})
         Next
-        Writer.WriteBouquetFile(SettingsAccess.Settings.lastbonquetfile)
+        Writer.WriteBouquetFile(My.Settings.lastbonquetfile)
         Writer.Dispose()
 
         Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory)
-        Dim Main As FormMain = AppServices.Forms.FormMain
-        If Main.Language Is Nothing Then Main.LoadLanguage(SettingsAccess.Settings.languagefile, StringDecoder.Decode("vŬɤͭ"), 16)
+        Dim Main As FormMain = My.Forms.FormMain
+        If Main.Language Is Nothing Then Main.LoadLanguage(My.Settings.languagefile, StringDecoder.Decode("vŬɤͭ"), 16)
         Main.ChannelData.Reset()
         Main.BouquetData.Reset()
-        Main.ChannelData.ReadXml(SettingsAccess.Settings.lastservicefile)
-        Main.BouquetData.ReadXmlSchema(New StringReader(AppResources.bouquetschema))
-        Main.BouquetData.ReadXml(SettingsAccess.Settings.lastbonquetfile)
+        Main.ChannelData.ReadXml(My.Settings.lastservicefile)
+        Main.BouquetData.ReadXmlSchema(New StringReader(My.Resources.bouquetschema))
+        Main.BouquetData.ReadXml(My.Settings.lastbonquetfile)
         Return Main
     End Function
 
@@ -94,7 +92,7 @@ Public Class ChannelListTests
         Main.CB_Keep.Checked = False : Main.CB_Hide.Checked = True : Main.PmtCheckBox.Checked = False : Main.TB_VideoPid.Text = "4096"
         Main.ApplyChannelEdit("Das Erste HD", "10301,12582912,1019,1,25")
         Dim Saved As New DataSet
-        Saved.ReadXml(SettingsAccess.Settings.lastservicefile)
+        Saved.ReadXml(My.Settings.lastservicefile)
         Dim Row As DataRow = Saved.Tables("service").Rows(0)
         Assert.Equal("Das Erste HD,1,0,1,4096", String.Join(",", Row(0), Row(8), Row(9), Row(10), Row(11)))
 
@@ -104,7 +102,7 @@ Public Class ChannelListTests
         Main.CB_Hide.Checked = False
         Assert.Empty(MessageBoxes.Closed(Sub() Main.ApplyChannelEdit("Das Erste's HD", "10301,12582912,1019,1,25")))
         Saved = New DataSet
-        Saved.ReadXml(SettingsAccess.Settings.lastservicefile)
+        Saved.ReadXml(My.Settings.lastservicefile)
         Row = Saved.Tables("service").Rows(0)
         Assert.Equal("Das Erste's HD,1", String.Join(",", Row(0), Row(9)))
     End Sub
@@ -115,14 +113,15 @@ Public Class ChannelListTests
         Dim Main As FormMain = OpenCache()
         Main.ServiceInfo = Main.ChannelData.Copy()
         Assert.Single(MessageBoxes.Closed(Sub() Main.LoadServices()))
-        Assert.True(File.Exists(SettingsAccess.Settings.lastservicefile))
+        Assert.True(File.Exists(My.Settings.lastservicefile))
     End Sub
 
     ' Open: the window that opens with the list grows to its full height, then its timer stops.
     <Fact>
     Public Sub OpenedWindowStopsGrowingAtItsFullHeight()
-        SettingsAccess.Settings.firststart = False
-        Dim Main As FormMain = AppServices.Forms.FormMain
+        My.Settings.firststart = False
+        Directory.CreateDirectory(My.Settings.servicepath) ' the start's clean-up lists it
+        Dim Main As FormMain = My.Forms.FormMain
         Main.Show()
         Main.Height = 75
         Main.TI_Open.Enabled = True
@@ -144,10 +143,10 @@ Public Class ChannelListTests
         Dim Port As String = If(Environment.GetEnvironmentVariable("RECEIVER_FTP_PORT"), "2121")
         Dim Box As String = Path.Combine(Work, "box")
         Directory.CreateDirectory(Box)
-        SettingsAccess.Settings.lastsourcefile = Path.Combine(Box, "bouquets.tv")
+        My.Settings.lastsourcefile = Path.Combine(Box, "bouquets.tv")
         File.WriteAllText(Box & "]bouquets.tv", "#NAME Sent (TV)" & vbLf)
         File.Copy(Path.Combine(Data, "lamedb"), Box & "]lamedb", True)
-        SettingsAccess.Settings.networkprofiles.Add("Upload,127.0.0.1," & Port & ",receiver,receiver,True,Gİ,,/etc/enigma2/,/etc/enigma2/,,/")
+        My.Settings.networkprofiles.Add("Upload,127.0.0.1," & Port & ",receiver,receiver,True,Gİ,,/etc/enigma2/,/etc/enigma2/,,/")
         Main.Profile = "Upload"
         Dim Progress As New FormProgress()
         Progress.LoadLanguage()
@@ -166,8 +165,8 @@ Public Class ChannelListTests
     <Fact>
     Public Sub ChannelPiconIsAddedCopiedAndDeleted()
         Dim Main As New FormMain()
-        SettingsAccess.Settings.piconpath = Path.Combine(Work, "picons")
-        Main.SymlinkData.ReadXmlSchema(New StringReader(AppResources.symlinkschema))
+        My.Settings.piconpath = Path.Combine(Work, "picons")
+        Main.SymlinkData.ReadXmlSchema(New StringReader(My.Resources.symlinkschema))
         Main.SymlinkBindData.DataSource = Main.SymlinkData.Tables(0)
         Main.S_Name = "Das Erste HD"
         Main.S_Reference = "1_0_19_283D_3FB_1_C00000_0_0_0"
@@ -175,13 +174,13 @@ Public Class ChannelListTests
         Using Picon As New System.Drawing.Bitmap(220, 132)
             Picon.Save(Png, System.Drawing.Imaging.ImageFormat.Png)
         End Using
-        Main.ImportPicture(Png, AppResources.TRANSPARENT, AppResources.NAMETYPE, True)
-        Main.ProcessPiconFile(AppResources.TRANSPARENT, AppResources.NAMETYPE)
-        Main.RemovePicture(Main.S_Name, AppResources.TRANSPARENT, AppResources.NAMETYPE)
-        Dim Style As String = Path.Combine(SettingsAccess.Settings.piconpath, AppResources.TRANSPARENT)
-        Assert.False(File.Exists(Path.Combine(Style, AppResources.NAMETYPE, "Das Erste HD.png")))
+        Main.ImportPicture(Png, My.Resources.TRANSPARENT, My.Resources.NAMETYPE, True)
+        Main.ProcessPiconFile(My.Resources.TRANSPARENT, My.Resources.NAMETYPE)
+        Main.RemovePicture(Main.S_Name, My.Resources.TRANSPARENT, My.Resources.NAMETYPE)
+        Dim Style As String = Path.Combine(My.Settings.piconpath, My.Resources.TRANSPARENT)
+        Assert.False(File.Exists(Path.Combine(Style, My.Resources.NAMETYPE, "Das Erste HD.png")))
         Assert.True(File.Exists(Path.Combine(Style, Main.S_Reference & ".png")))
-        Assert.Contains("Das Erste HD.png", File.ReadAllText(Path.Combine(SettingsAccess.Settings.piconpath, "symlink.xml")))
+        Assert.Contains("Das Erste HD.png", File.ReadAllText(Path.Combine(My.Settings.piconpath, "symlink.xml")))
         Main.Dispose()
     End Sub
 
@@ -196,7 +195,7 @@ Public Class ChannelListTests
         Bouquet.LB_Bouquet.Items.Add("Favourites (TV)")
         Bouquet.B_Save.PerformClick()
         Dim Saved As New DataSet
-        Saved.ReadXml(SettingsAccess.Settings.lastbonquetfile)
+        Saved.ReadXml(My.Settings.lastbonquetfile)
         Assert.Equal("0,1", String.Join(",", Saved.Tables("lŪɧͧѹ").Select("key = 'userbouquet.regional.tv' OR key = 'userbouquet.favourites.tv'", "key DESC").Select(Function(Row) Row("index"))))
     End Sub
 
@@ -211,7 +210,7 @@ Public Class ChannelListTests
         Format.SaveServiceData()
         Format.Dispose()
         Dim Saved As New DataSet
-        Saved.ReadXml(SettingsAccess.Settings.lastservicefile)
+        Saved.ReadXml(My.Settings.lastservicefile)
         Assert.Equal("Version 3.", Saved.Tables("pop").Rows(0)(2))
         Dim Progress As New FormProgress()
         Progress.LoadLanguage()

@@ -1,4 +1,3 @@
-Imports App.Configuration
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -7,9 +6,9 @@ Public Class StartTests
     <Fact>
     Public Sub MainWindowLoadsWithLanguageAndMenus()
         IO.Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory)
-        IO.Directory.CreateDirectory(SettingsAccess.Settings.servicepath)
-        SettingsAccess.Settings.firststart = False
-        Dim Main As FormMain = AppServices.Forms.FormMain
+        IO.Directory.CreateDirectory(My.Settings.servicepath)
+        My.Settings.firststart = False
+        Dim Main As FormMain = My.Forms.FormMain
         Main.Show()
         Try
             Assert.Equal(Main.Language.GetString("MI_SaveAs"), Main.MI_SaveAs.Text)
