@@ -1,7 +1,7 @@
 Public Class FormLog
     Dim Language As System.Resources.ResourceManager
 
-    Private Sub LogViewForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormLog_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         TB_Log.SelectionStart = 0
         Call ApplyLanguageText()
     End Sub

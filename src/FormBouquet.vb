@@ -4,7 +4,7 @@ Public Class FormBouquet
 
     Dim BouquetFileTypeList As New List(Of String)
 
-    Private Sub Bouquet_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormBouquet_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call ApplyLocalizedText()
         C_Type.SelectedIndex = 0
     End Sub

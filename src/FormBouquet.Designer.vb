@@ -54,7 +54,7 @@ Partial Class FormBouquet
         Me.C_Type.Size = New System.Drawing.Size(94, 21)
         Me.C_Type.TabIndex = 2
         '
-        'BouquetEditForm
+        'FormBouquet
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font

@@ -258,7 +258,7 @@ Partial Class FormConvert
         Me.CD_Change.Color = System.Drawing.Color.Transparent
         Me.CD_Change.FullOpen = True
         '
-        'PiconConvertForm
+        'FormConvert
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font

@@ -1,6 +1,6 @@
 Public Class FormProfil
 
-    Private Sub AddProfileForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub FormProfil_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         ApplyLanguage()
     End Sub
 

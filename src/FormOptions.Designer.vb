@@ -1217,7 +1217,7 @@ Partial Class FormOptions
         Me.TAB_Picons.Text = StringDecoder.Decode("")
         Me.TAB_Picons.UseVisualStyleBackColor = True
         '
-        'OptionsForm
+        'FormOptions
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font

@@ -46,7 +46,7 @@ Partial Class FormAbout
         Me.RTB_Credits.TabIndex = 2
         Me.RTB_Credits.Text = ""
         '
-        'AboutForm
+        'FormAbout
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font

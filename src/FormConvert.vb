@@ -8,7 +8,7 @@ Public Class FormConvert
     Public pngquant As String
 #End Region
 #Region "startup"
-    Private Sub FormConverter_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormConvert_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.C_Template.Items.Clear()
         'extract pngquant.exe to the temp folder
         pngquant = System.IO.Path.GetTempPath() & "pngquant.exe"
@@ -48,7 +48,7 @@ Public Class FormConvert
         Me.C_Format.SelectedIndex = 0
     End Sub
 
-    Private Sub FormConverter_Closing(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Closing
+    Private Sub FormConvert_Closing(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Closing
         If Not Convert Then System.IO.File.Delete(pngquant)
     End Sub
 #End Region

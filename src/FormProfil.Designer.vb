@@ -55,7 +55,7 @@ Partial Class FormProfil
         Me.LB_AddProfil.Text = ""
         Me.LB_AddProfil.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
-        'AddProfileForm
+        'FormProfil
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font

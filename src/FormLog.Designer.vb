@@ -48,7 +48,7 @@ Partial Class FormLog
         Me.B_Close.Text = "_Close"
         Me.B_Close.UseVisualStyleBackColor = True
         '
-        'LogViewForm
+        'FormLog
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font

@@ -8,7 +8,7 @@ Public Class FormSelect
     Public CheckBoxList As New List(Of CheckBox)
 
 
-    Private Sub PiconForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormSelect_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         With CheckBoxList
             .Add(CB_3DPiconsName)

@@ -2,7 +2,7 @@ Imports System.IO
 
 Public Class FormFormat
     Dim Language As System.Resources.ResourceManager
-    Private Sub ServiceSaveForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormFormat_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call LoadFormatOptions()
         Call ApplyChannelFilter()
     End Sub

@@ -54,7 +54,7 @@ Partial Class FormFormat
         Me.LB_Format.TabIndex = 2
         Me.LB_Format.Text = "Format"
         '
-        'ServiceSaveForm
+        'FormFormat
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font

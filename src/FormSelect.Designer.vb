@@ -131,7 +131,7 @@ Partial Class FormSelect
         Me.CB_SDPiconsReference.Text = ""
         Me.CB_SDPiconsReference.UseVisualStyleBackColor = True
         '
-        'PiconForm
+        'FormSelect
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
