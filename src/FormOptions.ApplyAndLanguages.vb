@@ -91,8 +91,8 @@ Partial Public Class FormOptions
                 Case Language.GetString(StringDecoder.Decode("QŅ"))
                     My.Settings.mainpiconstyle = StringDecoder.Decode("QŅ")
             End Select
-            Dim TMPS() As String = TB_PiconSize.Text.Split(":"c)
-            My.Settings.piconsize = New Size(TMPS(0), TMPS(1))
+            Dim SizeParts() As String = TB_PiconSize.Text.Split(":"c)
+            My.Settings.piconsize = New Size(SizeParts(0), SizeParts(1))
             My.Settings.replacechar = TB_SpecialChar.Text
             Select Case C_ThumbnailStyle.Text
                 Case Language.GetString(StringDecoder.Decode("JŅ"))
@@ -102,19 +102,19 @@ Partial Public Class FormOptions
                 Case Language.GetString(StringDecoder.Decode("QŅ"))
                     My.Settings.thumbnailstyle = StringDecoder.Decode("QŅ")
             End Select
-            TMPS = TB_ThumbnailSize.Text.Split(":"c)
-            My.Settings.thumbnailsize = New Size(TMPS(0), TMPS(1))
+            SizeParts = TB_ThumbnailSize.Text.Split(":"c)
+            My.Settings.thumbnailsize = New Size(SizeParts(0), SizeParts(1))
             My.Settings.piconpath = TB_PiconPath.Text
             My.Settings.exportpath = TB_ExportPath.Text
             My.Settings.templatepath = TB_TemplatePath.Text
             If Directory.Exists(My.Settings.piconpath) = False Then Directory.CreateDirectory(My.Settings.piconpath)
             If Directory.Exists(My.Settings.exportpath) = False Then Directory.CreateDirectory(My.Settings.exportpath)
-            TMPS = TB_HDPiconSize.Text.Split(":"c)
-            My.Settings.hdpiconsize = New Size(TMPS(0), TMPS(1))
-            TMPS = TB_SDPiconSize.Text.Split(":"c)
-            My.Settings.sdpiconsize = New Size(TMPS(0), TMPS(1))
-            TMPS = TB_3DPiconSize.Text.Split(":"c)
-            My.Settings.d3piconsize = New Size(TMPS(0), TMPS(1))
+            SizeParts = TB_HDPiconSize.Text.Split(":"c)
+            My.Settings.hdpiconsize = New Size(SizeParts(0), SizeParts(1))
+            SizeParts = TB_SDPiconSize.Text.Split(":"c)
+            My.Settings.sdpiconsize = New Size(SizeParts(0), SizeParts(1))
+            SizeParts = TB_3DPiconSize.Text.Split(":"c)
+            My.Settings.d3piconsize = New Size(SizeParts(0), SizeParts(1))
             If CB_Symlinks.Checked = True Then
                 My.Settings.winsymlinks = True
             Else
@@ -145,12 +145,12 @@ Partial Public Class FormOptions
 #End Region
 
 #Region "Language"
-    Private Sub DecryptLanguageFile(ByVal i As String, ByVal key As String, ByVal ivLength As Integer)
+    Private Sub DecryptLanguageFile(ByVal fileName As String, ByVal key As String, ByVal ivLength As Integer)
         Try
             Dim RijndaelAlg As RijndaelManaged = New RijndaelManaged
             Dim HashProvider As MD5CryptoServiceProvider = New MD5CryptoServiceProvider
             Dim HashBytes() As Byte = HashProvider.ComputeHash(Encoding.UTF8.GetBytes(key))
-            Dim InStream As FileStream = New FileStream(i, FileMode.Open, FileAccess.Read, FileShare.Read)
+            Dim InStream As FileStream = New FileStream(fileName, FileMode.Open, FileAccess.Read, FileShare.Read)
             Dim DecFilename As String = Path.GetTempFileName
             Dim OutStream As FileStream = New FileStream(DecFilename, FileMode.Create, FileAccess.Write, FileShare.None)
             Dim IV(ivLength - 1) As Byte

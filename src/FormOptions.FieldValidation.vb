@@ -7,7 +7,7 @@ Partial Public Class FormOptions
 #End Region
 
 #Region "Textboxes Validations"
-    Private Sub ValidateTabZeroFieldA(ByVal sender As Object, ByVal e As EventArgs) Handles TB_CommandDelay.LostFocus
+    Private Sub ValidateCommandDelay(ByVal sender As Object, ByVal e As EventArgs) Handles TB_CommandDelay.LostFocus
         Dim isError As Boolean = Not IsValidNumber(DirectCast(sender, TextBox).Text)
         If isError Then
             DirectCast(sender, TextBox).BackColor = Color.Red
@@ -29,8 +29,8 @@ Partial Public Class FormOptions
         End If
     End Sub
 
-    Private Sub ValidateTabOneField(ByVal sender As Object, ByVal e As EventArgs) Handles TB_UserName.LostFocus, TB_Password.LostFocus
-        Dim isError As Boolean = Not IsValidPathText(DirectCast(sender, TextBox).Text)
+    Private Sub ValidateLogin(ByVal sender As Object, ByVal e As EventArgs) Handles TB_UserName.LostFocus, TB_Password.LostFocus
+        Dim isError As Boolean = Not IsValidLoginText(DirectCast(sender, TextBox).Text)
         If isError Then
             DirectCast(sender, TextBox).BackColor = Color.Red
             TBError = True
@@ -51,7 +51,7 @@ Partial Public Class FormOptions
         End If
     End Sub
 
-    Private Sub ValidateTabThreeField(ByVal sender As Object, ByVal e As EventArgs) Handles TB_SpecialChar.LostFocus
+    Private Sub ValidateSpecialChars(ByVal sender As Object, ByVal e As EventArgs) Handles TB_SpecialChar.LostFocus
         Dim isError As Boolean = Not HasNoInvalidChars(DirectCast(sender, TextBox).Text)
         If isError Then
             DirectCast(sender, TextBox).BackColor = Color.Red
@@ -73,7 +73,7 @@ Partial Public Class FormOptions
         End If
     End Sub
 
-    Private Sub ValidateTabOneAltField(ByVal sender As Object, ByVal e As EventArgs) Handles TB_Port.LostFocus
+    Private Sub ValidatePort(ByVal sender As Object, ByVal e As EventArgs) Handles TB_Port.LostFocus
         Dim isError As Boolean = Not IsValidNumber(DirectCast(sender, TextBox).Text)
         If isError Then
             DirectCast(sender, TextBox).BackColor = Color.Red
@@ -95,7 +95,7 @@ Partial Public Class FormOptions
         End If
     End Sub
 
-    Private Sub ValidateTabZeroAltField(ByVal sender As Object, ByVal e As EventArgs) Handles TB_ListDelete.LostFocus
+    Private Sub ValidateListDelete(ByVal sender As Object, ByVal e As EventArgs) Handles TB_ListDelete.LostFocus
         Dim isError As Boolean = Not IsValidNumber(DirectCast(sender, TextBox).Text)
         If isError Then
             DirectCast(sender, TextBox).BackColor = Color.Red
@@ -117,8 +117,8 @@ Partial Public Class FormOptions
         End If
     End Sub
 
-    Private Sub ValidateTabTwoField(ByVal sender As Object, ByVal e As EventArgs)
-        Dim isError As Boolean = Not IsValidFileName(DirectCast(sender, TextBox).Text)
+    Private Sub ValidateDigitsOnly(ByVal sender As Object, ByVal e As EventArgs)
+        Dim isError As Boolean = Not IsDigitsOnly(DirectCast(sender, TextBox).Text)
         If isError Then
             DirectCast(sender, TextBox).BackColor = Color.Red
             TBError = True
@@ -201,7 +201,7 @@ Partial Public Class FormOptions
         Restart = If(C_PiconType.SelectedItem <> My.Settings.mainpicontype, True, False)
     End Sub
 
-    Private Sub OnRefreshClick(ByVal sender As Object, ByVal e As EventArgs) Handles C_BoxType.SelectedIndexChanged
+    Private Sub OnBoxTypeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles C_BoxType.SelectedIndexChanged
         UpdateBoxTypeControls()
     End Sub
 
@@ -229,7 +229,7 @@ Partial Public Class FormOptions
         End If
     End Sub
 
-    Private Sub OnReloadClick(ByVal sender As Object, ByVal e As EventArgs) Handles C_BoxTypeSoftware.SelectedIndexChanged
+    Private Sub OnBoxTypeSoftwareChanged(ByVal sender As Object, ByVal e As EventArgs) Handles C_BoxTypeSoftware.SelectedIndexChanged
         UpdateBoxTypeControls()
     End Sub
 End Class

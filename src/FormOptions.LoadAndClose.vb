@@ -29,12 +29,11 @@ Partial Public Class FormOptions
         OpenLanguageFile(My.Settings.languagefile)
 
         'Fadein main form
-        Dim i As List(Of Form) = FormMain.FormList
-        i.Remove(Me)
-        If i.Count = 0 Then
+        FormMain.FormList.Remove(Me)
+        If FormMain.FormList.Count = 0 Then
             FormMain.TI_FadeIn.Enabled = True
         Else
-            i(0).WindowState = FormWindowState.Normal
+            FormMain.FormList(0).WindowState = FormWindowState.Normal
         End If
     End Sub
 

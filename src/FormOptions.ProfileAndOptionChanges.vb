@@ -57,7 +57,7 @@ Partial Public Class FormOptions
         End If
     End Sub
 
-    Private Sub OnReloadClick2(ByVal sender As Object, ByVal e As EventArgs) Handles TAB_Profil.Enter
+    Private Sub OnProfileTabEnter(ByVal sender As Object, ByVal e As EventArgs) Handles TAB_Profil.Enter
         UpdateBoxTypeControls()
     End Sub
 
@@ -103,7 +103,7 @@ Partial Public Class FormOptions
         End If
     End Sub
 
-    Private Sub OnOpenProfilesClick(ByVal sender As Object, ByVal e As EventArgs) Handles P_AddProfil.Click
+    Private Sub OnAddProfileClick(ByVal sender As Object, ByVal e As EventArgs) Handles P_AddProfil.Click
         My.Forms.FormProfil.ShowDialog()
     End Sub
 

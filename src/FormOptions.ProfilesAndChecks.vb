@@ -19,9 +19,7 @@ Partial Public Class FormOptions
     Public Sub LoadNetworkProfile(ByVal Name As String)
         Try
             For i = 0 To My.Settings.networkprofiles.Count - 1
-                Dim Current = My.Settings.networkprofiles(i)
-                Dim StringSplit() As String
-                StringSplit = Current.Split(",")
+                Dim StringSplit() As String = My.Settings.networkprofiles(i).Split(",")
                 If StringSplit.Length > 1 Then
                     If StringSplit(0) = Name Then
                         IpAddress = StringSplit(1)
@@ -50,9 +48,7 @@ Partial Public Class FormOptions
     Public Sub SaveNetworkProfile()
         Try
             For i = 0 To My.Settings.networkprofiles.Count - 1
-                Dim Current = My.Settings.networkprofiles(i)
-                Dim StringSplit() As String
-                StringSplit = Current.Split(",")
+                Dim StringSplit() As String = My.Settings.networkprofiles(i).Split(",")
                 If StringSplit(0) = C_Profil.SelectedItem Then
                     If C_BoxType.SelectedItem = Language.GetString("") Then
                         BoxType = StringDecoder.Decode("Fĳɒ")
@@ -136,63 +132,37 @@ Partial Public Class FormOptions
             Return False
         End If
 
-        Dim isValid As Boolean = Regex.IsMatch(strSize, Pattern)
-
-        If isValid = True Then
-            Return True
-        Else
-            Return False
-        End If
+        Return Regex.IsMatch(strSize, Pattern)
     End Function
-    Public Function IsValidPathText(ByVal strPassword As String) As Boolean
+    Public Function IsValidLoginText(ByVal strText As String) As Boolean
         Dim Pattern As String = ""
 
-        Dim isValid As Boolean = Regex.IsMatch(strPassword, Pattern)
-
-        If isValid = True Then
-            Return True
-        Else
-            Return False
-        End If
+        Return Regex.IsMatch(strText, Pattern)
     End Function
-    Public Function IsValidNumber(ByVal strPort As String) As Boolean
+    Public Function IsValidNumber(ByVal strNumber As String) As Boolean
         Dim Pattern As String = StringDecoder.Decode("[Řɧ̨Х")
 
-        If strPort <> "" Then
-            Dim isValid As Boolean = Regex.IsMatch(strPort, Pattern)
-
-            If isValid = True Then
-                Return True
-            Else
-                Return False
-            End If
+        If strNumber <> "" Then
+            Return Regex.IsMatch(strNumber, Pattern)
         Else
             Return False
         End If
     End Function
-    Public Function HasNoInvalidChars(ByVal strService As String) As Boolean
+    Public Function HasNoInvalidChars(ByVal strText As String) As Boolean
         Dim Pattern As String = "^([1]?[0-9][0-9]?|2[0-4][0-9]|25[0-5])$"
 
-        If strService <> "" Then
-            Dim isValid As Boolean = Regex.IsMatch(strService, Pattern)
-
-            If isValid = True Then
+        If strText <> "" Then
+            If Regex.IsMatch(strText, Pattern) = True Then
                 Return False
             End If
         End If
 
         Return True
     End Function
-    Public Function IsValidFileName(ByVal strName As String) As Boolean
+    Public Function IsDigitsOnly(ByVal strText As String) As Boolean
         Dim Pattern As String = "^([0-9])+$"
 
-        Dim isValid As Boolean = Regex.IsMatch(strName, Pattern)
-
-        If isValid = True Then
-            Return True
-        Else
-            Return False
-        End If
+        Return Regex.IsMatch(strText, Pattern)
     End Function
 
 
@@ -202,50 +172,34 @@ Partial Public Class FormOptions
     Private Sub OnLanguageChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles C_Language.SelectedIndexChanged
         OpenLanguageFile(Application.StartupPath + "" + Path.GetFileName(Languages(C_Language.SelectedIndex)))
     End Sub
-    Private Sub OnExitClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_Save.Click
+    Private Sub OnSaveClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_Save.Click
         ApplySettings()
         Me.Close()
     End Sub
     Private Sub OnBrowseExportPath(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_ExportPath.Click
-        Dim Answer As New DialogResult
-        Answer = F_Folder.ShowDialog()
-        If Answer = DialogResult.OK Then
-            Dim MyPath As String
-            MyPath = F_Folder.SelectedPath
-            If Directory.Exists(MyPath) = True Then
+        If F_Folder.ShowDialog() = DialogResult.OK Then
+            If Directory.Exists(F_Folder.SelectedPath) = True Then
                 TB_ExportPath.Text = F_Folder.SelectedPath
             End If
         End If
     End Sub
     Private Sub OnBrowseServicePath(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_ServicePath.Click
-        Dim Answer As New DialogResult
-        Answer = F_Folder.ShowDialog()
-        If Answer = DialogResult.OK Then
-            Dim MyPath As String
-            MyPath = F_Folder.SelectedPath
-            If Directory.Exists(MyPath) = True Then
+        If F_Folder.ShowDialog() = DialogResult.OK Then
+            If Directory.Exists(F_Folder.SelectedPath) = True Then
                 TB_ServicePath.Text = F_Folder.SelectedPath
             End If
         End If
     End Sub
     Private Sub OnBrowsePiconPath(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_PiconPath.Click
-        Dim Answer As New DialogResult
-        Answer = F_Folder.ShowDialog()
-        If Answer = DialogResult.OK Then
-            Dim MyPath As String
-            MyPath = F_Folder.SelectedPath
-            If Directory.Exists(MyPath) = True Then
+        If F_Folder.ShowDialog() = DialogResult.OK Then
+            If Directory.Exists(F_Folder.SelectedPath) = True Then
                 TB_PiconPath.Text = F_Folder.SelectedPath
             End If
         End If
     End Sub
     Private Sub OnBrowseTemplatePath(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_TemplatePath.Click
-        Dim Answer As New DialogResult
-        Answer = F_Folder.ShowDialog()
-        If Answer = DialogResult.OK Then
-            Dim MyPath As String
-            MyPath = F_Folder.SelectedPath
-            If Directory.Exists(MyPath) = True Then
+        If F_Folder.ShowDialog() = DialogResult.OK Then
+            If Directory.Exists(F_Folder.SelectedPath) = True Then
                 TB_TemplatePath.Text = F_Folder.SelectedPath
             End If
         End If
@@ -306,7 +260,7 @@ Partial Public Class FormOptions
 #End Region
 
 #Region "Error"
-    Private Sub OnHostFieldValidating(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_TelnetPort.LostFocus
+    Private Sub ValidateTelnetPort(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_TelnetPort.LostFocus
         If IsValidNumber(CType(sender, System.Windows.Forms.TextBox).Text) = True Then
             CType(sender, System.Windows.Forms.TextBox).BackColor = Color.White
             If TBErrorName = CType(sender, System.Windows.Forms.TextBox).Name Then
@@ -317,16 +271,14 @@ Partial Public Class FormOptions
             CType(sender, System.Windows.Forms.TextBox).BackColor = Color.Red
             TBError = True
             TBErrorName = CType(sender, System.Windows.Forms.TextBox).Name
-            Dim Zakladka As Integer = TAB_Options.SelectedIndex
-            If Zakladka = 0 Then
-                Dim Odpowiedz As MsgBoxResult
-                Odpowiedz = MsgBox(Language.GetString(""), MsgBoxStyle.Information, Language.GetString(""))
+            If TAB_Options.SelectedIndex = 0 Then
+                MsgBox(Language.GetString(""), MsgBoxStyle.Information, Language.GetString(""))
             End If
             TAB_Options.SelectedIndex = 0
             CType(sender, System.Windows.Forms.TextBox).Focus()
         End If
     End Sub
-    Private Sub OnFieldValidating(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_LoginDelay.LostFocus
+    Private Sub ValidateLoginDelay(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_LoginDelay.LostFocus
         If IsValidNumber(CType(sender, System.Windows.Forms.TextBox).Text) = True Then
             CType(sender, System.Windows.Forms.TextBox).BackColor = Color.White
             If TBErrorName = CType(sender, System.Windows.Forms.TextBox).Name Then
@@ -337,10 +289,8 @@ Partial Public Class FormOptions
             CType(sender, System.Windows.Forms.TextBox).BackColor = Color.Red
             TBError = True
             TBErrorName = CType(sender, System.Windows.Forms.TextBox).Name
-            Dim Zakladka As Integer = TAB_Options.SelectedIndex
-            If Zakladka = 0 Then
-                Dim Odpowiedz As MsgBoxResult
-                Odpowiedz = MsgBox(Language.GetString(""), MsgBoxStyle.Information, Language.GetString(""))
+            If TAB_Options.SelectedIndex = 0 Then
+                MsgBox(Language.GetString(""), MsgBoxStyle.Information, Language.GetString(""))
             End If
             TAB_Options.SelectedIndex = 0
             CType(sender, System.Windows.Forms.TextBox).Focus()
