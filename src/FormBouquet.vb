@@ -1,6 +1,6 @@
 Public Class FormBouquet
     Dim Language As Resources.ResourceManager
-    Dim nIndex As Integer = -1
+    Dim DragIndex As Integer = -1
 
     Dim BouquetFileTypeList As New List(Of String)
 
@@ -71,7 +71,7 @@ Public Class FormBouquet
         End Try
     End Sub
 
-    Public Sub RebuildBouquetFiles(ByVal FileType As String)
+    Public Sub StoreBouquetOrder(ByVal FileType As String)
 
         Try
             FormMain.BouquetFileList.Clear()
@@ -130,26 +130,26 @@ Public Class FormBouquet
     End Sub
 
     Private Sub LB_Bouquet_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LB_Bouquet.MouseDown
-        nIndex = LB_Bouquet.SelectedIndex
+        DragIndex = LB_Bouquet.SelectedIndex
     End Sub
 
     Private Sub LB_Bouquet_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LB_Bouquet.MouseMove
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            If nIndex > -1 AndAlso nIndex <> LB_Bouquet.SelectedIndex Then
-                Dim tmp As Object = LB_Bouquet.Items(nIndex)
-                LB_Bouquet.Items(nIndex) = LB_Bouquet.Items(LB_Bouquet.SelectedIndex)
+            If DragIndex > -1 AndAlso DragIndex <> LB_Bouquet.SelectedIndex Then
+                Dim tmp As Object = LB_Bouquet.Items(DragIndex)
+                LB_Bouquet.Items(DragIndex) = LB_Bouquet.Items(LB_Bouquet.SelectedIndex)
                 LB_Bouquet.Items(LB_Bouquet.SelectedIndex) = tmp
-                nIndex = LB_Bouquet.SelectedIndex
+                DragIndex = LB_Bouquet.SelectedIndex
             End If
         End If
     End Sub
 
     Private Sub LB_Bouquet_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LB_Bouquet.MouseUp
-        nIndex = -1
+        DragIndex = -1
     End Sub
 
     Private Sub B_Save_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_Save.Click
-        RebuildBouquetFiles(C_Type.SelectedItem)
+        StoreBouquetOrder(C_Type.SelectedItem)
         SaveBouquetData()
         Me.Close()
     End Sub
@@ -158,12 +158,12 @@ Public Class FormBouquet
 
         If C_Type.SelectedItem = "TV" Then
             If LB_Bouquet.Items.Count > 0 Then
-                RebuildBouquetFiles("Radio")
+                StoreBouquetOrder("Radio")
             End If
             PopulateBouquetList("TV")
         Else
             If LB_Bouquet.Items.Count > 0 Then
-                RebuildBouquetFiles("TV")
+                StoreBouquetOrder("TV")
             End If
             PopulateBouquetList("Radio")
         End If

@@ -54,16 +54,11 @@ Public Class FormConvert
 #End Region
 #Region "ValidateResolution"
     Public Function IsValidSizeText(ByVal Resolution As String) As Boolean
-        Dim str As String = "^[^\s*;*]+:[^\s*;*]+$"
+        Dim Pattern As String = "^[^\s*;*]+:[^\s*;*]+$"
         If Not Resolution.Contains(":") Or Resolution = "" Then
             Return False
         End If
-        Dim flag As Boolean
-        flag = System.Text.RegularExpressions.Regex.IsMatch(Resolution, str)
-        If Not flag Then
-            Return False
-        End If
-        Return True
+        Return System.Text.RegularExpressions.Regex.IsMatch(Resolution, Pattern)
     End Function
 #End Region
 #Region "Language"

@@ -4,7 +4,7 @@ Public Class FormFormat
     Dim Language As System.Resources.ResourceManager
     Private Sub FormFormat_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call LoadFormatOptions()
-        Call ApplyChannelFilter()
+        Call SelectCurrentFormat()
     End Sub
 
     Public Sub LoadFormatOptions()
@@ -21,7 +21,7 @@ Public Class FormFormat
 
     End Sub
 
-    Public Sub ApplyChannelFilter()
+    Public Sub SelectCurrentFormat()
         Try
             'Service-Liste durchsuchen und Format suchen
             FormMain.SortChannel.RemoveFilter()

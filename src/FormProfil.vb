@@ -7,7 +7,7 @@ Public Class FormProfil
     Private Language As Resources.ResourceManager
 
     Public Sub ApplyLanguage()
-        Language = Global.App.My.Forms.FormMain.Language
+        Language = My.Forms.FormMain.Language
         Me.Text = Language.GetString("AddFastProfil")
         LB_AddProfil.Text = Language.GetString("LB_AddProfil")
         B_AddProfil.Text = Language.GetString("B_AddProfil")
@@ -16,18 +16,18 @@ Public Class FormProfil
     ''' <summary>Adds an empty profile under the name given; Options and the main window's profile menus take it in.</summary>
     Private Sub AddProfile(ByVal sender As Object, ByVal e As EventArgs) Handles B_AddProfil.Click
         Dim Profile As String = TB_AddProfil.Text
-        Dim Main As FormMain = Global.App.My.Forms.FormMain
-        Global.App.My.Settings.networkprofiles.Add(Profile & New String(","c, 11))
+        Dim Main As FormMain = My.Forms.FormMain
+        My.Settings.networkprofiles.Add(Profile & New String(","c, 11))
         Dim Menus As ToolStripMenuItem() = {Main.MI_Open, Main.MI_ExportPicons, Main.MI_ImportPicons, Main.MI_SaveAs}
         Dim Handlers As EventHandler() = {AddressOf Main.OnProfileItemClick, AddressOf Main.SelectMenuItemAndShowForm, AddressOf Main.OpenSelectFromMenu, AddressOf Main.SelectProfileFromMenu}
         For index As Integer = 0 To Menus.Length - 1
-            Dim Item As New ToolStripMenuItem(Profile, Global.App.My.Resources.Box)
-            Item.Name = "OPT_#" & (Global.App.My.Settings.networkprofiles.Count - 1)
+            Dim Item As New ToolStripMenuItem(Profile, My.Resources.Box)
+            Item.Name = "OPT_#" & (My.Settings.networkprofiles.Count - 1)
             AddHandler Item.Click, Handlers(index)
             Menus(index).DropDownItems.Add(Item)
         Next
-        Global.App.My.Forms.FormOptions.C_Profil.Items.Add(Profile)
-        Global.App.My.Forms.FormOptions.C_Profil.SelectedItem = Profile
+        My.Forms.FormOptions.C_Profil.Items.Add(Profile)
+        My.Forms.FormOptions.C_Profil.SelectedItem = Profile
         TB_AddProfil.Clear()
         Close()
     End Sub

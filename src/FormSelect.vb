@@ -80,7 +80,7 @@ Public Class FormSelect
     End Sub
 
 
-    Private Sub Check(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_Check.Click
+    Private Sub B_Check_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_Check.Click
         Me.Opacity = 0
         FormProgress.SelectType = SelectType
         Me.Close()

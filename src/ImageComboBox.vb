@@ -1,13 +1,13 @@
 Public Class ImageComboBox
     Inherits ComboBox
-    Private ListaImg1 As New ImageList
+    Private ItemImages As New ImageList
 
     Public Property ImageList() As ImageList
         Get
-            Return ListaImg1
+            Return ItemImages
         End Get
         Set(ByVal Value As ImageList)
-            ListaImg1 = Value
+            ItemImages = Value
         End Set
     End Property
 
@@ -23,23 +23,20 @@ Public Class ImageComboBox
         e.DrawBackground()                ' dessine le Backgrouds ComboBox
         e.DrawFocusRectangle()
 
-        Dim ComboItm As New ImageItem
-        Dim ImageSize As New Size
-        Dim ItemRect As New Rectangle
+        Dim Item As ImageItem
+        Dim ImageSize As Size = ItemImages.ImageSize
+        Dim ItemRect As Rectangle = e.Bounds
         Dim TextBrush As New SolidBrush(e.ForeColor)
 
-        ImageSize = ListaImg1.ImageSize
-        ItemRect = e.Bounds
-
         Try
-            ComboItm = CType(Items(e.Index), ImageItem)
+            Item = CType(Items(e.Index), ImageItem)
 
-            Select Case ComboItm.ImageIndex
+            Select Case Item.ImageIndex
                 Case -1
-                    e.Graphics.DrawString(ComboItm.Text, e.Font, TextBrush, ItemRect.Left, ItemRect.Top)
+                    e.Graphics.DrawString(Item.Text, e.Font, TextBrush, ItemRect.Left, ItemRect.Top)
                 Case Else
-                    ImageList.Draw(e.Graphics, ItemRect.Left, ItemRect.Top + 1, ComboItm.ImageIndex)
-                    e.Graphics.DrawString(ComboItm.Text, e.Font, TextBrush, ItemRect.Left + ImageSize.Width + 2, ItemRect.Top)
+                    ImageList.Draw(e.Graphics, ItemRect.Left, ItemRect.Top + 1, Item.ImageIndex)
+                    e.Graphics.DrawString(Item.Text, e.Font, TextBrush, ItemRect.Left + ImageSize.Width + 2, ItemRect.Top)
             End Select
 
         Catch ex As Exception

@@ -205,7 +205,7 @@ Public Class ChannelListTests
         OpenCache()
         Dim Format As New FormFormat()
         Format.LoadFormatOptions()
-        Format.ApplyChannelFilter()
+        Format.SelectCurrentFormat()
         Format.C_Format.SelectedIndex = 1
         Format.SaveServiceData()
         Format.Dispose()
