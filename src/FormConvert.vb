@@ -142,8 +142,8 @@ Public Class FormConvert
             Else
                 Me.Template = My.Forms.FormMain.LoadImageFromFile(My.Settings.templatepath)
             End If
-            Dim t() As String = Me.TB_Size.Text.Split(":"c)
-            Dim previewSize As New Size(CInt(t(0)), CInt(t(1)))
+            Dim SizeParts() As String = Me.TB_Size.Text.Split(":"c)
+            Dim previewSize As New Size(CInt(SizeParts(0)), CInt(SizeParts(1)))
             Dim target As Bitmap = New Bitmap(previewSize.Width, previewSize.Height, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
             Using gr As Graphics = Graphics.FromImage(target), Background As New SolidBrush(Me.CD_Change.Color)
                 gr.FillRectangle(Background, New RectangleF(0, 0, previewSize.Width, previewSize.Height))
@@ -263,9 +263,7 @@ Public Class FormConvert
     Private Sub P_Color_Click(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles P_Color.Click
         Select Case e.Button
             Case Windows.Forms.MouseButtons.Left
-                Dim Msg As DialogResult
-                Msg = Me.CD_Change.ShowDialog()
-                If Msg = Windows.Forms.DialogResult.OK Then
+                If Me.CD_Change.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     Me.P_Color.BackColor = Me.CD_Change.Color
                     Me.RenderPreview(Me.ThumbnailFile, Me.C_Template.SelectedItem & ".png", False)
                 End If

@@ -9,8 +9,8 @@ Namespace Parsing
         ''' </summary>
         Private _code As Integer = -1
 
-        Friend Sub New(ByVal linea As LineInfo)
-            _lineInfo = linea
+        Friend Sub New(ByVal line As LineInfo)
+            _lineInfo = line
             Call InitTypeAndCode()
         End Sub
 

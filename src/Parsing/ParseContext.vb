@@ -4,7 +4,7 @@ Public Class ParseContext
     Private _lines As New List(Of String)
     Friend Code As Integer = -1
 
-    Friend Sub afn(ByVal handler As LineHandler)
+    Friend Sub SetHandler(ByVal handler As LineHandler)
         _handler = handler
     End Sub
 

@@ -21,11 +21,11 @@ Friend Class InitialHandler
     Friend Overrides Sub OnNewResponseLine(ByVal response As ParseContext, ByVal line As LineHeader)
         Select Case line.Type
             Case LineKind.Single
-                response.afn(New CompletedHandler())
+                response.SetHandler(New CompletedHandler())
             Case LineKind.First
-                response.afn(New IntermediateHandler())
+                response.SetHandler(New IntermediateHandler())
             Case Else
-                response.afn(New ErrorHandler())
+                response.SetHandler(New ErrorHandler())
                 Throw New ProtocolParseException("", Nothing, -1, -1)
 
         End Select
@@ -42,14 +42,13 @@ Friend Class IntermediateHandler
         Select Case line.Type
             Case LineKind.Single
                 If line.Code <> response.Code Then
-                    response.afn(New ErrorHandler())
+                    response.SetHandler(New ErrorHandler())
                     Throw New ProtocolParseException("", Nothing, -1, -1)
                 End If
-                response.afn(New CompletedHandler())
+                response.SetHandler(New CompletedHandler())
             Case LineKind.Intermediate, LineKind.First
             Case Else
-                Dim rsp As ParseContext = response
-                rsp.afn(New ErrorHandler())
+                response.SetHandler(New ErrorHandler())
                 Throw New ProtocolParseException("", Nothing, -1, -1)
 
         End Select
