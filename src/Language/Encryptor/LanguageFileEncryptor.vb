@@ -1,5 +1,5 @@
 ' Build tool of the language files: encrypts a built language library into the
-' form that MainForm.LoadLanguage decrypts (AES, key = MD5 of the UTF-8 password,
+' form that FormMain.LoadLanguage decrypts (AES, key = MD5 of the UTF-8 password,
 ' the 16-byte IV in front of the ciphertext).
 ' Usage: dotnet Encryptor.dll <language library> <language file>
 Imports System.IO
