@@ -19,7 +19,7 @@ Public Class FormProfil
         Dim Main As FormMain = Global.App.My.Forms.FormMain
         Global.App.My.Settings.networkprofiles.Add(Profile & New String(","c, 11))
         Dim Menus As ToolStripMenuItem() = {Main.MI_Open, Main.MI_ExportPicons, Main.MI_ImportPicons, Main.MI_SaveAs}
-        Dim Handlers As EventHandler() = {AddressOf Main.OnProfileItemClick, AddressOf Main.SelectMenuItemAndShowForm, AddressOf Main.OpenSelectFromMenu, AddressOf Main.SelectProfileFromMenu}
+        Dim Handlers As EventHandler() = {AddressOf Main.OpenFromProfile, AddressOf Main.ShowSelectFormExportProfile, AddressOf Main.ShowSelectFormImportProfile, AddressOf Main.SaveToProfile}
         For index As Integer = 0 To Menus.Length - 1
             Dim Item As New ToolStripMenuItem(Profile, Global.App.My.Resources.Box)
             Item.Name = "OPT_#" & (Global.App.My.Settings.networkprofiles.Count - 1)

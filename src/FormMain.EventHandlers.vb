@@ -71,39 +71,39 @@ Partial Public Class FormMain
         End If
     End Sub
 
-    Private Sub PiconReferenceClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P_ToName.Click
+    Private Sub CopyReferencePiconToName(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P_ToName.Click
         ProcessPiconFile(P_PiconReference.Tag, "")
     End Sub
 
-    Private Sub PiconNameClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P_ToReference.Click
+    Private Sub CopyNamePiconToReference(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P_ToReference.Click
         ProcessPiconFile(P_PiconName.Tag, My.Resources.NAMETYPE)
     End Sub
 
-    Private Sub NameMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        HandlePiconMouseUp(e, My.Resources.NAMETYPE, My.Resources.TRANSPARENT, S_Name)
+    Private Sub ClickNamePiconHD(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        HandlePiconClick(e, My.Resources.NAMETYPE, My.Resources.TRANSPARENT, S_Name)
     End Sub
 
-    Private Sub NameMouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        HandlePiconMouseUp(e, My.Resources.NAMETYPE, My.Resources.BLACK, S_Name)
+    Private Sub ClickNamePiconSD(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        HandlePiconClick(e, My.Resources.NAMETYPE, My.Resources.BLACK, S_Name)
     End Sub
 
-    Private Sub NameMouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        HandlePiconMouseUp(e, My.Resources.NAMETYPE, My.Resources.WHITEALPHA, S_Name)
+    Private Sub ClickNamePicon3D(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        HandlePiconClick(e, My.Resources.NAMETYPE, My.Resources.WHITEALPHA, S_Name)
     End Sub
 
-    Private Sub ReferenceMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        HandlePiconMouseUp(e, "", My.Resources.TRANSPARENT, S_Reference)
+    Private Sub ClickReferencePiconHD(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        HandlePiconClick(e, "", My.Resources.TRANSPARENT, S_Reference)
     End Sub
 
-    Private Sub ReferenceMouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        HandlePiconMouseUp(e, "", My.Resources.BLACK, S_Reference)
+    Private Sub ClickReferencePiconSD(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        HandlePiconClick(e, "", My.Resources.BLACK, S_Reference)
     End Sub
 
-    Private Sub ReferenceMouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        HandlePiconMouseUp(e, "", My.Resources.WHITEALPHA, S_Reference)
+    Private Sub ClickReferencePicon3D(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        HandlePiconClick(e, "", My.Resources.WHITEALPHA, S_Reference)
     End Sub
 
-    Private Sub ChannelSelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_Save.Click
+    Private Sub SaveChannelEdit(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_Save.Click
         Dim Selected As Integer = -1
         For index As Integer = 0 To LV_Channel.SelectedIndices.Count - 1
             Selected = LV_Channel.SelectedIndices(0)
@@ -137,11 +137,11 @@ Partial Public Class FormMain
         End With
     End Sub
 
-    Public Sub OnProfileItemClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Public Sub OpenFromProfile(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ImportFromFtp(DirectCast(sender, ToolStripMenuItem).Text)
     End Sub
 
-    Private Sub RunProgressForLastProfile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_Save.Click
+    Private Sub SaveChannelList(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_Save.Click
         If My.Settings.lastprofil = "local" Then
             My.Forms.FormProgress.SelectType = "TSRestore"
             My.Forms.FormProgress.ShowDialog()
@@ -174,24 +174,24 @@ Partial Public Class FormMain
         End With
     End Sub
 
-    Public Sub SelectProfileFromMenu(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Public Sub SaveToProfile(ByVal sender As System.Object, ByVal e As System.EventArgs)
         My.Forms.FormProgress.SelectType = "SymLink"
         Profile = DirectCast(sender, ToolStripMenuItem).Text
         My.Forms.FormProgress.ShowDialog()
     End Sub
 
-    Private Sub ShowSelectForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_ExportLocal.Click
+    Private Sub ShowSelectFormExportLocal(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_ExportLocal.Click
         My.Forms.FormSelect.SelectType = "TCLBackup"
         My.Forms.FormSelect.ShowDialog()
     End Sub
 
-    Public Sub SelectMenuItemAndShowForm(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Public Sub ShowSelectFormExportProfile(ByVal sender As System.Object, ByVal e As System.EventArgs)
         LoadNetworkProfile(DirectCast(sender, ToolStripMenuItem).Text)
         My.Forms.FormSelect.SelectType = "TCLBilder"
         My.Forms.FormSelect.ShowDialog()
     End Sub
 
-    Private Sub ImportAndSelect(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_ImportLocal.Click
+    Private Sub ShowSelectFormImportLocal(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_ImportLocal.Click
         Select Case F_Import.ShowDialog()
             Case Windows.Forms.DialogResult.OK
                 My.Forms.FormSelect.SelectType = "TCLIcons"
@@ -200,38 +200,38 @@ Partial Public Class FormMain
         End Select
     End Sub
 
-    Public Sub OpenSelectFromMenu(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Public Sub ShowSelectFormImportProfile(ByVal sender As System.Object, ByVal e As System.EventArgs)
         LoadNetworkProfile(DirectCast(sender, ToolStripMenuItem).Text)
         My.Forms.FormSelect.SelectType = "TCLLogos"
         My.Forms.FormSelect.ShowDialog()
     End Sub
 
-    Private Sub ShowSelectFormSatellite(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_CheckPicons.Click
+    Private Sub ShowSelectFormCheckPicons(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_CheckPicons.Click
         My.Forms.FormSelect.SelectType = "Check"
         My.Forms.FormSelect.ShowDialog()
     End Sub
 
-    Private Sub ShowSelectFormCable(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_CheckUnusedPicons.Click
+    Private Sub ShowSelectFormCheckUnused(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_CheckUnusedPicons.Click
         My.Forms.FormSelect.SelectType = "ImportE1"
         My.Forms.FormSelect.ShowDialog()
     End Sub
 
-    Private Sub ShowSelectFormTerrestrial(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_RestoreUnusedPicons.Click
+    Private Sub ShowSelectFormRestoreUnused(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_RestoreUnusedPicons.Click
         My.Forms.FormSelect.SelectType = "ImportFTP"
         My.Forms.FormSelect.ShowDialog()
     End Sub
 
-    Private Sub ShowSelectFormRadio(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_DeleteUnusedPicons.Click
+    Private Sub ShowSelectFormDeleteUnused(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_DeleteUnusedPicons.Click
         My.Forms.FormSelect.SelectType = "ImportClean"
         My.Forms.FormSelect.ShowDialog()
     End Sub
 
-    Private Sub ShowSelectFormData(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_CheckSymlinks.Click
+    Private Sub ShowSelectFormCheckSymlinks(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_CheckSymlinks.Click
         My.Forms.FormSelect.SelectType = "ImportTCL"
         My.Forms.FormSelect.ShowDialog()
     End Sub
 
-    Private Sub ShowSelectFormOther(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_CreatePicons.Click
+    Private Sub ShowSelectFormCreatePicons(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_CreatePicons.Click
         My.Forms.FormSelect.SelectType = "ImportTuxbox"
         My.Forms.FormSelect.ShowDialog()
     End Sub
@@ -248,7 +248,7 @@ Partial Public Class FormMain
         My.Forms.FormFormat.ShowDialog()
     End Sub
 
-    Private Sub HideWindowFadeOut(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_SettingEdit.Click
+    Private Sub FadeOutToOptions(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_SettingEdit.Click
         ShowForm = "FormOptions"
         TI_FadeOut.Enabled = True
     End Sub
@@ -301,12 +301,12 @@ Partial Public Class FormMain
         Me.Close()
     End Sub
 
-    Private Sub HideWindowFadeOutOnClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_About.Click
+    Private Sub FadeOutToAbout(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_About.Click
         ShowForm = "FormAbout"
         TI_FadeOut.Enabled = True
     End Sub
 
-    Private Sub SelectPiconFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_Add.Click
+    Private Sub AddPicon(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_Add.Click
         With F_Open
             .Title = Language.GetString("add.title")
             .InitialDirectory = My.Settings.piconpath
@@ -319,7 +319,7 @@ Partial Public Class FormMain
         End With
     End Sub
 
-    Private Sub SelectPiconFileAndStore(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_AddLink.Click
+    Private Sub AddPiconAsLink(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_AddLink.Click
         With F_Open
             .Title = Language.GetString("add.title")
             .InitialDirectory = My.Settings.piconpath
@@ -332,7 +332,7 @@ Partial Public Class FormMain
         End With
     End Sub
 
-    Private Sub ApplyPicon(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_Delete.Click
+    Private Sub DeletePicon(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_Delete.Click
         Dim DeleteToRestore As String = String.Empty
         Select Case PiconType
             Case My.Resources.NAMETYPE
@@ -343,7 +343,7 @@ Partial Public Class FormMain
         RemovePicture(DeleteToRestore, PiconStyle, PiconType)
     End Sub
 
-    Private Sub CompleteFadeIn(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CM_Show.Click
+    Private Sub ShowOrHideFromTray(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CM_Show.Click
         Select Case Me.Opacity
             Case 1
                 ShowForm = ""
@@ -354,7 +354,7 @@ Partial Public Class FormMain
         End Select
     End Sub
 
-    Private Sub StartFadeOutOnDeactivate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CM_Options.Click
+    Private Sub FadeOutToOptionsFromTray(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CM_Options.Click
         ShowForm = "FormOptions"
         TI_FadeOut.Enabled = True
     End Sub
@@ -370,7 +370,7 @@ Partial Public Class FormMain
         End Select
     End Sub
 
-    Private Sub RestoreWindowHeight(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TI_Close.Tick
+    Private Sub ShrinkHeightThenReload(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TI_Close.Tick
         If My.Settings.formeffect = True Then
             Me.Height = Me.Height - 20
         Else : Me.Height = 51 + SystemInformation.CaptionHeight

@@ -21,7 +21,7 @@ Partial Public Class FormMain
 
 #Region " Menus "
 
-    Public Sub HandlePiconMouseUp(ByVal e As MouseEventArgs, ByVal kind As String, ByVal styleName As String, ByVal itemName As String)
+    Public Sub HandlePiconClick(ByVal e As MouseEventArgs, ByVal kind As String, ByVal styleName As String, ByVal itemName As String)
         Select Case e.Button
             Case Windows.Forms.MouseButtons.Left
                 UpdatePiconDisplay(styleName, kind, itemName, True)

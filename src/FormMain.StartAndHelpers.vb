@@ -248,7 +248,7 @@ Partial Public Class FormMain
 
     'Event
 
-    Private Sub MainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         P_PiconName.AllowDrop = True
         P_PiconReference.AllowDrop = True
 
@@ -321,7 +321,7 @@ Partial Public Class FormMain
             End With
             If MI_Open.DropDownItems.Contains(OpenItem) = False Then
                 MI_Open.DropDownItems.Add(OpenItem)
-                AddHandler OpenItem.Click, AddressOf OnProfileItemClick
+                AddHandler OpenItem.Click, AddressOf OpenFromProfile
             End If
 
             Dim ExportItem As New ToolStripMenuItem
@@ -332,7 +332,7 @@ Partial Public Class FormMain
             End With
             If MI_ExportPicons.DropDownItems.Contains(ExportItem) = False Then
                 MI_ExportPicons.DropDownItems.Add(ExportItem)
-                AddHandler ExportItem.Click, AddressOf SelectMenuItemAndShowForm
+                AddHandler ExportItem.Click, AddressOf ShowSelectFormExportProfile
             End If
 
             Dim ImportItem As New ToolStripMenuItem
@@ -343,7 +343,7 @@ Partial Public Class FormMain
             End With
             If MI_ImportPicons.DropDownItems.Contains(ImportItem) = False Then
                 MI_ImportPicons.DropDownItems.Add(ImportItem)
-                AddHandler ImportItem.Click, AddressOf OpenSelectFromMenu
+                AddHandler ImportItem.Click, AddressOf ShowSelectFormImportProfile
             End If
 
             Dim SaveAsItem As New ToolStripMenuItem
@@ -354,7 +354,7 @@ Partial Public Class FormMain
             End With
             If MI_SaveAs.DropDownItems.Contains(SaveAsItem) = False Then
                 MI_SaveAs.DropDownItems.Add(SaveAsItem)
-                AddHandler SaveAsItem.Click, AddressOf SelectProfileFromMenu
+                AddHandler SaveAsItem.Click, AddressOf SaveToProfile
             End If
         Next
 

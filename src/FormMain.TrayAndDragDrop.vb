@@ -10,7 +10,7 @@ Partial Public Class FormMain
     ''' <summary>The form the user which clicked the show button</summary>
     Private ShowForm As String
 
-    Private Sub ConfigureTrayMenu(i As Object, e As EventArgs) Handles TI_FadeOut.Tick
+    Private Sub FadeOutWindow(i As Object, e As EventArgs) Handles TI_FadeOut.Tick
         CM_Show.Text = Language.GetString("formsshow")
         CM_Show.Image = My.Resources.Show
         If My.Settings.formeffect Then
@@ -35,7 +35,7 @@ Partial Public Class FormMain
             Me.Activate()
         End If
     End Sub
-    Private Sub ToggleFadeOnClick(ByVal i As Object, ByVal e As MouseEventArgs) Handles NI_Tray.MouseDoubleClick
+    Private Sub ToggleFadeOnDoubleClick(ByVal i As Object, ByVal e As MouseEventArgs) Handles NI_Tray.MouseDoubleClick
         If e.Button = MouseButtons.Left Then
             If Me.Opacity = 1 Then
                 ShowForm = ""
@@ -76,23 +76,23 @@ Partial Public Class FormMain
     End Sub
 #End Region
 #Region "Checklists"
-    Private Sub OnMenuItemLeftClick(i As Object, e As EventArgs) Handles P_HDNameCheck.Click
-        NameMouseDown(i, CType(e, MouseEventArgs))
+    Private Sub NameCheckHDClick(i As Object, e As EventArgs) Handles P_HDNameCheck.Click
+        ClickNamePiconHD(i, CType(e, MouseEventArgs))
     End Sub
-    Private Sub OnMenuItemRightClick(i As Object, e As EventArgs) Handles P_SDNameCheck.Click
-        NameMouseUp(i, CType(e, MouseEventArgs))
+    Private Sub NameCheckSDClick(i As Object, e As EventArgs) Handles P_SDNameCheck.Click
+        ClickNamePiconSD(i, CType(e, MouseEventArgs))
     End Sub
-    Private Sub OnMenuItemDoubleClick(i As Object, e As EventArgs) Handles P_3DNameCheck.Click
-        NameMouseMove(i, CType(e, MouseEventArgs))
+    Private Sub NameCheck3DClick(i As Object, e As EventArgs) Handles P_3DNameCheck.Click
+        ClickNamePicon3D(i, CType(e, MouseEventArgs))
     End Sub
-    Private Sub OnMenuItemMouseEnter(i As Object, e As EventArgs) Handles P_3DReferenceCheck.Click
-        ReferenceMouseMove(i, CType(e, MouseEventArgs))
+    Private Sub ReferenceCheck3DClick(i As Object, e As EventArgs) Handles P_3DReferenceCheck.Click
+        ClickReferencePicon3D(i, CType(e, MouseEventArgs))
     End Sub
-    Private Sub OnMenuItemMouseLeave(i As Object, e As EventArgs) Handles P_SDReferenceCheck.Click
-        ReferenceMouseUp(i, CType(e, MouseEventArgs))
+    Private Sub ReferenceCheckSDClick(i As Object, e As EventArgs) Handles P_SDReferenceCheck.Click
+        ClickReferencePiconSD(i, CType(e, MouseEventArgs))
     End Sub
-    Private Sub OnMenuItemMouseMove(i As Object, e As EventArgs) Handles P_HDReferenceCheck.Click
-        ReferenceMouseDown(i, CType(e, MouseEventArgs))
+    Private Sub ReferenceCheckHDClick(i As Object, e As EventArgs) Handles P_HDReferenceCheck.Click
+        ClickReferencePiconHD(i, CType(e, MouseEventArgs))
     End Sub
 #End Region
 End Class
