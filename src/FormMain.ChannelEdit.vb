@@ -49,7 +49,7 @@ Partial Public Class FormMain
 
                         SortChannel(0).Row(0) = TB_Name.Text
                         LV_Channel.Items(ai).Text = TB_Name.Text
-                        SavePiconFiles("Service Renamed")
+                        RenamePiconFiles("Service Renamed")
                         SortChannel.RemoveFilter()
                         SortChannel.Filter = "key LIKE '" & TB_Name.Text.Replace("&", "%&").Replace("'", "''") & "' AND service_id LIKE '" & sdiv(0) & "' AND namespace LIKE '" & sdiv(1) & "' AND transponder_id LIKE '" & sdiv(2) & "' AND network_id LIKE '" & sdiv(3) & "'"
 
@@ -74,7 +74,7 @@ Partial Public Class FormMain
                         Next
 
                         If match = False Then remove = True
-                        SavePiconFiles("")
+                        RenamePiconFiles("")
                     End If
                     If S_ServiceIndex <> TB_ServiceIndex.Text Then
                         If BouquetSort.Count > 0 Then BouquetSort(0).Row(1) = TB_ServiceIndex.Text
@@ -121,7 +121,7 @@ Partial Public Class FormMain
 
                         SortChannel(0).Row(1) = nsid
                         sdata(0) = nsid
-                        SavePiconFiles("")
+                        RenamePiconFiles("")
                         TB_Reference.Text = NewReference
                         SortChannel.RemoveFilter()
                         SortChannel.Filter = "key LIKE '" & TB_Name.Text.Replace("'", "''") & "' AND service_id LIKE '" & nsid & "' AND namespace LIKE '" & sdiv(1) & "' AND transponder_id LIKE '" & sdiv(2) & "' AND network_id LIKE '" & sdiv(3) & "'"
@@ -207,7 +207,7 @@ Partial Public Class FormMain
                         LV_Channel.Items(ai).Text = TB_Name.Text
                         BouquetSort(0).Row(8) = TB_Name.Text
                         sdata(7) = TB_Name.Text
-                        SavePiconFiles("Service Renamed")
+                        RenamePiconFiles("Service Renamed")
                     End If
 
                     If S_ServiceType <> TB_ServiceType.Text Then
@@ -226,7 +226,7 @@ Partial Public Class FormMain
                         Next
 
                         If match = False Then remove = True
-                        SavePiconFiles("")
+                        RenamePiconFiles("")
                     End If
                     If S_ServiceIndex <> TB_ServiceIndex.Text Then
                         BouquetSort(0).Row(1) = TB_ServiceIndex.Text
@@ -271,7 +271,7 @@ Partial Public Class FormMain
                         End If
                         SortChannel(0).Row(1) = nsid
                         sdata(0) = nsid
-                        SavePiconFiles("")
+                        RenamePiconFiles("")
                         TB_Reference.Text = NewReference
                         SortChannel.RemoveFilter()
                         SortChannel.Filter = "key LIKE '" & sdiv(5).Replace("'", "''") & "' AND service_id LIKE '" & nsid & "' AND namespace LIKE '" & sdiv(1) & "' AND transponder_id LIKE '" & sdiv(2) & "' AND network_id LIKE '" & sdiv(3) & "'"

@@ -49,8 +49,8 @@ Partial Public Class FormMain
     Public F_Hide As Integer
     Public F_PMT As Integer
     Public F_Other As String
-    Dim tmpBonquetList As New List(Of String)
-    Dim tmpBonquetIndexList As New List(Of String)
+    Dim BouquetChannelLines As New List(Of String)
+    Dim BouquetIndexLines As New List(Of String)
     Dim B_Name As String
     Dim B_ServiceIndex As String
     Dim B_Flags As String
@@ -81,12 +81,12 @@ Partial Public Class FormMain
             S_XMLWriter.WriteStartElement("pop")
             S_XMLWriter.WriteAttributeString("filename", myfile)
             S_XMLWriter.WriteAttributeString("oldsource", ComputeFileMd5(My.Settings.lastsourcefile))
-            S_XMLWriter.WriteAttributeString("sourcetype", tmpType)
+            S_XMLWriter.WriteAttributeString("sourcetype", SourceType)
             S_XMLWriter.WriteAttributeString("createtime", Date.Now)
             S_XMLWriter.WriteEndElement()
-            For i = 0 To tmpTransponderList.Count - 1
-                If i Mod 2 = 0 AndAlso i < tmpTransponderList.Count - 1 Then
-                    Dim tmp As String = tmpTransponderList(i) & ";" & tmpTransponderList(i + 1)
+            For i = 0 To TransponderLines.Count - 1
+                If i Mod 2 = 0 AndAlso i < TransponderLines.Count - 1 Then
+                    Dim tmp As String = TransponderLines(i) & ";" & TransponderLines(i + 1)
                     ImportTransponder(tmp.Split(":"))
                     Select Case T_TransponderType
                         Case "s"
@@ -145,21 +145,21 @@ Partial Public Class FormMain
                     End Select
                 End If
             Next
-            For i = 0 To tmpServiceList.Count - 1
+            For i = 0 To ServiceLines.Count - 1
                 If i Mod 3 = 0 Then
-                    If tmpServiceList(i + 1).Contains("&") Then
-                        tmpServiceList(i + 1) = tmpServiceList(i + 1)
+                    If ServiceLines(i + 1).Contains("&") Then
+                        ServiceLines(i + 1) = ServiceLines(i + 1)
                     End If
                     S_XMLWriter.WriteStartElement("service")
-                    S_XMLWriter.WriteAttributeString("key", tmpServiceList(i + 1))
-                    ImportService(tmpServiceList(i).Split(":"))
+                    S_XMLWriter.WriteAttributeString("key", ServiceLines(i + 1))
+                    ImportService(ServiceLines(i).Split(":"))
                     S_XMLWriter.WriteAttributeString("service_id", S_ServiceID.ToUpper)
                     S_XMLWriter.WriteAttributeString("namespace", S_Namespace.ToUpper)
                     S_XMLWriter.WriteAttributeString("transponder_id", S_TransponderID.ToUpper)
                     S_XMLWriter.WriteAttributeString("network_id", S_NetworkID.ToUpper)
                     S_XMLWriter.WriteAttributeString("service_type", S_ServiceType)
                     S_XMLWriter.WriteAttributeString("service_index", S_ServiceIndex)
-                    ImportServiceFlags(tmpServiceList(i + 2).Split(","))
+                    ImportServiceFlags(ServiceLines(i + 2).Split(","))
                     S_XMLWriter.WriteAttributeString("provider", S_Provider)
                     S_XMLWriter.WriteAttributeString("keep", F_Keep)
                     S_XMLWriter.WriteAttributeString("hide", F_Hide)
@@ -194,34 +194,34 @@ Partial Public Class FormMain
             B_XMLWriter = New XmlTextWriter(myfile, System.Text.Encoding.UTF8)
             B_XMLWriter.WriteStartDocument()
             B_XMLWriter.WriteStartElement("push")
-            If tmpBonquetIndexList.Count <= 0 Then
-            ElseIf tmpBonquetIndexList(0).Contains(";") Then
-                ImportBouquetIndex(tmpBonquetIndexList(0).Split(":"))
+            If BouquetIndexLines.Count <= 0 Then
+            ElseIf BouquetIndexLines(0).Contains(";") Then
+                ImportBouquetIndex(BouquetIndexLines(0).Split(":"))
                 B_XMLWriter.WriteStartElement("bouquet")
                 B_XMLWriter.WriteAttributeString("path", BI_Path)
                 B_XMLWriter.WriteEndElement()
             End If
-            For i = 0 To tmpBonquetIndexList.Count - 1
-                If tmpBonquetIndexList(i).Contains(";") Then
-                    ImportBouquetIndex(tmpBonquetIndexList(i).Split(":"))
+            For i = 0 To BouquetIndexLines.Count - 1
+                If BouquetIndexLines(i).Contains(";") Then
+                    ImportBouquetIndex(BouquetIndexLines(i).Split(":"))
                 Else
-                    BI_FileName = tmpBonquetIndexList(i)
+                    BI_FileName = BouquetIndexLines(i)
                 End If
                 B_XMLWriter.WriteStartElement(XmlConvert.EncodeLocalName("lŪɧͧѹ"))
                 B_XMLWriter.WriteAttributeString("key", BI_FileName)
-                If tmpBonquetIndexList(i).Contains("userbouquet") = True Then
+                If BouquetIndexLines(i).Contains("userbouquet") = True Then
                     B_XMLWriter.WriteAttributeString("index", TVIndex)
                     B_XMLWriter.WriteAttributeString("sourcetype", "TV")
                     TVIndex = TVIndex + 1
-                ElseIf tmpBonquetIndexList(i).Contains("radiobouquet") = True Then
+                ElseIf BouquetIndexLines(i).Contains("radiobouquet") = True Then
                     B_XMLWriter.WriteAttributeString("index", RadioIndex)
                     B_XMLWriter.WriteAttributeString("sourcetype", "Radio")
                     RadioIndex = RadioIndex + 1
                 End If
                 B_XMLWriter.WriteEndElement()
             Next
-            For i = 0 To tmpBonquetList.Count - 1
-                ImportBouquetChannel(tmpBonquetList(i).Split(":"))
+            For i = 0 To BouquetChannelLines.Count - 1
+                ImportBouquetChannel(BouquetChannelLines(i).Split(":"))
                 B_XMLWriter.WriteStartElement(XmlConvert.EncodeLocalName("-SjǮPGp"))
                 B_XMLWriter.WriteAttributeString("key", B_Name)
                 B_XMLWriter.WriteAttributeString("path", B_ServiceIndex)
@@ -346,28 +346,28 @@ Partial Public Class FormMain
             Dim Name As String = ""
             Dim FileName As String = Path.GetFileName(myfile)
             Dim Channel As Boolean = False
-            Dim Start As Integer = tmpBonquetList.Count
-            Dim Index As Integer = tmpBonquetIndexList.Count
+            Dim Start As Integer = BouquetChannelLines.Count
+            Dim Index As Integer = BouquetIndexLines.Count
             For Each Line As String In File.ReadAllLines(myfile, Encoding.UTF8)
                 Dim Value As String = Line.Substring(Line.IndexOf(" ") + 1)
                 If Line.StartsWith("#NAME") Then Name = Value
-                If Line.StartsWith("#DESCRIPTION") AndAlso Channel = True Then tmpBonquetList(tmpBonquetList.Count - 1) &= Value
+                If Line.StartsWith("#DESCRIPTION") AndAlso Channel = True Then BouquetChannelLines(BouquetChannelLines.Count - 1) &= Value
                 Channel = Line.StartsWith("#SERVICE") AndAlso Value.Split(":"c)(1) <> "7"
-                If Channel = True Then tmpBonquetList.Add(Name & ":" & FileName & ":" & Value)
-                If Line.StartsWith("#SERVICE") AndAlso Channel = False Then tmpBonquetIndexList.Add(Value & ";")
+                If Channel = True Then BouquetChannelLines.Add(Name & ":" & FileName & ":" & Value)
+                If Line.StartsWith("#SERVICE") AndAlso Channel = False Then BouquetIndexLines.Add(Value & ";")
             Next
-            If tmpBonquetList.Count > Start OrElse tmpBonquetIndexList.Count = Index Then tmpBonquetIndexList.Insert(Index, FileName)
+            If BouquetChannelLines.Count > Start OrElse BouquetIndexLines.Count = Index Then BouquetIndexLines.Insert(Index, FileName)
         Catch ex As Exception
             WriteErrorLog("Error: ", ex.ToString)
             MsgBox(Language.GetString("bouquetserror"), MsgBoxStyle.Critical, Language.GetString("error"))
         End Try
     End Sub
 
-    Public Sub LoadServiceData(ByVal myfile As String, ByVal showcall As Boolean)
+    Public Sub LoadServiceData(ByVal myfile As String, ByVal clearFirst As Boolean)
         Try
             Me.ST_Status.Text = Language.GetString("StartUpXMLLoad")
             Application.DoEvents()
-            If showcall = True Then
+            If clearFirst = True Then
                 Me.ST_ProgressBar.Value = 0
                 ST_Menu.Refresh()
                 Me.ServiceData.Reset()
@@ -421,9 +421,9 @@ Partial Public Class FormMain
         End Try
     End Sub
 
-    Public Sub OpenProfile(ByVal myfile As String, Optional ByVal showcall As Boolean = False)
-        Me.tmpBonquetList.Clear()
-        Me.tmpBonquetIndexList.Clear()
+    Public Sub OpenServiceFile(ByVal myfile As String, Optional ByVal clearFirst As Boolean = False)
+        Me.BouquetChannelLines.Clear()
+        Me.BouquetIndexLines.Clear()
         Me.LineNumber = 0
 
         Me.ST_Status.Text = Language.GetString("StartConfig")
@@ -460,7 +460,7 @@ Partial Public Class FormMain
                 TI_Close.Enabled = True
             End If
         Else
-            LoadServiceData(myfile, showcall)
+            LoadServiceData(myfile, clearFirst)
         End If
     End Sub
 

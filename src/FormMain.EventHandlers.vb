@@ -72,11 +72,11 @@ Partial Public Class FormMain
     End Sub
 
     Private Sub CopyReferencePiconToName(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P_ToName.Click
-        ProcessPiconFile(P_PiconReference.Tag, "")
+        CopyPiconToOtherKind(P_PiconReference.Tag, "")
     End Sub
 
     Private Sub CopyNamePiconToReference(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P_ToReference.Click
-        ProcessPiconFile(P_PiconName.Tag, My.Resources.NAMETYPE)
+        CopyPiconToOtherKind(P_PiconName.Tag, My.Resources.NAMETYPE)
     End Sub
 
     Private Sub ClickNamePiconHD(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
@@ -131,7 +131,7 @@ Partial Public Class FormMain
                     End Select
                     My.Settings.lastsourcefile = .FileName
                     My.Settings.lastprofil = "local"
-                    OpenProfile(My.Settings.lastsourcefile, False)
+                    OpenServiceFile(My.Settings.lastsourcefile, False)
                     Me.Text = "PiconManager " + Language.GetString("local")
             End Select
         End With

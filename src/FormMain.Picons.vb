@@ -162,7 +162,7 @@ Partial Public Class FormMain
     End Sub
 
     ''' <summary>Copies the picon of a style from one kind to the other: by name to by reference, or back.</summary>
-    Public Sub ProcessPiconFile(ByVal style As String, ByVal kind As String)
+    Public Sub CopyPiconToOtherKind(ByVal style As String, ByVal kind As String)
         Try
             Dim Source As String = ChannelPiconFile(style, kind)
             Dim Target As String = ChannelPiconFile(style, If(kind = My.Resources.NAMETYPE, "", My.Resources.NAMETYPE))
@@ -176,7 +176,7 @@ Partial Public Class FormMain
         End Try
     End Sub
 
-    Public Sub SavePiconFiles(ByVal kind As String)
+    Public Sub RenamePiconFiles(ByVal kind As String)
         Try
             PiconStyles = g.x(1112)
             For Each style As String In PiconStyles.Split(","c)
@@ -282,7 +282,7 @@ Partial Public Class FormMain
                     IO.File.Delete(TempFile)
                 End If 'directory exist
                 My.Settings.lastsourcefile = TargetData & Servicefile
-                My.Settings.lastprofil = ProfilName : OpenProfile(My.Settings.lastsourcefile, False) : Text = g.x(1128) & ProfilName
+                My.Settings.lastprofil = ProfilName : OpenServiceFile(My.Settings.lastsourcefile, False) : Text = g.x(1128) & ProfilName
                 FTP.Close(My.Settings.ftptimeout)
             End If
         Catch ex As Exception

@@ -398,7 +398,7 @@ Partial Public Class FormMain
                         Application.DoEvents()
                         ImportFromFtp(My.Settings.lastprofil)
                     Case Else
-                        OpenProfile(My.Settings.lastsourcefile, True)
+                        OpenServiceFile(My.Settings.lastsourcefile, True)
                 End Select
                 Text = "Picon-Manager" & " | " & My.Settings.lastprofil
             End If

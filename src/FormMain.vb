@@ -35,11 +35,11 @@ Partial Public Class FormMain
     Dim AddService As Boolean
     Dim AddSubService As Boolean
 
-    Dim tmpType As String
+    Dim SourceType As String
 
-    Dim tmpTransponderList As New List(Of String)
-    Dim tmpServiceList As New List(Of String)
-    Dim tmpSubServiceList As New List(Of String)
+    Dim TransponderLines As New List(Of String)
+    Dim ServiceLines As New List(Of String)
+    Dim SubServiceLines As New List(Of String)
     Public Language As System.Resources.ResourceManager
 #End Region
 
@@ -48,15 +48,15 @@ Partial Public Class FormMain
     ' Read the settings from the channel database
     Public Sub ParseServiceFile(ByVal _Settings As String)
         Try
-            tmpTransponderList.Clear()
-            tmpServiceList.Clear()
-            tmpSubServiceList.Clear()
+            TransponderLines.Clear()
+            ServiceLines.Clear()
+            SubServiceLines.Clear()
 
             Dim LameDB As New StreamReader(_Settings, System.Text.Encoding.UTF8)
 
             Do While LameDB.Peek <> -1
                 Line = LameDB.ReadLine
-                If Line.StartsWith(StringDecoder.Decode("?")) Then tmpType = Line
+                If Line.StartsWith(StringDecoder.Decode("?")) Then SourceType = Line
 
                 If (Line = StringDecoder.Decode("G")) Then AddTransponder = True
                 If (AddTransponder = True) Then
@@ -67,7 +67,7 @@ Partial Public Class FormMain
                         Line = Line.Replace(StringDecoder.Decode("vġ"), StringDecoder.Decode("vĻ"))
                         Line = Line.Replace(StringDecoder.Decode("!"), "")
                         Line = Line.Replace(StringDecoder.Decode(Chr(8)), "")
-                        tmpTransponderList.Add(Line)
+                        TransponderLines.Add(Line)
                     End If
                 End If
                 If (Line = StringDecoder.Decode("fŬɥ")) Then AddTransponder = False
@@ -78,7 +78,7 @@ Partial Public Class FormMain
                     Else
                         Line = Line.Replace(StringDecoder.Decode("G"), StringDecoder.Decode("G"))
                         Line = Line.Replace(StringDecoder.Decode("I"), StringDecoder.Decode("I"))
-                        tmpServiceList.Add(Line)
+                        ServiceLines.Add(Line)
                     End If
                 End If
                 If (Line = StringDecoder.Decode("fŬɥ")) Then AddService = False
@@ -89,13 +89,13 @@ Partial Public Class FormMain
                     Else
                         Line = Line.Replace(StringDecoder.Decode("G"), StringDecoder.Decode("G"))
                         Line = Line.Replace(StringDecoder.Decode("I"), StringDecoder.Decode("I"))
-                        tmpSubServiceList.Add(Line)
+                        SubServiceLines.Add(Line)
                     End If
                 End If
                 If (Line = StringDecoder.Decode("fŬɥ")) Then AddSubService = False
             Loop
             LameDB.Close()
-            If tmpType.Contains(StringDecoder.Decode("pvfc")) = False Then
+            If SourceType.Contains(StringDecoder.Decode("pvfc")) = False Then
                 MsgBox(Language.GetString("Error_InvalidChannelFormatFound"), MsgBoxStyle.Critical, Language.GetString(StringDecoder.Decode("@Ŷɱͭѳ")))
                 Environment.Exit(0)
             End If
