@@ -3,9 +3,9 @@ Imports System.Drawing.Drawing2D
 Partial Public Class FormMain
     Inherits Form
 
-    Public Sub LoadChannel(ByVal Na As String, ByVal Ref As String)
+    Public Sub LoadChannel(ByVal itemName As String, ByVal itemTag As String)
         Try
-            Dim Parts() As String = Ref.Split(",")
+            Dim Parts() As String = itemTag.Split(",")
 
             For Tab As Integer = 0 To ChannelData.Tables.Count - 1
                 If ChannelData.Tables.Item(Tab).TableName = StringDecoder.Decode("") Then
@@ -23,7 +23,7 @@ Partial Public Class FormMain
                 End If
             Next
             If My.Settings.showtype = StringDecoder.Decode("") Then
-                SortChannel.Filter = StringDecoder.Decode("hŤɩͦпԦ") & Na.Replace("'", "''") & StringDecoder.Decode("") & Parts(0) & StringDecoder.Decode("") & Parts(1) & StringDecoder.Decode("") & Parts(2) & StringDecoder.Decode("") & Parts(3) & StringDecoder.Decode("") & Parts(4) & StringDecoder.Decode("&")
+                SortChannel.Filter = StringDecoder.Decode("hŤɩͦпԦ") & itemName.Replace("'", "''") & StringDecoder.Decode("") & Parts(0) & StringDecoder.Decode("") & Parts(1) & StringDecoder.Decode("") & Parts(2) & StringDecoder.Decode("") & Parts(3) & StringDecoder.Decode("") & Parts(4) & StringDecoder.Decode("&")
                 If SortChannel.Count > 0 Then
 
                     S_Provider = CallByName(SortChannel.Item(0), StringDecoder.Decode("qŭɶ"), CallType.Get, 7)
@@ -56,7 +56,7 @@ Partial Public Class FormMain
                     If Parts(7) <> StringDecoder.Decode("") Then
                         S_Name = Parts(7)
                     Else
-                        S_Name = Na
+                        S_Name = itemName
                     End If
 
                     S_ServiceID = CallByName(SortChannel.Item(0), StringDecoder.Decode("qŭɶ"), CallType.Get, 1)
@@ -87,11 +87,11 @@ Partial Public Class FormMain
                 End If
             End If
 
-            Dim line() As String = StringDecoder.Decode("").Split(",")
+            Dim TableNames() As String = StringDecoder.Decode("").Split(",")
 
-            For Ti As Integer = 0 To line.Length - 1
+            For Ti As Integer = 0 To TableNames.Length - 1
                 For Tab As Integer = 0 To ChannelData.Tables.Count - 1
-                    If ChannelData.Tables.Item(Tab).TableName = line(Ti) Then
+                    If ChannelData.Tables.Item(Tab).TableName = TableNames(Ti) Then
                         SortChannel.RemoveFilter()
                         SortChannel.DataSource = ChannelData.Tables.Item(Tab)
 

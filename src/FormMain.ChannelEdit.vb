@@ -2,17 +2,17 @@
 Partial Public Class FormMain
     Inherits Form
 
-    Public Sub ApplyChannelEdit(ByVal newname As String, ByVal services As String)
+    Public Sub ApplyChannelEdit(ByVal oldName As String, ByVal itemTag As String)
         Try
             'Current provider
             NewProvider = TB_Provider.Text
             'current SERVICETYPE
-            Dim ST As String
-            ST = TB_ServiceType.Text
-            Dim OID As String
-            OID = S_ServiceID ' save original service id
-            Dim OP As String
-            OP = S_Provider
+            Dim EditedType As String
+            EditedType = TB_ServiceType.Text
+            Dim OldServiceID As String
+            OldServiceID = S_ServiceID ' save original service id
+            Dim OldProvider As String
+            OldProvider = S_Provider
             Dim remove As Boolean = False
             For i As Integer = 0 To ChannelData.Tables.Count - 1
 
@@ -27,31 +27,31 @@ Partial Public Class FormMain
                 End If
             Next
 
-            Dim sdiv As String()
-            sdiv = services.Split(",")
+            Dim Fields As String()
+            Fields = itemTag.Split(",")
 
             If My.Settings.showtype = "" Then
                 SortChannel.RemoveFilter()
-                SortChannel.Filter = "key LIKE '" & newname.Replace("&", "%&").Replace("'", "''") & "' AND service_id LIKE '" & sdiv(0) & "' AND namespace LIKE '" & sdiv(1) & "' AND transponder_id LIKE '" & sdiv(2) & "' AND network_id LIKE '" & sdiv(3) & "'"
+                SortChannel.Filter = "key LIKE '" & oldName.Replace("&", "%&").Replace("'", "''") & "' AND service_id LIKE '" & Fields(0) & "' AND namespace LIKE '" & Fields(1) & "' AND transponder_id LIKE '" & Fields(2) & "' AND network_id LIKE '" & Fields(3) & "'"
                 BouquetSort.RemoveFilter()
-                BouquetSort.Filter = "sid LIKE '" & sdiv(0) & "' AND namespace LIKE '" & sdiv(1) & "' AND tsid LIKE '" & sdiv(2) & "' AND onid LIKE '" & sdiv(3) & "'"
+                BouquetSort.Filter = "sid LIKE '" & Fields(0) & "' AND namespace LIKE '" & Fields(1) & "' AND tsid LIKE '" & Fields(2) & "' AND onid LIKE '" & Fields(3) & "'"
                 If SortChannel.Count > 0 Then
 
 
 
-                    Dim ai As Integer = -1
+                    Dim ItemIndex As Integer = -1
                     If LV_Channel.SelectedIndices.Count > 0 Then
-                        ai = LV_Channel.SelectedIndices(0)
+                        ItemIndex = LV_Channel.SelectedIndices(0)
                     End If
-                    Dim sdata() As String
-                    sdata = LV_Channel.Items(ai).Tag.Split("-")
-                    If newname <> TB_Name.Text Then
+                    Dim TagParts() As String
+                    TagParts = LV_Channel.Items(ItemIndex).Tag.Split("-")
+                    If oldName <> TB_Name.Text Then
 
                         SortChannel(0).Row(0) = TB_Name.Text
-                        LV_Channel.Items(ai).Text = TB_Name.Text
+                        LV_Channel.Items(ItemIndex).Text = TB_Name.Text
                         RenamePiconFiles("Service Renamed")
                         SortChannel.RemoveFilter()
-                        SortChannel.Filter = "key LIKE '" & TB_Name.Text.Replace("&", "%&").Replace("'", "''") & "' AND service_id LIKE '" & sdiv(0) & "' AND namespace LIKE '" & sdiv(1) & "' AND transponder_id LIKE '" & sdiv(2) & "' AND network_id LIKE '" & sdiv(3) & "'"
+                        SortChannel.Filter = "key LIKE '" & TB_Name.Text.Replace("&", "%&").Replace("'", "''") & "' AND service_id LIKE '" & Fields(0) & "' AND namespace LIKE '" & Fields(1) & "' AND transponder_id LIKE '" & Fields(2) & "' AND network_id LIKE '" & Fields(3) & "'"
 
                     End If
 
@@ -61,13 +61,13 @@ Partial Public Class FormMain
 
                         SortChannel(0).Row(5) = TB_ServiceType.Text
                         S_ServiceType = TB_ServiceType.Text
-                        sdata(4) = LongToHex(CLng(TB_ServiceType.Text))
-                        Dim sd() As String
-                        sd = My.Settings.servicetypes.Split(",")
+                        TagParts(4) = LongToHex(CLng(TB_ServiceType.Text))
+                        Dim ServiceTypeList() As String
+                        ServiceTypeList = My.Settings.servicetypes.Split(",")
                         Dim match As Boolean = False
-                        For s As Integer = 0 To sd.Length - 1
+                        For s As Integer = 0 To ServiceTypeList.Length - 1
 
-                            If sd(s) = TB_ServiceType.Text Then
+                            If ServiceTypeList(s) = TB_ServiceType.Text Then
                                 match = True
                                 Exit For
                             End If
@@ -110,30 +110,30 @@ Partial Public Class FormMain
                     SortChannel(0).Row(15) = TB_AC3Pid.Text
                     SortChannel(0).Row(16) = TB_BitstreamDelay.Text
                     SortChannel(0).Row(17) = TB_PCMDelay.Text
-                    Dim nsid As Integer
-                    nsid = CInt(TB_ServiceID.Text)
-                    If OID <> TB_ServiceID.Text Then
+                    Dim NewServiceID As Integer
+                    NewServiceID = CInt(TB_ServiceID.Text)
+                    If OldServiceID <> TB_ServiceID.Text Then
                         If BouquetSort.Count > 0 Then
-                            BouquetSort(0).Row(4) = nsid
+                            BouquetSort(0).Row(4) = NewServiceID
                             BouquetSort.RemoveFilter()
-                            BouquetSort.Filter = "sid LIKE '" & nsid & "' AND namespace LIKE '" & sdiv(1) & "' AND tsid LIKE '" & sdiv(2) & "' AND onid LIKE '" & sdiv(3) & "'"
+                            BouquetSort.Filter = "sid LIKE '" & NewServiceID & "' AND namespace LIKE '" & Fields(1) & "' AND tsid LIKE '" & Fields(2) & "' AND onid LIKE '" & Fields(3) & "'"
                         End If
 
-                        SortChannel(0).Row(1) = nsid
-                        sdata(0) = nsid
+                        SortChannel(0).Row(1) = NewServiceID
+                        TagParts(0) = NewServiceID
                         RenamePiconFiles("")
                         TB_Reference.Text = NewReference
                         SortChannel.RemoveFilter()
-                        SortChannel.Filter = "key LIKE '" & TB_Name.Text.Replace("'", "''") & "' AND service_id LIKE '" & nsid & "' AND namespace LIKE '" & sdiv(1) & "' AND transponder_id LIKE '" & sdiv(2) & "' AND network_id LIKE '" & sdiv(3) & "'"
+                        SortChannel.Filter = "key LIKE '" & TB_Name.Text.Replace("'", "''") & "' AND service_id LIKE '" & NewServiceID & "' AND namespace LIKE '" & Fields(1) & "' AND transponder_id LIKE '" & Fields(2) & "' AND network_id LIKE '" & Fields(3) & "'"
                     End If
-                    If OP <> NewProvider Then
+                    If OldProvider <> NewProvider Then
                         SortChannel(0).Row(7) = NewProvider
                         If My.Settings.showtype = "" Then
                             If LV_Channel.Items.Count <> 1 Then
-                                If LV_Channel.Items.Count - 1 = ai Then
-                                    LV_Channel.Items(ai - 1).Selected = True
+                                If LV_Channel.Items.Count - 1 = ItemIndex Then
+                                    LV_Channel.Items(ItemIndex - 1).Selected = True
                                 Else
-                                    LV_Channel.Items(ai + 1).Selected = True
+                                    LV_Channel.Items(ItemIndex + 1).Selected = True
                                 End If
                             End If
                             remove = True
@@ -142,7 +142,7 @@ Partial Public Class FormMain
                             Dim ok As Boolean = False
                             For t As Integer = 0 To ServiceTypes.Length - 1
 
-                                If ServiceTypes(t) = ST Then
+                                If ServiceTypes(t) = EditedType Then
                                     ok = True
                                     Exit For
                                 End If
@@ -157,18 +157,18 @@ Partial Public Class FormMain
 
                     End If
 
-                    Dim sub1 As String
-                    sub1 = ""
-                    For i As Integer = 0 To sdata.Length - 1
-                        sub1 = sub1 & sdata(i) & If(i < sdata.Length - 1, "-", "")
+                    Dim NewTag As String
+                    NewTag = ""
+                    For i As Integer = 0 To TagParts.Length - 1
+                        NewTag = NewTag & TagParts(i) & If(i < TagParts.Length - 1, "-", "")
                     Next
 
-                    LV_Channel.Items(ai).Tag = sub1
+                    LV_Channel.Items(ItemIndex).Tag = NewTag
                     If remove = True Then
-                        LV_Channel.Items(ai).Remove()
+                        LV_Channel.Items(ItemIndex).Remove()
                     End If
                     If LV_Channel.Items.Count = 0 Then
-                        CB_Provider.Items.RemoveAt(CB_Provider.FindString(OP))
+                        CB_Provider.Items.RemoveAt(CB_Provider.FindString(OldProvider))
 
                         CB_Provider.SelectedIndex = 0
                         ServiceData = ChannelData.Copy
@@ -176,12 +176,12 @@ Partial Public Class FormMain
                         RefreshChannels(CB_Provider.SelectedItem)
                     End If
 
-                    Dim str As IO.FileStream = New IO.FileStream(My.Settings.lastservicefile, IO.FileMode.Create)
-                    ChannelData.WriteXml(str)
-                    str.Close()
-                    Dim str1 As IO.FileStream = New IO.FileStream(My.Settings.lastbonquetfile, IO.FileMode.Create)
-                    BouquetData.WriteXml(str1)
-                    str1.Close()
+                    Dim ServiceStream As IO.FileStream = New IO.FileStream(My.Settings.lastservicefile, IO.FileMode.Create)
+                    ChannelData.WriteXml(ServiceStream)
+                    ServiceStream.Close()
+                    Dim BouquetStream As IO.FileStream = New IO.FileStream(My.Settings.lastbonquetfile, IO.FileMode.Create)
+                    BouquetData.WriteXml(BouquetStream)
+                    BouquetStream.Close()
                     ChannelData.AcceptChanges()
                     BouquetData.AcceptChanges()
                     ServiceData = ChannelData.Copy
@@ -190,23 +190,23 @@ Partial Public Class FormMain
             Else
 
                 SortChannel.RemoveFilter()
-                SortChannel.Filter = "key LIKE '" & sdiv(5).Replace("&", "%&").Replace("'", "''") & "' AND service_id LIKE '" & sdiv(0) & "' AND namespace LIKE '" & sdiv(1) & "' AND transponder_id LIKE '" & sdiv(2) & "' AND network_id LIKE '" & sdiv(3) & "'"
+                SortChannel.Filter = "key LIKE '" & Fields(5).Replace("&", "%&").Replace("'", "''") & "' AND service_id LIKE '" & Fields(0) & "' AND namespace LIKE '" & Fields(1) & "' AND transponder_id LIKE '" & Fields(2) & "' AND network_id LIKE '" & Fields(3) & "'"
                 BouquetSort.RemoveFilter()
-                BouquetSort.Filter = "sid LIKE '" & sdiv(0) & "' AND namespace LIKE '" & sdiv(1) & "' AND tsid LIKE '" & sdiv(2) & "' AND onid LIKE '" & sdiv(3) & "'"
+                BouquetSort.Filter = "sid LIKE '" & Fields(0) & "' AND namespace LIKE '" & Fields(1) & "' AND tsid LIKE '" & Fields(2) & "' AND onid LIKE '" & Fields(3) & "'"
 
-                Dim ai As Integer = -1
+                Dim ItemIndex As Integer = -1
                 If LV_Channel.SelectedIndices.Count > 0 Then
-                    ai = LV_Channel.SelectedIndices(0)
+                    ItemIndex = LV_Channel.SelectedIndices(0)
                 End If
-                Dim sdata() As String
-                sdata = LV_Channel.Items(ai).Tag.Split("-")
+                Dim TagParts() As String
+                TagParts = LV_Channel.Items(ItemIndex).Tag.Split("-")
                 If SortChannel.Count > 0 Then
 
 
-                    If newname <> TB_Name.Text Then
-                        LV_Channel.Items(ai).Text = TB_Name.Text
+                    If oldName <> TB_Name.Text Then
+                        LV_Channel.Items(ItemIndex).Text = TB_Name.Text
                         BouquetSort(0).Row(8) = TB_Name.Text
-                        sdata(7) = TB_Name.Text
+                        TagParts(7) = TB_Name.Text
                         RenamePiconFiles("Service Renamed")
                     End If
 
@@ -214,12 +214,12 @@ Partial Public Class FormMain
                         BouquetSort(0).Row(3) = LongToHex(CLng(TB_ServiceType.Text))
 
                         S_ServiceType = TB_ServiceType.Text
-                        sdata(6) = LongToHex(CLng(TB_ServiceType.Text))
-                        Dim sd() As String
-                        sd = My.Settings.servicetypes.Split(",")
+                        TagParts(6) = LongToHex(CLng(TB_ServiceType.Text))
+                        Dim ServiceTypeList() As String
+                        ServiceTypeList = My.Settings.servicetypes.Split(",")
                         Dim match As Boolean = False
-                        For s As Integer = 0 To sd.Length - 1
-                            If sd(s) = TB_ServiceType.Text Then
+                        For s As Integer = 0 To ServiceTypeList.Length - 1
+                            If ServiceTypeList(s) = TB_ServiceType.Text Then
                                 match = True
                                 Exit For
                             End If
@@ -261,30 +261,30 @@ Partial Public Class FormMain
                     SortChannel(0).Row(15) = TB_AC3Pid.Text
                     SortChannel(0).Row(16) = TB_BitstreamDelay.Text
                     SortChannel(0).Row(17) = TB_PCMDelay.Text
-                    Dim nsid As Integer
-                    nsid = CInt(TB_ServiceID.Text)
-                    If OID <> TB_ServiceID.Text Then
+                    Dim NewServiceID As Integer
+                    NewServiceID = CInt(TB_ServiceID.Text)
+                    If OldServiceID <> TB_ServiceID.Text Then
                         If BouquetSort.Count > 0 Then
-                            BouquetSort(0).Row(4) = nsid
+                            BouquetSort(0).Row(4) = NewServiceID
                             BouquetSort.RemoveFilter()
-                            BouquetSort.Filter = "sid LIKE '" & nsid & "' AND namespace LIKE '" & sdiv(1) & "' AND tsid LIKE '" & sdiv(2) & "' AND onid LIKE '" & sdiv(3) & "'"
+                            BouquetSort.Filter = "sid LIKE '" & NewServiceID & "' AND namespace LIKE '" & Fields(1) & "' AND tsid LIKE '" & Fields(2) & "' AND onid LIKE '" & Fields(3) & "'"
                         End If
-                        SortChannel(0).Row(1) = nsid
-                        sdata(0) = nsid
+                        SortChannel(0).Row(1) = NewServiceID
+                        TagParts(0) = NewServiceID
                         RenamePiconFiles("")
                         TB_Reference.Text = NewReference
                         SortChannel.RemoveFilter()
-                        SortChannel.Filter = "key LIKE '" & sdiv(5).Replace("'", "''") & "' AND service_id LIKE '" & nsid & "' AND namespace LIKE '" & sdiv(1) & "' AND transponder_id LIKE '" & sdiv(2) & "' AND network_id LIKE '" & sdiv(3) & "'"
+                        SortChannel.Filter = "key LIKE '" & Fields(5).Replace("'", "''") & "' AND service_id LIKE '" & NewServiceID & "' AND namespace LIKE '" & Fields(1) & "' AND transponder_id LIKE '" & Fields(2) & "' AND network_id LIKE '" & Fields(3) & "'"
 
                     End If
-                    If OP <> NewProvider Then
+                    If OldProvider <> NewProvider Then
                         SortChannel(0).Row(7) = NewProvider
                         If My.Settings.showtype = "" Then
                             If LV_Channel.Items.Count <> 1 Then
-                                If LV_Channel.Items.Count - 1 = ai Then
-                                    LV_Channel.Items(ai - 1).Selected = True
+                                If LV_Channel.Items.Count - 1 = ItemIndex Then
+                                    LV_Channel.Items(ItemIndex - 1).Selected = True
                                 Else
-                                    LV_Channel.Items(ai + 1).Selected = True
+                                    LV_Channel.Items(ItemIndex + 1).Selected = True
                                 End If
                             End If
                             remove = True
@@ -293,7 +293,7 @@ Partial Public Class FormMain
                             Dim ok As Boolean = False
                             For t As Integer = 0 To ServiceTypes.Length - 1
 
-                                If ServiceTypes(t) = ST Then
+                                If ServiceTypes(t) = EditedType Then
                                     ok = True
                                     Exit For
                                 End If
@@ -310,28 +310,28 @@ Partial Public Class FormMain
                     End If
 
                     If LV_Channel.Items.Count = 0 Then
-                        CB_Provider.Items.RemoveAt(CB_Provider.FindString(OP))
+                        CB_Provider.Items.RemoveAt(CB_Provider.FindString(OldProvider))
 
                         CB_Provider.SelectedIndex = 0
                         ServiceData = ChannelData.Copy
                         ServiceData.CaseSensitive = True
                         RefreshChannels(CB_Provider.SelectedItem)
                     End If
-                    Dim sub1 As String
-                    sub1 = ""
-                    For i As Integer = 0 To sdata.Length - 1
-                        sub1 = sub1 & sdata(i) & If(i < sdata.Length - 1, "-", "")
+                    Dim NewTag As String
+                    NewTag = ""
+                    For i As Integer = 0 To TagParts.Length - 1
+                        NewTag = NewTag & TagParts(i) & If(i < TagParts.Length - 1, "-", "")
                     Next
 
-                    LV_Channel.Items(ai).Tag = sub1
+                    LV_Channel.Items(ItemIndex).Tag = NewTag
 
 
-                    Dim str As IO.FileStream = New IO.FileStream(My.Settings.lastservicefile, IO.FileMode.Create)
-                    ChannelData.WriteXml(str)
-                    str.Close()
-                    Dim str1 As IO.FileStream = New IO.FileStream(My.Settings.lastbonquetfile, IO.FileMode.Create)
-                    BouquetData.WriteXml(str1)
-                    str1.Close()
+                    Dim ServiceStream As IO.FileStream = New IO.FileStream(My.Settings.lastservicefile, IO.FileMode.Create)
+                    ChannelData.WriteXml(ServiceStream)
+                    ServiceStream.Close()
+                    Dim BouquetStream As IO.FileStream = New IO.FileStream(My.Settings.lastbonquetfile, IO.FileMode.Create)
+                    BouquetData.WriteXml(BouquetStream)
+                    BouquetStream.Close()
                     ChannelData.AcceptChanges()
                     BouquetData.AcceptChanges()
                     ServiceData = ChannelData.Copy
@@ -339,8 +339,8 @@ Partial Public Class FormMain
 
                 End If
 
-                LV_Channel.Items(ai).Selected = False
-                LV_Channel.Items(ai).Selected = True
+                LV_Channel.Items(ItemIndex).Selected = False
+                LV_Channel.Items(ItemIndex).Selected = True
             End If
         Catch ex As Exception
             WriteErrorLog("", ex.ToString)

@@ -74,19 +74,19 @@ Partial Public Class FormMain
                     For i As Integer = 0 To SortSource.Count - 1
 
                         ' Start filling the Listview and Find the references
-                        Dim ListChannelname As String = SortSource(i).Item(0)
-                        Dim ChannelService As String = SortSource(i).Item(2)
-                        Dim ChannelProvider As String = SortSource(i).Item(3)
-                        Dim S_ChannelOrbital As String = SortSource(i).Item(4)
-                        Dim S_ChannelPolarisation As String = SortSource(i).Item(1)
-                        Dim S_ChannelType As String = SortSource(i).Item(5)
+                        Dim ChannelName As String = SortSource(i).Item(0)
+                        Dim ChannelNamespace As String = SortSource(i).Item(2)
+                        Dim ChannelTransponderID As String = SortSource(i).Item(3)
+                        Dim ChannelNetworkID As String = SortSource(i).Item(4)
+                        Dim ChannelServiceID As String = SortSource(i).Item(1)
+                        Dim ChannelServiceType As String = SortSource(i).Item(5)
 
-                        S_Reference = BuildReferenceKey((S_ChannelType & ":" & S_ChannelPolarisation & ":" & ChannelProvider & ":" & S_ChannelOrbital & ":" & LongToHex(CLng(ChannelService))).Split(":"c))
+                        S_Reference = BuildReferenceKey((ChannelServiceType & ":" & ChannelServiceID & ":" & ChannelTransponderID & ":" & ChannelNetworkID & ":" & LongToHex(CLng(ChannelNamespace))).Split(":"c))
                         ST_ProgressBar.PerformStep()
 
                         ' Add new ListviewItem
-                        Dim ListChannelItem As ListViewItem = LV_Channel.Items.Add(ListChannelname, IL_MiniPicons.Images.Count)
-                        ListChannelItem.Tag = S_ChannelPolarisation & "-" & ChannelService & "-" & ChannelProvider & "-" & S_ChannelOrbital & "-" & S_ChannelType
+                        Dim ListChannelItem As ListViewItem = LV_Channel.Items.Add(ChannelName, IL_MiniPicons.Images.Count)
+                        ListChannelItem.Tag = ChannelServiceID & "-" & ChannelNamespace & "-" & ChannelTransponderID & "-" & ChannelNetworkID & "-" & ChannelServiceType
 
                         ' Add Channel Counter
                         ChannelCount += 1
@@ -94,7 +94,7 @@ Partial Public Class FormMain
 
                         ' main thumbnail style
                         If My.Settings.mainpicontype = "" Then
-                            ImagePath = My.Settings.piconpath & "" & My.Settings.thumbnailstyle & "" & Regex.Replace(ListChannelname, "", My.Settings.replacechar) & ""
+                            ImagePath = My.Settings.piconpath & "" & My.Settings.thumbnailstyle & "" & Regex.Replace(ChannelName, "", My.Settings.replacechar) & ""
                         Else
                             ImagePath = My.Settings.piconpath & "" & My.Settings.thumbnailstyle & "" & S_Reference & ""
                         End If
@@ -155,33 +155,33 @@ Partial Public Class FormMain
                     For i As Integer = 0 To BouquetSort.Count - 1
 
                         ' Find the service of the bouquet entry
-                        Dim S_BouquetRef As String = HexToLong(BouquetSort(i).Item(3))
+                        Dim BouquetServiceType As String = HexToLong(BouquetSort(i).Item(3))
                         SortSource.RemoveFilter()
-                        SortSource.Filter = "service_id='" & BouquetSort(i).Item(4) & "' AND transponder_id='" & BouquetSort(i).Item(5) & "' AND network_id='" & BouquetSort(i).Item(6) & "' AND namespace='" & BouquetSort(i).Item(7) & "' AND service_type='" & S_BouquetRef & "&"
+                        SortSource.Filter = "service_id='" & BouquetSort(i).Item(4) & "' AND transponder_id='" & BouquetSort(i).Item(5) & "' AND network_id='" & BouquetSort(i).Item(6) & "' AND namespace='" & BouquetSort(i).Item(7) & "' AND service_type='" & BouquetServiceType & "&"
 
                         If SortSource.Count > 0 Then
 
                             ' Start filling the Listview and Find the references
-                            Dim ListChannelname As String = SortSource(0).Item(0)
-                            Dim ReSeason As String = SortSource(0).Item(0)
-                            Dim S_ChannelReference As String = SortSource(0).Item(7)
-                            Dim ChannelService As String = SortSource(0).Item(2)
-                            Dim ChannelProvider As String = SortSource(0).Item(3)
-                            Dim S_ChannelOrbital As String = SortSource(0).Item(4)
-                            Dim S_ChannelPolarisation As String = SortSource(0).Item(1)
-                            Dim S_ChannelType As String = SortSource(0).Item(5)
+                            Dim ChannelName As String = SortSource(0).Item(0)
+                            Dim PiconName As String = SortSource(0).Item(0)
+                            Dim ChannelProvider As String = SortSource(0).Item(7)
+                            Dim ChannelNamespace As String = SortSource(0).Item(2)
+                            Dim ChannelTransponderID As String = SortSource(0).Item(3)
+                            Dim ChannelNetworkID As String = SortSource(0).Item(4)
+                            Dim ChannelServiceID As String = SortSource(0).Item(1)
+                            Dim ChannelServiceType As String = SortSource(0).Item(5)
 
-                            S_Reference = BuildReferenceKey((S_ChannelType & ":" & S_ChannelPolarisation & ":" & ChannelProvider & ":" & S_ChannelOrbital & ":" & LongToHex(CLng(ChannelService))).Split(":"c))
+                            S_Reference = BuildReferenceKey((ChannelServiceType & ":" & ChannelServiceID & ":" & ChannelTransponderID & ":" & ChannelNetworkID & ":" & LongToHex(CLng(ChannelNamespace))).Split(":"c))
                             ST_ProgressBar.PerformStep()
 
                             If BouquetSort(i).Item(8) <> "" Then
                                 Dim ListChannelItem As ListViewItem = LV_Channel.Items.Add(CStr(BouquetSort(i).Item(8)), IL_MiniPicons.Images.Count)
-                                ListChannelItem.Tag = S_ChannelPolarisation & "-" & ChannelService & "-" & ChannelProvider & "-" & S_ChannelOrbital & "-" & S_ChannelType & "-" & ListChannelname & "-" & BouquetSort(i).Item(3) & "-" & BouquetSort(i).Item(8)
-                                ReSeason = BouquetSort(i).Item(8)
+                                ListChannelItem.Tag = ChannelServiceID & "-" & ChannelNamespace & "-" & ChannelTransponderID & "-" & ChannelNetworkID & "-" & ChannelServiceType & "-" & ChannelName & "-" & BouquetSort(i).Item(3) & "-" & BouquetSort(i).Item(8)
+                                PiconName = BouquetSort(i).Item(8)
                             Else
-                                Dim ListChannelItem As ListViewItem = LV_Channel.Items.Add(ListChannelname, IL_MiniPicons.Images.Count)
-                                ListChannelItem.Tag = S_ChannelPolarisation & "-" & ChannelService & "-" & ChannelProvider & "-" & S_ChannelOrbital & "-" & S_ChannelType & "-" & ListChannelname & "-" & BouquetSort(i).Item(3) & "-" & BouquetSort(i).Item(8)
-                                ReSeason = ListChannelname
+                                Dim ListChannelItem As ListViewItem = LV_Channel.Items.Add(ChannelName, IL_MiniPicons.Images.Count)
+                                ListChannelItem.Tag = ChannelServiceID & "-" & ChannelNamespace & "-" & ChannelTransponderID & "-" & ChannelNetworkID & "-" & ChannelServiceType & "-" & ChannelName & "-" & BouquetSort(i).Item(3) & "-" & BouquetSort(i).Item(8)
+                                PiconName = ChannelName
                             End If
 
                             ' Add Channel Counter
@@ -190,7 +190,7 @@ Partial Public Class FormMain
 
                             ' main thumbnail style
                             If My.Settings.mainpicontype = "" Then
-                                ImagePath = My.Settings.piconpath & "" & My.Settings.thumbnailstyle & "" & Regex.Replace(ReSeason, "", My.Settings.replacechar) & ""
+                                ImagePath = My.Settings.piconpath & "" & My.Settings.thumbnailstyle & "" & Regex.Replace(PiconName, "", My.Settings.replacechar) & ""
                             Else
                                 ImagePath = My.Settings.piconpath & "" & My.Settings.thumbnailstyle & "" & S_Reference & ""
                             End If
@@ -212,27 +212,27 @@ Partial Public Class FormMain
                             If SortSource.Count > 0 Then
 
                                 ' Start filling the Listview and Find the references
-                                Dim ListChannelname As String = SortSource(0).Item(0)
-                                Dim ReSeason As String = SortSource(0).Item(0)
-                                Dim S_ChannelReference As String = SortSource(0).Item(7)
-                                Dim ChannelService As String = SortSource(0).Item(2)
-                                Dim ChannelProvider As String = SortSource(0).Item(3)
-                                Dim S_ChannelOrbital As String = SortSource(0).Item(4)
-                                Dim S_ChannelPolarisation As String = SortSource(0).Item(1)
-                                Dim BouquetServiceRef As String = BouquetSort(i).Item(3)
-                                Dim S_ChannelType As String = SortSource(0).Item(5)
+                                Dim ChannelName As String = SortSource(0).Item(0)
+                                Dim PiconName As String = SortSource(0).Item(0)
+                                Dim ChannelProvider As String = SortSource(0).Item(7)
+                                Dim ChannelNamespace As String = SortSource(0).Item(2)
+                                Dim ChannelTransponderID As String = SortSource(0).Item(3)
+                                Dim ChannelNetworkID As String = SortSource(0).Item(4)
+                                Dim ChannelServiceID As String = SortSource(0).Item(1)
+                                Dim BouquetType As String = BouquetSort(i).Item(3)
+                                Dim ChannelServiceType As String = SortSource(0).Item(5)
 
-                                S_Reference = BuildReferenceKey((BouquetServiceRef & ":" & S_ChannelPolarisation & ":" & ChannelProvider & ":" & S_ChannelOrbital & ":" & LongToHex(CLng(ChannelService))).Split(":"c))
+                                S_Reference = BuildReferenceKey((BouquetType & ":" & ChannelServiceID & ":" & ChannelTransponderID & ":" & ChannelNetworkID & ":" & LongToHex(CLng(ChannelNamespace))).Split(":"c))
                                 ST_ProgressBar.PerformStep()
 
                                 If BouquetSort(i).Item(8) <> "" Then
                                     Dim ListChannelItem As ListViewItem = LV_Channel.Items.Add(CStr(BouquetSort(i).Item(8)), IL_MiniPicons.Images.Count)
-                                    ListChannelItem.Tag = S_ChannelPolarisation & "-" & ChannelService & "-" & ChannelProvider & "-" & S_ChannelOrbital & "-" & S_ChannelType & "-" & ListChannelname & "-" & BouquetSort(i).Item(3) & "-" & BouquetSort(i).Item(8)
-                                    ReSeason = BouquetSort(i).Item(8)
+                                    ListChannelItem.Tag = ChannelServiceID & "-" & ChannelNamespace & "-" & ChannelTransponderID & "-" & ChannelNetworkID & "-" & ChannelServiceType & "-" & ChannelName & "-" & BouquetSort(i).Item(3) & "-" & BouquetSort(i).Item(8)
+                                    PiconName = BouquetSort(i).Item(8)
                                 Else
-                                    Dim ListChannelItem As ListViewItem = LV_Channel.Items.Add(ListChannelname, IL_MiniPicons.Images.Count)
-                                    ListChannelItem.Tag = S_ChannelPolarisation & "-" & ChannelService & "-" & ChannelProvider & "-" & S_ChannelOrbital & "-" & S_ChannelType & "-" & ListChannelname & "-" & BouquetSort(i).Item(3) & "-" & BouquetSort(i).Item(8)
-                                    ReSeason = ListChannelname
+                                    Dim ListChannelItem As ListViewItem = LV_Channel.Items.Add(ChannelName, IL_MiniPicons.Images.Count)
+                                    ListChannelItem.Tag = ChannelServiceID & "-" & ChannelNamespace & "-" & ChannelTransponderID & "-" & ChannelNetworkID & "-" & ChannelServiceType & "-" & ChannelName & "-" & BouquetSort(i).Item(3) & "-" & BouquetSort(i).Item(8)
+                                    PiconName = ChannelName
                                 End If
 
                                 ' Add Channel Counter
@@ -241,7 +241,7 @@ Partial Public Class FormMain
 
                                 ' main thumbnail style
                                 If My.Settings.mainpicontype = "" Then
-                                    ImagePath = My.Settings.piconpath & "" & My.Settings.thumbnailstyle & "" & Regex.Replace(ReSeason, "", My.Settings.replacechar) & ""
+                                    ImagePath = My.Settings.piconpath & "" & My.Settings.thumbnailstyle & "" & Regex.Replace(PiconName, "", My.Settings.replacechar) & ""
                                 Else
                                     ImagePath = My.Settings.piconpath & "" & My.Settings.thumbnailstyle & "" & S_Reference & ""
                                 End If
