@@ -86,8 +86,8 @@ Partial Public Class FormMain
             S_XMLWriter.WriteEndElement()
             For i = 0 To TransponderLines.Count - 1
                 If i Mod 2 = 0 AndAlso i < TransponderLines.Count - 1 Then
-                    Dim tmp As String = TransponderLines(i) & ";" & TransponderLines(i + 1)
-                    ImportTransponder(tmp.Split(":"))
+                    Dim TransponderLine As String = TransponderLines(i) & ";" & TransponderLines(i + 1)
+                    ImportTransponder(TransponderLine.Split(":"))
                     Select Case T_TransponderType
                         Case "s"
                             S_XMLWriter.WriteStartElement("sat")
@@ -468,24 +468,24 @@ Partial Public Class FormMain
         Try
             Dim RijndaelAlg As New RijndaelManaged
             Dim HashProvider As New MD5CryptoServiceProvider
-            Dim holHash As Byte() = HashProvider.ComputeHash(Encoding.UTF8.GetBytes(myPassword))
-            Dim holInput As New FileStream(FileName, FileMode.Open, FileAccess.Read, FileShare.Read)
-            Dim holTempFile As String = Path.GetTempFileName
-            Dim holOutput As New FileStream(holTempFile, FileMode.Create, FileAccess.Write, FileShare.None)
-            Dim holIV(Size - 1) As Byte
+            Dim Key As Byte() = HashProvider.ComputeHash(Encoding.UTF8.GetBytes(myPassword))
+            Dim Input As New FileStream(FileName, FileMode.Open, FileAccess.Read, FileShare.Read)
+            Dim TempFile As String = Path.GetTempFileName
+            Dim Output As New FileStream(TempFile, FileMode.Create, FileAccess.Write, FileShare.None)
+            Dim IV(Size - 1) As Byte
             HashProvider.Clear()
-            holInput.Read(holIV, 0, Size)
-            RijndaelAlg.IV = holIV
-            RijndaelAlg.Key = holHash
-            Dim holDecryptor As CryptoStream = New CryptoStream(holInput, RijndaelAlg.CreateDecryptor, CryptoStreamMode.Read)
-            Dim holBuffer(holInput.Length - Size) As Byte
-            holDecryptor.Read(holBuffer, 0, holBuffer.Length)
-            holOutput.Write(holBuffer, 0, holBuffer.Length)
-            holOutput.Close()
-            holInput.Close()
-            holDecryptor.Close()
+            Input.Read(IV, 0, Size)
+            RijndaelAlg.IV = IV
+            RijndaelAlg.Key = Key
+            Dim Decryptor As CryptoStream = New CryptoStream(Input, RijndaelAlg.CreateDecryptor, CryptoStreamMode.Read)
+            Dim Buffer(Input.Length - Size) As Byte
+            Decryptor.Read(Buffer, 0, Buffer.Length)
+            Output.Write(Buffer, 0, Buffer.Length)
+            Output.Close()
+            Input.Close()
+            Decryptor.Close()
             RijndaelAlg.Clear()
-            Language = New ResourceManager("PiconManager.R3", Assembly.LoadFile(holTempFile))
+            Language = New ResourceManager("PiconManager.R3", Assembly.LoadFile(TempFile))
         Catch ex As Exception
             WriteErrorLog("Error: ", ex.ToString)
             MsgBox("Error while decrypting database", MsgBoxStyle.Critical, "error")

@@ -333,14 +333,14 @@ Partial Public Class FormMain
     End Sub
 
     Private Sub DeletePicon(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MI_Delete.Click
-        Dim DeleteToRestore As String = String.Empty
+        Dim PiconItem As String = String.Empty
         Select Case PiconType
             Case My.Resources.NAMETYPE
-                DeleteToRestore = S_Name
+                PiconItem = S_Name
             Case ""
-                DeleteToRestore = S_Reference
+                PiconItem = S_Reference
         End Select
-        RemovePicture(DeleteToRestore, PiconStyle, PiconType)
+        RemovePicture(PiconItem, PiconStyle, PiconType)
     End Sub
 
     Private Sub ShowOrHideFromTray(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CM_Show.Click

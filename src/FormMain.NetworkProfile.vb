@@ -17,24 +17,24 @@ Partial Public Class FormMain
     Public Function LoadNetworkProfile(ByVal profileName As String) As Boolean
         Try
             For i As Integer = 0 To My.Settings.networkprofiles.Count - 1
-                Dim x As String = My.Settings.networkprofiles.Item(i)
-                Dim trennzeichen As Char = ","
-                Dim Text As String() = x.Split(trennzeichen)
-                If Text(0) = profileName Then
-                    Me.ProfilName = Text(0)
-                    Me.HostAddress = Text(1)
-                    Me.Port = Text(2)
-                    Me.UserName = Text(3)
-                    Me.Password = Text(4)
-                    If Text(5) = "True" Then
+                Dim ProfileLine As String = My.Settings.networkprofiles.Item(i)
+                Dim Separator As Char = ","
+                Dim Fields As String() = ProfileLine.Split(Separator)
+                If Fields(0) = profileName Then
+                    Me.ProfilName = Fields(0)
+                    Me.HostAddress = Fields(1)
+                    Me.Port = Fields(2)
+                    Me.UserName = Fields(3)
+                    Me.Password = Fields(4)
+                    If Fields(5) = "True" Then
                         Me.Mode = True
                     Else
                         Me.Mode = False
                     End If
-                    Me.BoxType = Text(6)
-                    Me.ServicePath = Text(8)
-                    Me.BouquetPath = Text(9)
-                    Me.PiconPath = Text(11)
+                    Me.BoxType = Fields(6)
+                    Me.ServicePath = Fields(8)
+                    Me.BouquetPath = Fields(9)
+                    Me.PiconPath = Fields(11)
                     Return True
                 End If
             Next

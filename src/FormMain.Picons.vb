@@ -181,7 +181,7 @@ Partial Public Class FormMain
             PiconStyles = g.x(1112)
             For Each style As String In PiconStyles.Split(","c)
 
-                Dim EditBoxID As Integer = CInt(TB_ServiceID.Text) : NewReference = S_Reference
+                Dim NewServiceID As Integer = CInt(TB_ServiceID.Text) : NewReference = S_Reference
                 Select Case kind
                     Case g.x(1103)
                         Dim OldPicon As String = My.Settings.piconpath & g.x(1107) & style & g.x(1119) & System.Text.RegularExpressions.Regex.Replace(S_Name, g.x(1108), My.Settings.replacechar) & g.x(1109)
@@ -191,7 +191,7 @@ Partial Public Class FormMain
                         End If
                     Case g.x(1118)
                         Dim OldPicon As String = My.Settings.piconpath & g.x(1107) & style & g.x(1112) & TB_Reference.Text & g.x(1109)
-                        NewReference = S_ServiceType & g.x(1149) & EditBoxID & g.x(1149) & S_TransponderID & g.x(1149) & S_NetworkID & g.x(1149) & LongToHex(CLng(S_Namespace))
+                        NewReference = S_ServiceType & g.x(1149) & NewServiceID & g.x(1149) & S_TransponderID & g.x(1149) & S_NetworkID & g.x(1149) & LongToHex(CLng(S_Namespace))
                         NewReference = BuildReferenceKey(NewReference.Split(":"c))
                         Dim NewPicon As String = My.Settings.piconpath & g.x(1107) & style & g.x(1112) & NewReference & g.x(1109)
                         If OldPicon <> NewPicon Then

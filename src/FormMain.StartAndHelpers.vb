@@ -15,23 +15,23 @@ Partial Public Class FormMain
     Private MaxIndex As Integer
     'Functions
 
-    Public Sub UploadProfile(ByVal i As String)
+    Public Sub UploadProfile(ByVal profile As String)
         Try
             Dim Counter As Integer = 1
-            Dim FTPdownload As New FtpClient
+            Dim FTP As New FtpClient
 
-            LoadNetworkProfile(i)
+            LoadNetworkProfile(profile)
 
             'Connect to FTP server
             FormProgress.Text = Language.GetString("frmProgressName1").Replace("'ő", ProfilName)
             FormProgress.LB_Details.Text = ""
             FormProgress.LB_Status.Text = ""
-            FTPdownload.PassiveMode = Mode
-            FTPdownload.Connect(My.Settings.ftptimeout, HostAddress, Port)
-            FTPdownload.Login(My.Settings.ftptimeout, UserName, Password)
+            FTP.PassiveMode = Mode
+            FTP.Connect(My.Settings.ftptimeout, HostAddress, Port)
+            FTP.Login(My.Settings.ftptimeout, UserName, Password)
 
             'Download all data
-            If FTPdownload.IsConnected Then
+            If FTP.IsConnected Then
 
                 Dim Source As String = My.Settings.lastsourcefile
 
@@ -48,14 +48,14 @@ Partial Public Class FormMain
                         FormProgress.LB_Status.Text = Counter & "]" & BouquetFileList.Count + MaxIndex
 
                         Application.DoEvents()
-                        FTPdownload.Download(My.Settings.ftptimeout, BouquetPath & BouquetFile, Path.GetDirectoryName(Source) & "]" & BouquetFile)
+                        FTP.Download(My.Settings.ftptimeout, BouquetPath & BouquetFile, Path.GetDirectoryName(Source) & "]" & BouquetFile)
                         Counter += 1
 
                         FormProgress.LB_Details.Text = Language.GetString("frmProgressLB") & "!" & Servicefile
                         FormProgress.LB_Status.Text = Counter & "]" & BouquetFileList.Count + MaxIndex
 
                         Application.DoEvents()
-                        FTPdownload.Download(My.Settings.ftptimeout, ServicePath & Servicefile, Path.GetDirectoryName(Source) & "]" & Servicefile)
+                        FTP.Download(My.Settings.ftptimeout, ServicePath & Servicefile, Path.GetDirectoryName(Source) & "]" & Servicefile)
                         Counter += 1
 
                     Case ("Gĳ")
@@ -66,7 +66,7 @@ Partial Public Class FormMain
                         FormProgress.LB_Status.Text = Counter & "]" & BouquetFileList.Count + MaxIndex
 
                         Application.DoEvents()
-                        FTPdownload.Download(My.Settings.ftptimeout, ServicePath & Servicefile, Path.GetDirectoryName(Source) & "]" & Servicefile)
+                        FTP.Download(My.Settings.ftptimeout, ServicePath & Servicefile, Path.GetDirectoryName(Source) & "]" & Servicefile)
                         Counter += 1
                 End Select
 
@@ -86,7 +86,7 @@ Partial Public Class FormMain
 
                                     Application.DoEvents()
 
-                                    FTPdownload.Download(My.Settings.ftptimeout, BouquetPath & Path.GetFileName(Element), Savedirectory & Path.GetFileName(Element))
+                                    FTP.Download(My.Settings.ftptimeout, BouquetPath & Path.GetFileName(Element), Savedirectory & Path.GetFileName(Element))
 
                                     Counter += 1
                                 End If
@@ -101,7 +101,7 @@ Partial Public Class FormMain
 
                                     Application.DoEvents()
 
-                                    FTPdownload.Download(My.Settings.ftptimeout, BouquetPath & Path.GetFileName(Element), Savedirectory & Path.GetFileName(Element))
+                                    FTP.Download(My.Settings.ftptimeout, BouquetPath & Path.GetFileName(Element), Savedirectory & Path.GetFileName(Element))
 
                                     Counter += 1
                                 End If
@@ -112,7 +112,7 @@ Partial Public Class FormMain
                 'Write settings
                 My.Settings.lastprofil = ProfilName
                 Text = "Picon-Manager" & " | " & ProfilName
-                FTPdownload.Close(My.Settings.ftptimeout)
+                FTP.Close(My.Settings.ftptimeout)
             End If
 
         Catch ex As Exception
@@ -122,25 +122,25 @@ Partial Public Class FormMain
         End Try
     End Sub
 
-    Sub WriteErrorLog(ByVal i As String, ByVal as1 As String)
+    Sub WriteErrorLog(ByVal title As String, ByVal details As String)
         'Delete Logfile if it is too old
-        Dim Fileposition = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\picon_manager.log"
+        Dim LogFile = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\picon_manager.log"
         Dim Time As Date = Date.Now
-        Dim old As Integer = (Time - File.GetLastAccessTime(Fileposition)).Days
-        Dim count As Integer = old
-        Dim oldlogtime As Integer = 10
+        Dim old As Integer = (Time - File.GetLastAccessTime(LogFile)).Days
+        Dim Age As Integer = old
+        Dim MaxAge As Integer = 10
 
-        If count >= oldlogtime Then
-            File.Delete(Fileposition)
+        If Age >= MaxAge Then
+            File.Delete(LogFile)
         End If
 
-        Dim Writer1 As TextWriter = New StreamWriter(Fileposition, True)
+        Dim Writer As TextWriter = New StreamWriter(LogFile, True)
 
         'Write Logfile
-        With Writer1
-            .WriteLine(Date.Now & "!" & i & ";")
+        With Writer
+            .WriteLine(Date.Now & "!" & title & ";")
             .WriteLine("")
-            .WriteLine(as1)
+            .WriteLine(details)
             .WriteLine("")
             .WriteLine("")
             .Flush()
@@ -159,7 +159,7 @@ Partial Public Class FormMain
 
     Function EncryptFile(ByVal File As String, ByVal Password As String, ByVal length As Integer) As String
         Try
-            Dim rjn As New RijndaelManaged
+            Dim Cipher As New RijndaelManaged
             Dim md5 As New MD5CryptoServiceProvider
 
             Dim key As Byte() = md5.ComputeHash(System.Text.Encoding.UTF8.GetBytes(Password))
@@ -167,34 +167,34 @@ Partial Public Class FormMain
             Dim inStream As New FileStream(File, FileMode.Open, FileAccess.Read, FileShare.Read)
 
             'encrypted file
-            Dim cryText As String = Path.GetTempFileName
-            Dim outfile As New FileStream(cryText, FileMode.Create, FileAccess.Write, FileShare.None)
+            Dim EncryptedFile As String = Path.GetTempFileName
+            Dim outfile As New FileStream(EncryptedFile, FileMode.Create, FileAccess.Write, FileShare.None)
 
 
             'encryption of data
             md5.Clear()
-            rjn.Key = key
-            rjn.GenerateIV()
+            Cipher.Key = key
+            Cipher.GenerateIV()
 
             'Write Inizialisation vector for decryption of file
-            Dim InitVector() As Byte = rjn.IV
+            Dim InitVector() As Byte = Cipher.IV
             outfile.Write(InitVector, 0, InitVector.Length)
 
             'Create stream for encryption
-            Dim EncStream As New CryptoStream(outfile, rjn.CreateEncryptor, CryptoStreamMode.Write)
+            Dim EncStream As New CryptoStream(outfile, Cipher.CreateEncryptor, CryptoStreamMode.Write)
 
             'Encryption of data
-            Dim stInput(CInt(inStream.Length - 1)) As Byte
-            inStream.Read(stInput, 0, stInput.Length)
-            EncStream.Write(stInput, 0, stInput.Length)
+            Dim Buffer(CInt(inStream.Length - 1)) As Byte
+            inStream.Read(Buffer, 0, Buffer.Length)
+            EncStream.Write(Buffer, 0, Buffer.Length)
             EncStream.FlushFinalBlock()
 
             inStream.Close()
             EncStream.Close()
 
-            rjn.Clear()
+            Cipher.Clear()
 
-            Return cryText
+            Return EncryptedFile
         Catch ex As Exception
             MsgBox(Language.GetString("frmMainMsg35"), MsgBoxStyle.Critical, Language.GetString("frmMainMsg36"))
             Return Nothing
@@ -203,7 +203,7 @@ Partial Public Class FormMain
 
     Function DecryptFileToXml(ByVal File As String, ByVal Password As String, ByVal length As Integer) As String
         Try
-            Dim rjn As New RijndaelManaged
+            Dim Cipher As New RijndaelManaged
             Dim md5 As New MD5CryptoServiceProvider
 
             Dim key As Byte() = md5.ComputeHash(System.Text.Encoding.UTF8.GetBytes(Password))
@@ -211,34 +211,34 @@ Partial Public Class FormMain
             Dim inStream As New FileStream(File, FileMode.Open, FileAccess.Read, FileShare.Read)
 
             'decrypted File
-            Dim decText As String = Path.GetTempFileName
-            Dim outfile As New FileStream(decText, FileMode.Create, FileAccess.Write, FileShare.None)
+            Dim DecryptedFile As String = Path.GetTempFileName
+            Dim outfile As New FileStream(DecryptedFile, FileMode.Create, FileAccess.Write, FileShare.None)
 
             'Read Inizialisation vektor for decryption of file
-            Dim InititVector As Byte() = New Byte(length - 1) {}
+            Dim InitVector As Byte() = New Byte(length - 1) {}
 
             'Decryption of data
             md5.Clear()
-            inStream.Read(InititVector, 0, length)
-            rjn.IV = InititVector
-            rjn.Key = key
+            inStream.Read(InitVector, 0, length)
+            Cipher.IV = InitVector
+            Cipher.Key = key
 
             'Create stream for decryption
-            Dim DecStream As New CryptoStream(inStream, rjn.CreateDecryptor, CryptoStreamMode.Read)
+            Dim DecStream As New CryptoStream(inStream, Cipher.CreateDecryptor, CryptoStreamMode.Read)
 
             'Decryption of data
-            Dim stOutput(CInt(inStream.Length - length)) As Byte
-            outfile.Write(stOutput, 0, DecStream.Read(stOutput, 0, stOutput.Length))
+            Dim Buffer(CInt(inStream.Length - length)) As Byte
+            outfile.Write(Buffer, 0, DecStream.Read(Buffer, 0, Buffer.Length))
             outfile.Close()
             inStream.Close()
             DecStream.Close()
-            rjn.Clear()
+            Cipher.Clear()
 
             'Check xml structure
             Dim doc As New XmlDocument
-            doc.Load(decText)
+            doc.Load(DecryptedFile)
 
-            Return decText
+            Return DecryptedFile
 
         Catch ex As Exception
             MsgBox(Language.GetString("frmMainMsg35"), MsgBoxStyle.Critical, Language.GetString("frmMainMsg36"))
@@ -311,12 +311,12 @@ Partial Public Class FormMain
         MI_ExportPicons.DropDownItems.Add(MI_ExportLocal)
         For i = 0 To My.Settings.networkprofiles.Count - 1
 
-            Dim profilitem As String() = My.Settings.networkprofiles(i).Split(","c)
+            Dim ProfileFields As String() = My.Settings.networkprofiles(i).Split(","c)
 
             Dim OpenItem As New ToolStripMenuItem
             With OpenItem
                 .Name = "OPT_#" & i.ToString
-                .Text = profilitem(0)
+                .Text = ProfileFields(0)
                 .Image = My.Resources.Box
             End With
             If MI_Open.DropDownItems.Contains(OpenItem) = False Then
@@ -327,7 +327,7 @@ Partial Public Class FormMain
             Dim ExportItem As New ToolStripMenuItem
             With ExportItem
                 .Name = "OPT_#" & i.ToString
-                .Text = profilitem(0)
+                .Text = ProfileFields(0)
                 .Image = My.Resources.Box
             End With
             If MI_ExportPicons.DropDownItems.Contains(ExportItem) = False Then
@@ -338,7 +338,7 @@ Partial Public Class FormMain
             Dim ImportItem As New ToolStripMenuItem
             With ImportItem
                 .Name = "OPT_#" & i.ToString
-                .Text = profilitem(0)
+                .Text = ProfileFields(0)
                 .Image = My.Resources.Box
             End With
             If MI_ImportPicons.DropDownItems.Contains(ImportItem) = False Then
@@ -349,7 +349,7 @@ Partial Public Class FormMain
             Dim SaveAsItem As New ToolStripMenuItem
             With SaveAsItem
                 .Name = "OPT_#" & i.ToString
-                .Text = profilitem(0)
+                .Text = ProfileFields(0)
                 .Image = My.Resources.Box
             End With
             If MI_SaveAs.DropDownItems.Contains(SaveAsItem) = False Then

@@ -46,13 +46,13 @@ Partial Public Class FormMain
 #Region "Read Lamedb"
 
     ' Read the settings from the channel database
-    Public Sub ParseServiceFile(ByVal _Settings As String)
+    Public Sub ParseServiceFile(ByVal serviceFile As String)
         Try
             TransponderLines.Clear()
             ServiceLines.Clear()
             SubServiceLines.Clear()
 
-            Dim LameDB As New StreamReader(_Settings, System.Text.Encoding.UTF8)
+            Dim LameDB As New StreamReader(serviceFile, System.Text.Encoding.UTF8)
 
             Do While LameDB.Peek <> -1
                 Line = LameDB.ReadLine
