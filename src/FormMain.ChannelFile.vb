@@ -86,8 +86,7 @@ Partial Public Class FormMain
             S_XMLWriter.WriteEndElement()
             For i = 0 To TransponderLines.Count - 1
                 If i Mod 2 = 0 AndAlso i < TransponderLines.Count - 1 Then
-                    Dim TransponderLine As String = TransponderLines(i) & ";" & TransponderLines(i + 1)
-                    ImportTransponder(TransponderLine.Split(":"))
+                    ImportTransponder((TransponderLines(i) & ";" & TransponderLines(i + 1)).Split(":"))
                     Select Case T_TransponderType
                         Case "s"
                             S_XMLWriter.WriteStartElement("sat")
@@ -431,18 +430,15 @@ Partial Public Class FormMain
 
         Dim savepath As String = My.Settings.servicepath & "\" & ComputeFileMd5(myfile) & "\"
 
-        Dim dir0 As Boolean = Directory.Exists(savepath)
-        If dir0 = False Then Directory.CreateDirectory(savepath)
+        If Directory.Exists(savepath) = False Then Directory.CreateDirectory(savepath)
         If My.Settings.lastprofil = "doNothing" Then
             File.Copy(myfile, savepath & Path.GetFileName(myfile), True)
         End If
-        Dim file0 As Boolean = File.Exists(savepath & "lamedb.xml")
-        If file0 = False Then
+        If File.Exists(savepath & "lamedb.xml") = False Then
             ParseServiceFile(myfile)
             WriteChannelFile(savepath & "lamedb.xml")
         End If
-        Dim front As Boolean = File.Exists(savepath & "bougetsdata.xml")
-        If front = False Then
+        If File.Exists(savepath & "bougetsdata.xml") = False Then
             For Each bouquetFile As String In Directory.GetFiles(Path.GetDirectoryName(myfile))
                 If bouquetFile.Contains("userbouquet") Or bouquetFile.Contains("radiobouquet.") And Not bouquetFile.EndsWith("readme.txt") Then
                     If (Path.GetDirectoryName(bouquetFile) & "\") = savepath Then

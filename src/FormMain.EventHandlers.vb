@@ -270,10 +270,9 @@ Partial Public Class FormMain
             Select Case .ShowDialog()
                 Case Windows.Forms.DialogResult.OK
                     Dim config As System.Configuration.Configuration = System.Configuration.ConfigurationManager.OpenExeConfiguration(System.Configuration.ConfigurationUserLevel.PerUserRoamingAndLocal)
-                    Dim dates As String = config.FilePath
-                    Dim Protect As String = DecryptFileToXml(.FileName, "SETTINGS_BACKUP_KEY", 16)
-                    File.Copy(Protect, dates, True)
-                    If File.Exists(Protect) = True Then File.Delete(Protect)
+                    Dim RestoredFile As String = DecryptFileToXml(.FileName, "SETTINGS_BACKUP_KEY", 16)
+                    File.Copy(RestoredFile, config.FilePath, True)
+                    If File.Exists(RestoredFile) = True Then File.Delete(RestoredFile)
                     MsgBox(Language.GetString("").Replace(vbNewLine, ""), MsgBoxStyle.Information, Language.GetString("mi.settingimport.title"))
                     Application.Restart()
             End Select
@@ -289,9 +288,9 @@ Partial Public Class FormMain
             Select Case .ShowDialog()
                 Case Windows.Forms.DialogResult.OK
                     Dim config As System.Configuration.Configuration = System.Configuration.ConfigurationManager.OpenExeConfiguration(System.Configuration.ConfigurationUserLevel.PerUserRoamingAndLocal)
-                    Dim dates As String = EncryptFile(config.FilePath, "SETTINGS_BACKUP_KEY", 16)
-                    File.Copy(dates, .FileName, True)
-                    If File.Exists(dates) = True Then File.Delete(dates)
+                    Dim BackupFile As String = EncryptFile(config.FilePath, "SETTINGS_BACKUP_KEY", 16)
+                    File.Copy(BackupFile, .FileName, True)
+                    If File.Exists(BackupFile) = True Then File.Delete(BackupFile)
                     MsgBox(Language.GetString("").Replace(vbNewLine, ""), MsgBoxStyle.Information, Language.GetString("mi.settingexport.title"))
             End Select
         End With

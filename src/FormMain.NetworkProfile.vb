@@ -18,8 +18,7 @@ Partial Public Class FormMain
         Try
             For i As Integer = 0 To My.Settings.networkprofiles.Count - 1
                 Dim ProfileLine As String = My.Settings.networkprofiles.Item(i)
-                Dim Separator As Char = ","
-                Dim Fields As String() = ProfileLine.Split(Separator)
+                Dim Fields As String() = ProfileLine.Split(","c)
                 If Fields(0) = profileName Then
                     Me.ProfilName = Fields(0)
                     Me.HostAddress = Fields(1)

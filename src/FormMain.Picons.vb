@@ -209,9 +209,8 @@ Partial Public Class FormMain
     Public Function ComputeFileMd5(ByVal path As String) As String
         Dim Hash As String
         Try
-            Dim ServiceBin As Byte() = My.Computer.FileSystem.ReadAllBytes(path)
             Dim Prov As New MD5CryptoServiceProvider()
-            Prov.ComputeHash(ServiceBin)
+            Prov.ComputeHash(My.Computer.FileSystem.ReadAllBytes(path))
             Hash = BitConverter.ToString(Prov.Hash).Replace(g.x(1123), g.x(1112)).ToLower
             Prov.Dispose()
         Catch ex As Exception

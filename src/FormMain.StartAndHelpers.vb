@@ -71,9 +71,8 @@ Partial Public Class FormMain
                 End Select
 
                 Dim Savedirectory As String = Path.GetDirectoryName(My.Settings.lastsourcefile) & "]"
-                Dim List As String() = Directory.GetFiles(Savedirectory)
 
-                For Each Element As String In List
+                For Each Element As String In Directory.GetFiles(Savedirectory)
                     If Element.Contains("userbouquet.") Or Element.Contains("subbouquet.") Then
                         Select Case BoxType
                             Case ("Gİ")
@@ -125,9 +124,7 @@ Partial Public Class FormMain
     Sub WriteErrorLog(ByVal title As String, ByVal details As String)
         'Delete Logfile if it is too old
         Dim LogFile = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\picon_manager.log"
-        Dim Time As Date = Date.Now
-        Dim old As Integer = (Time - File.GetLastAccessTime(LogFile)).Days
-        Dim Age As Integer = old
+        Dim Age As Integer = (Date.Now - File.GetLastAccessTime(LogFile)).Days
         Dim MaxAge As Integer = 10
 
         If Age >= MaxAge Then
@@ -388,7 +385,7 @@ Partial Public Class FormMain
 
 
     Private Sub RestoreLastSession(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Shown
-        If (My.Settings.autoload Or CBool(My.Settings.restart)) Then
+        If (My.Settings.autoload Or My.Settings.restart) Then
             'Load file when autoloadsetting is true
             My.Settings.restart = False
             If IO.File.Exists(My.Settings.lastservicefile) Then

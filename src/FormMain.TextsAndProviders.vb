@@ -20,7 +20,6 @@ Partial Class FormMain
     Private FileType As String
 
     Public Sub ApplyMenuTexts()
-        Dim ListCount As Integer
         MI_Open.Text = Language.GetString(StringDecoder.agl("Kųɧͯ"))
         MI_OpenLocal.Text = Language.GetString(StringDecoder.agl("Iūɠͣѭ"))
         MI_File.Text = Language.GetString(StringDecoder.agl("BŪɮͤ"))
@@ -97,8 +96,7 @@ Partial Class FormMain
         PmtCheckBox.Text = Language.GetString(StringDecoder.agl("Kūɓ" & ChrW(&H34F) & "ѕ"))
         B_Save.Text = Language.GetString(StringDecoder.agl("WŢɴͤ"))
 
-        ListCount = LV_Channel.Items.Count
-        If ListCount > 0 Then
+        If LV_Channel.Items.Count > 0 Then
             ST_Status.Text = Language.GetString("PiconsImported").Replace(StringDecoder.agl("'ł"), LV_Channel.Items.Count)
         Else
             ST_Status.Text = Language.GetString("Ready")
