@@ -146,12 +146,12 @@ Partial Public Class FormMain
 
     End Sub
 
-    Function HexToLong(ByVal i As String) As Long
-        Return Convert.ToInt64(i, 16)
+    Function HexToLong(ByVal hex As String) As Long
+        Return Convert.ToInt64(hex, 16)
     End Function
 
-    Function LongToHex(ByVal i As Long) As String
-        Return i.ToString("X")
+    Function LongToHex(ByVal value As Long) As String
+        Return value.ToString("X")
     End Function
 
     Function EncryptFile(ByVal File As String, ByVal Password As String, ByVal length As Integer) As String
