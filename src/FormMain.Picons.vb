@@ -21,7 +21,7 @@ Partial Public Class FormMain
 
 #Region " Menus "
 
-    Public Sub HandlePiconMouseUp(ByVal e As MouseEventArgs, ByVal kind As String, ByVal styleName As String, ByVal itemName As String)
+    Public Sub HandlePiconClick(ByVal e As MouseEventArgs, ByVal kind As String, ByVal styleName As String, ByVal itemName As String)
         Select Case e.Button
             Case Windows.Forms.MouseButtons.Left
                 UpdatePiconDisplay(styleName, kind, itemName, True)
@@ -162,7 +162,7 @@ Partial Public Class FormMain
     End Sub
 
     ''' <summary>Copies the picon of a style from one kind to the other: by name to by reference, or back.</summary>
-    Public Sub ProcessPiconFile(ByVal style As String, ByVal kind As String)
+    Public Sub CopyPiconToOtherKind(ByVal style As String, ByVal kind As String)
         Try
             Dim Source As String = ChannelPiconFile(style, kind)
             Dim Target As String = ChannelPiconFile(style, If(kind = My.Resources.NAMETYPE, "", My.Resources.NAMETYPE))
@@ -176,12 +176,12 @@ Partial Public Class FormMain
         End Try
     End Sub
 
-    Public Sub SavePiconFiles(ByVal kind As String)
+    Public Sub RenamePiconFiles(ByVal kind As String)
         Try
             PiconStyles = g.x(1112)
             For Each style As String In PiconStyles.Split(","c)
 
-                Dim EditBoxID As Integer = CInt(TB_ServiceID.Text) : NewReference = S_Reference
+                Dim NewServiceID As Integer = CInt(TB_ServiceID.Text) : NewReference = S_Reference
                 Select Case kind
                     Case g.x(1103)
                         Dim OldPicon As String = My.Settings.piconpath & g.x(1107) & style & g.x(1119) & System.Text.RegularExpressions.Regex.Replace(S_Name, g.x(1108), My.Settings.replacechar) & g.x(1109)
@@ -191,7 +191,7 @@ Partial Public Class FormMain
                         End If
                     Case g.x(1118)
                         Dim OldPicon As String = My.Settings.piconpath & g.x(1107) & style & g.x(1112) & TB_Reference.Text & g.x(1109)
-                        NewReference = S_ServiceType & g.x(1149) & EditBoxID & g.x(1149) & S_TransponderID & g.x(1149) & S_NetworkID & g.x(1149) & LongToHex(CLng(S_Namespace))
+                        NewReference = S_ServiceType & g.x(1149) & NewServiceID & g.x(1149) & S_TransponderID & g.x(1149) & S_NetworkID & g.x(1149) & LongToHex(CLng(S_Namespace))
                         NewReference = BuildReferenceKey(NewReference.Split(":"c))
                         Dim NewPicon As String = My.Settings.piconpath & g.x(1107) & style & g.x(1112) & NewReference & g.x(1109)
                         If OldPicon <> NewPicon Then
@@ -209,9 +209,8 @@ Partial Public Class FormMain
     Public Function ComputeFileMd5(ByVal path As String) As String
         Dim Hash As String
         Try
-            Dim ServiceBin As Byte() = My.Computer.FileSystem.ReadAllBytes(path)
             Dim Prov As New MD5CryptoServiceProvider()
-            Prov.ComputeHash(ServiceBin)
+            Prov.ComputeHash(My.Computer.FileSystem.ReadAllBytes(path))
             Hash = BitConverter.ToString(Prov.Hash).Replace(g.x(1123), g.x(1112)).ToLower
             Prov.Dispose()
         Catch ex As Exception
@@ -282,7 +281,7 @@ Partial Public Class FormMain
                     IO.File.Delete(TempFile)
                 End If 'directory exist
                 My.Settings.lastsourcefile = TargetData & Servicefile
-                My.Settings.lastprofil = ProfilName : OpenProfile(My.Settings.lastsourcefile, False) : Text = g.x(1128) & ProfilName
+                My.Settings.lastprofil = ProfilName : OpenServiceFile(My.Settings.lastsourcefile, False) : Text = g.x(1128) & ProfilName
                 FTP.Close(My.Settings.ftptimeout)
             End If
         Catch ex As Exception

@@ -49,8 +49,8 @@ Partial Public Class FormMain
     Public F_Hide As Integer
     Public F_PMT As Integer
     Public F_Other As String
-    Dim tmpBonquetList As New List(Of String)
-    Dim tmpBonquetIndexList As New List(Of String)
+    Dim BouquetChannelLines As New List(Of String)
+    Dim BouquetIndexLines As New List(Of String)
     Dim B_Name As String
     Dim B_ServiceIndex As String
     Dim B_Flags As String
@@ -81,13 +81,12 @@ Partial Public Class FormMain
             S_XMLWriter.WriteStartElement("pop")
             S_XMLWriter.WriteAttributeString("filename", myfile)
             S_XMLWriter.WriteAttributeString("oldsource", ComputeFileMd5(My.Settings.lastsourcefile))
-            S_XMLWriter.WriteAttributeString("sourcetype", tmpType)
+            S_XMLWriter.WriteAttributeString("sourcetype", SourceType)
             S_XMLWriter.WriteAttributeString("createtime", Date.Now)
             S_XMLWriter.WriteEndElement()
-            For i = 0 To tmpTransponderList.Count - 1
-                If i Mod 2 = 0 AndAlso i < tmpTransponderList.Count - 1 Then
-                    Dim tmp As String = tmpTransponderList(i) & ";" & tmpTransponderList(i + 1)
-                    ImportTransponder(tmp.Split(":"))
+            For i = 0 To TransponderLines.Count - 1
+                If i Mod 2 = 0 AndAlso i < TransponderLines.Count - 1 Then
+                    ImportTransponder((TransponderLines(i) & ";" & TransponderLines(i + 1)).Split(":"))
                     Select Case T_TransponderType
                         Case "s"
                             S_XMLWriter.WriteStartElement("sat")
@@ -145,21 +144,21 @@ Partial Public Class FormMain
                     End Select
                 End If
             Next
-            For i = 0 To tmpServiceList.Count - 1
+            For i = 0 To ServiceLines.Count - 1
                 If i Mod 3 = 0 Then
-                    If tmpServiceList(i + 1).Contains("&") Then
-                        tmpServiceList(i + 1) = tmpServiceList(i + 1)
+                    If ServiceLines(i + 1).Contains("&") Then
+                        ServiceLines(i + 1) = ServiceLines(i + 1)
                     End If
                     S_XMLWriter.WriteStartElement("service")
-                    S_XMLWriter.WriteAttributeString("key", tmpServiceList(i + 1))
-                    ImportService(tmpServiceList(i).Split(":"))
+                    S_XMLWriter.WriteAttributeString("key", ServiceLines(i + 1))
+                    ImportService(ServiceLines(i).Split(":"))
                     S_XMLWriter.WriteAttributeString("service_id", S_ServiceID.ToUpper)
                     S_XMLWriter.WriteAttributeString("namespace", S_Namespace.ToUpper)
                     S_XMLWriter.WriteAttributeString("transponder_id", S_TransponderID.ToUpper)
                     S_XMLWriter.WriteAttributeString("network_id", S_NetworkID.ToUpper)
                     S_XMLWriter.WriteAttributeString("service_type", S_ServiceType)
                     S_XMLWriter.WriteAttributeString("service_index", S_ServiceIndex)
-                    ImportServiceFlags(tmpServiceList(i + 2).Split(","))
+                    ImportServiceFlags(ServiceLines(i + 2).Split(","))
                     S_XMLWriter.WriteAttributeString("provider", S_Provider)
                     S_XMLWriter.WriteAttributeString("keep", F_Keep)
                     S_XMLWriter.WriteAttributeString("hide", F_Hide)
@@ -194,34 +193,34 @@ Partial Public Class FormMain
             B_XMLWriter = New XmlTextWriter(myfile, System.Text.Encoding.UTF8)
             B_XMLWriter.WriteStartDocument()
             B_XMLWriter.WriteStartElement("push")
-            If tmpBonquetIndexList.Count <= 0 Then
-            ElseIf tmpBonquetIndexList(0).Contains(";") Then
-                ImportBouquetIndex(tmpBonquetIndexList(0).Split(":"))
+            If BouquetIndexLines.Count <= 0 Then
+            ElseIf BouquetIndexLines(0).Contains(";") Then
+                ImportBouquetIndex(BouquetIndexLines(0).Split(":"))
                 B_XMLWriter.WriteStartElement("bouquet")
                 B_XMLWriter.WriteAttributeString("path", BI_Path)
                 B_XMLWriter.WriteEndElement()
             End If
-            For i = 0 To tmpBonquetIndexList.Count - 1
-                If tmpBonquetIndexList(i).Contains(";") Then
-                    ImportBouquetIndex(tmpBonquetIndexList(i).Split(":"))
+            For i = 0 To BouquetIndexLines.Count - 1
+                If BouquetIndexLines(i).Contains(";") Then
+                    ImportBouquetIndex(BouquetIndexLines(i).Split(":"))
                 Else
-                    BI_FileName = tmpBonquetIndexList(i)
+                    BI_FileName = BouquetIndexLines(i)
                 End If
                 B_XMLWriter.WriteStartElement(XmlConvert.EncodeLocalName("lŪɧͧѹ"))
                 B_XMLWriter.WriteAttributeString("key", BI_FileName)
-                If tmpBonquetIndexList(i).Contains("userbouquet") = True Then
+                If BouquetIndexLines(i).Contains("userbouquet") = True Then
                     B_XMLWriter.WriteAttributeString("index", TVIndex)
                     B_XMLWriter.WriteAttributeString("sourcetype", "TV")
                     TVIndex = TVIndex + 1
-                ElseIf tmpBonquetIndexList(i).Contains("radiobouquet") = True Then
+                ElseIf BouquetIndexLines(i).Contains("radiobouquet") = True Then
                     B_XMLWriter.WriteAttributeString("index", RadioIndex)
                     B_XMLWriter.WriteAttributeString("sourcetype", "Radio")
                     RadioIndex = RadioIndex + 1
                 End If
                 B_XMLWriter.WriteEndElement()
             Next
-            For i = 0 To tmpBonquetList.Count - 1
-                ImportBouquetChannel(tmpBonquetList(i).Split(":"))
+            For i = 0 To BouquetChannelLines.Count - 1
+                ImportBouquetChannel(BouquetChannelLines(i).Split(":"))
                 B_XMLWriter.WriteStartElement(XmlConvert.EncodeLocalName("-SjǮPGp"))
                 B_XMLWriter.WriteAttributeString("key", B_Name)
                 B_XMLWriter.WriteAttributeString("path", B_ServiceIndex)
@@ -346,28 +345,28 @@ Partial Public Class FormMain
             Dim Name As String = ""
             Dim FileName As String = Path.GetFileName(myfile)
             Dim Channel As Boolean = False
-            Dim Start As Integer = tmpBonquetList.Count
-            Dim Index As Integer = tmpBonquetIndexList.Count
+            Dim Start As Integer = BouquetChannelLines.Count
+            Dim Index As Integer = BouquetIndexLines.Count
             For Each Line As String In File.ReadAllLines(myfile, Encoding.UTF8)
                 Dim Value As String = Line.Substring(Line.IndexOf(" ") + 1)
                 If Line.StartsWith("#NAME") Then Name = Value
-                If Line.StartsWith("#DESCRIPTION") AndAlso Channel = True Then tmpBonquetList(tmpBonquetList.Count - 1) &= Value
+                If Line.StartsWith("#DESCRIPTION") AndAlso Channel = True Then BouquetChannelLines(BouquetChannelLines.Count - 1) &= Value
                 Channel = Line.StartsWith("#SERVICE") AndAlso Value.Split(":"c)(1) <> "7"
-                If Channel = True Then tmpBonquetList.Add(Name & ":" & FileName & ":" & Value)
-                If Line.StartsWith("#SERVICE") AndAlso Channel = False Then tmpBonquetIndexList.Add(Value & ";")
+                If Channel = True Then BouquetChannelLines.Add(Name & ":" & FileName & ":" & Value)
+                If Line.StartsWith("#SERVICE") AndAlso Channel = False Then BouquetIndexLines.Add(Value & ";")
             Next
-            If tmpBonquetList.Count > Start OrElse tmpBonquetIndexList.Count = Index Then tmpBonquetIndexList.Insert(Index, FileName)
+            If BouquetChannelLines.Count > Start OrElse BouquetIndexLines.Count = Index Then BouquetIndexLines.Insert(Index, FileName)
         Catch ex As Exception
             WriteErrorLog("Error: ", ex.ToString)
             MsgBox(Language.GetString("bouquetserror"), MsgBoxStyle.Critical, Language.GetString("error"))
         End Try
     End Sub
 
-    Public Sub LoadServiceData(ByVal myfile As String, ByVal showcall As Boolean)
+    Public Sub LoadServiceData(ByVal myfile As String, ByVal clearFirst As Boolean)
         Try
             Me.ST_Status.Text = Language.GetString("StartUpXMLLoad")
             Application.DoEvents()
-            If showcall = True Then
+            If clearFirst = True Then
                 Me.ST_ProgressBar.Value = 0
                 ST_Menu.Refresh()
                 Me.ServiceData.Reset()
@@ -421,9 +420,9 @@ Partial Public Class FormMain
         End Try
     End Sub
 
-    Public Sub OpenProfile(ByVal myfile As String, Optional ByVal showcall As Boolean = False)
-        Me.tmpBonquetList.Clear()
-        Me.tmpBonquetIndexList.Clear()
+    Public Sub OpenServiceFile(ByVal myfile As String, Optional ByVal clearFirst As Boolean = False)
+        Me.BouquetChannelLines.Clear()
+        Me.BouquetIndexLines.Clear()
         Me.LineNumber = 0
 
         Me.ST_Status.Text = Language.GetString("StartConfig")
@@ -431,18 +430,15 @@ Partial Public Class FormMain
 
         Dim savepath As String = My.Settings.servicepath & "\" & ComputeFileMd5(myfile) & "\"
 
-        Dim dir0 As Boolean = Directory.Exists(savepath)
-        If dir0 = False Then Directory.CreateDirectory(savepath)
+        If Directory.Exists(savepath) = False Then Directory.CreateDirectory(savepath)
         If My.Settings.lastprofil = "doNothing" Then
             File.Copy(myfile, savepath & Path.GetFileName(myfile), True)
         End If
-        Dim file0 As Boolean = File.Exists(savepath & "lamedb.xml")
-        If file0 = False Then
+        If File.Exists(savepath & "lamedb.xml") = False Then
             ParseServiceFile(myfile)
             WriteChannelFile(savepath & "lamedb.xml")
         End If
-        Dim front As Boolean = File.Exists(savepath & "bougetsdata.xml")
-        If front = False Then
+        If File.Exists(savepath & "bougetsdata.xml") = False Then
             For Each bouquetFile As String In Directory.GetFiles(Path.GetDirectoryName(myfile))
                 If bouquetFile.Contains("userbouquet") Or bouquetFile.Contains("radiobouquet.") And Not bouquetFile.EndsWith("readme.txt") Then
                     If (Path.GetDirectoryName(bouquetFile) & "\") = savepath Then
@@ -460,7 +456,7 @@ Partial Public Class FormMain
                 TI_Close.Enabled = True
             End If
         Else
-            LoadServiceData(myfile, showcall)
+            LoadServiceData(myfile, clearFirst)
         End If
     End Sub
 
@@ -468,24 +464,24 @@ Partial Public Class FormMain
         Try
             Dim RijndaelAlg As New RijndaelManaged
             Dim HashProvider As New MD5CryptoServiceProvider
-            Dim holHash As Byte() = HashProvider.ComputeHash(Encoding.UTF8.GetBytes(myPassword))
-            Dim holInput As New FileStream(FileName, FileMode.Open, FileAccess.Read, FileShare.Read)
-            Dim holTempFile As String = Path.GetTempFileName
-            Dim holOutput As New FileStream(holTempFile, FileMode.Create, FileAccess.Write, FileShare.None)
-            Dim holIV(Size - 1) As Byte
+            Dim Key As Byte() = HashProvider.ComputeHash(Encoding.UTF8.GetBytes(myPassword))
+            Dim Input As New FileStream(FileName, FileMode.Open, FileAccess.Read, FileShare.Read)
+            Dim TempFile As String = Path.GetTempFileName
+            Dim Output As New FileStream(TempFile, FileMode.Create, FileAccess.Write, FileShare.None)
+            Dim IV(Size - 1) As Byte
             HashProvider.Clear()
-            holInput.Read(holIV, 0, Size)
-            RijndaelAlg.IV = holIV
-            RijndaelAlg.Key = holHash
-            Dim holDecryptor As CryptoStream = New CryptoStream(holInput, RijndaelAlg.CreateDecryptor, CryptoStreamMode.Read)
-            Dim holBuffer(holInput.Length - Size) As Byte
-            holDecryptor.Read(holBuffer, 0, holBuffer.Length)
-            holOutput.Write(holBuffer, 0, holBuffer.Length)
-            holOutput.Close()
-            holInput.Close()
-            holDecryptor.Close()
+            Input.Read(IV, 0, Size)
+            RijndaelAlg.IV = IV
+            RijndaelAlg.Key = Key
+            Dim Decryptor As CryptoStream = New CryptoStream(Input, RijndaelAlg.CreateDecryptor, CryptoStreamMode.Read)
+            Dim Buffer(Input.Length - Size) As Byte
+            Decryptor.Read(Buffer, 0, Buffer.Length)
+            Output.Write(Buffer, 0, Buffer.Length)
+            Output.Close()
+            Input.Close()
+            Decryptor.Close()
             RijndaelAlg.Clear()
-            Language = New ResourceManager("PiconManager.R3", Assembly.LoadFile(holTempFile))
+            Language = New ResourceManager("PiconManager.R3", Assembly.LoadFile(TempFile))
         Catch ex As Exception
             WriteErrorLog("Error: ", ex.ToString)
             MsgBox("Error while decrypting database", MsgBoxStyle.Critical, "error")
