@@ -8,7 +8,7 @@ Partial Public Class FormProgress
 
     'Telnet
 
-    Public Sub RunAllPiconDownloads()
+    Public Sub RunImportFromProfile()
         FormLog.TB_Log.Clear()
         FormMain.LoadNetworkProfile(FormMain.Profile)
         If FormSelect.CB_SDPiconsName.Checked = True Then
@@ -33,7 +33,7 @@ Partial Public Class FormProgress
         FormLog.ShowDialog()
     End Sub
 
-    Public Sub RunSelectedPiconDownloads()
+    Public Sub RunImportLocal()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked = True Then
             CopyPictures("QŅ", "JŢɯͤ")
@@ -57,7 +57,7 @@ Partial Public Class FormProgress
         FormLog.ShowDialog()
     End Sub
 
-    Public Sub RunPiconDownloadsWithReset()
+    Public Sub RunExportToProfile()
         FormLog.TB_Log.Clear()
         FormMain.LoadNetworkProfile(FormMain.Profile)
         If FormSelect.CB_SDPiconsName.Checked = True Then
@@ -82,7 +82,7 @@ Partial Public Class FormProgress
         FormLog.ShowDialog()
     End Sub
 
-    Public Sub RunPiconDownloadsWithoutReset()
+    Public Sub RunCreatePicons()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked = True Then
             SyncPicons2("QŅ", "JŢɯͤ")
@@ -106,14 +106,14 @@ Partial Public Class FormProgress
         FormLog.ShowDialog()
     End Sub
 
-    Public Sub CloseAndShowLog()
+    Public Sub RunConvertPicons()
         FormLog.TB_Log.Clear()
         GeneratePicons()
         Me.Close()
         FormLog.ShowDialog()
     End Sub
 
-    Public Sub SaveSelectedFile()
+    Public Sub SaveChannelListToFile()
         LoadBouquetFiles()
         If FormMain.F_Save.FileName <> "" Then
             If FormMain.F_Save.FilterIndex = 1 Then
@@ -132,7 +132,7 @@ Partial Public Class FormProgress
         Me.Close()
     End Sub
 
-    Public Sub ConnectAndLoadFiles()
+    Public Sub SaveChannelListToProfile()
         FormMain.LoadNetworkProfile(FormMain.Profile)
         LoadBouquetFiles()
 

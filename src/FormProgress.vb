@@ -141,7 +141,7 @@ Partial Public Class FormProgress
         LoadLanguage()
     End Sub
 
-    Private Sub HandleFormShown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
+    Private Sub RunSelectTypeOnShow(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
         If Not Visible Then Exit Sub 'Mono raises Shown only once for a form closed inside its Shown handler
         ' Stellt die Check Daten Form zur verfügung
         CheckData = FormMain.ChannelData
@@ -150,19 +150,19 @@ Partial Public Class FormProgress
         SymlinkData = FormMain.SymlinkData
         SymlinkBindData.DataSource = SymlinkData.Tables(0)
         Select Case SelectType
-            Case "Check" : ExportPiconsVariantA()
-            Case "ImportE1" : ExportPiconsVariantB()
-            Case "ImportFTP" : ExportPiconsVariantC()
-            Case "ImportClean" : ExportPiconsVariantD()
-            Case "ImportTCL" : ExportPiconsVariantE()
-            Case "TCLBackup" : ExportPiconsVariantF()
-            Case "TCLLogos" : RunAllPiconDownloads()
-            Case "TCLIcons" : RunSelectedPiconDownloads()
-            Case "TCLBilder" : RunPiconDownloadsWithReset()
-            Case "ImportTuxbox" : RunPiconDownloadsWithoutReset()
-            Case "TSBackup" : CloseAndShowLog()
-            Case "TSRestore" : SaveSelectedFile()
-            Case "SymLink" : ConnectAndLoadFiles()
+            Case "Check" : RunCheckPicons()
+            Case "ImportE1" : RunCheckUnusedPicons()
+            Case "ImportFTP" : RunRestoreUnusedPicons()
+            Case "ImportClean" : RunDeleteUnusedPicons()
+            Case "ImportTCL" : RunCheckSymlinks()
+            Case "TCLBackup" : RunExportLocal()
+            Case "TCLLogos" : RunImportFromProfile()
+            Case "TCLIcons" : RunImportLocal()
+            Case "TCLBilder" : RunExportToProfile()
+            Case "ImportTuxbox" : RunCreatePicons()
+            Case "TSBackup" : RunConvertPicons()
+            Case "TSRestore" : SaveChannelListToFile()
+            Case "SymLink" : SaveChannelListToProfile()
         End Select
     End Sub
 
@@ -185,7 +185,7 @@ Partial Public Class FormProgress
         Language = FormMain.Language
     End Sub
 
-    Public Sub ExportPiconsVariantA()
+    Public Sub RunCheckPicons()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked Then
             UpdatePicons("QŅ", "JŢɯͤ")
@@ -209,7 +209,7 @@ Partial Public Class FormProgress
         FormLog.ShowDialog()
     End Sub
 
-    Public Sub ExportPiconsVariantB()
+    Public Sub RunCheckUnusedPicons()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked Then
             ImportPicons("QŅ", "LCN")
@@ -233,7 +233,7 @@ Partial Public Class FormProgress
         FormLog.ShowDialog()
     End Sub
 
-    Public Sub ExportPiconsVariantC()
+    Public Sub RunRestoreUnusedPicons()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked Then
             RelocatePictures("QŅ", "31GUI_TAG")
@@ -257,7 +257,7 @@ Partial Public Class FormProgress
         FormLog.ShowDialog()
     End Sub
 
-    Public Sub ExportPiconsVariantD()
+    Public Sub RunDeleteUnusedPicons()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked Then
             RemovePictures("QŅ", "31GUI_TAG")
@@ -281,7 +281,7 @@ Partial Public Class FormProgress
         FormLog.ShowDialog()
     End Sub
 
-    Public Sub ExportPiconsVariantE()
+    Public Sub RunCheckSymlinks()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked Then
             ProcessSymlinks("QŅ", "JŢɯͤ")
@@ -305,7 +305,7 @@ Partial Public Class FormProgress
         FormLog.ShowDialog()
     End Sub
 
-    Public Sub ExportPiconsVariantF()
+    Public Sub RunExportLocal()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked Then
             ExportPicons("QŅ", "Servicename")

@@ -135,7 +135,7 @@ Public Class ChannelListTests
         Assert.Equal(475, Height)
     End Sub
 
-    ' Save As a profile: ConnectAndLoadFiles writes the list beside the opened one, then UploadProfile sends the bouquet
+    ' Save As a profile: SaveChannelListToProfile writes the list beside the opened one, then UploadProfile sends the bouquet
     ' index and the list that lie beside it (that folder's name joined with the "]" sign, as written) to the receiver's stand-in.
     <Fact>
     Public Sub SaveToProfileWritesTheListAndSendsIt()
@@ -150,7 +150,7 @@ Public Class ChannelListTests
         Main.Profile = "Upload"
         Dim Progress As New FormProgress()
         Progress.LoadLanguage()
-        MessageBoxes.Closed(Sub() Progress.ConnectAndLoadFiles()) ' the upload stops at its hidden path sign after the list
+        MessageBoxes.Closed(Sub() Progress.SaveChannelListToProfile()) ' the upload stops at its hidden path sign after the list
         Progress.Dispose()
         Assert.True(File.Exists(Path.Combine(Box, "lamedb")))
         Dim Client As New Parsing.FtpClient With {.PassiveMode = True}
