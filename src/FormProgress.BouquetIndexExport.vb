@@ -4,7 +4,7 @@ Imports System.Resources
 Partial Public Class FormProgress
     Inherits System.Windows.Forms.Form
 
-    Public Sub ExportBouquet(ByVal fileName As String)
+    Public Sub ExportBouquetIndex(ByVal fileName As String)
         Try
 
             If FormMain.BoxType = StringDecoder.agl("Gİ") Then

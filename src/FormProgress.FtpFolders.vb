@@ -199,7 +199,7 @@ Partial Public Class FormProgress
 
     End Sub
 
-    Public Sub ScanDirectory(ByVal ItemInfo As FtpFileEntry)
+    Public Sub CountDirectoryPicons(ByVal ItemInfo As FtpFileEntry)
 
         Dim ParentCheckPath As String = CheckPath
         Try
@@ -238,7 +238,7 @@ Partial Public Class FormProgress
                 End Select
 
                 If KeyItem.ItemType = FileKind.Folder Then
-                    ScanDirectory(KeyItem)
+                    CountDirectoryPicons(KeyItem)
                 End If
 
             Next

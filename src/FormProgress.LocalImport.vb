@@ -8,7 +8,7 @@ Imports System.Runtime.InteropServices
 Partial Public Class FormProgress
     Inherits System.Windows.Forms.Form
 
-    Sub CopyPictures(ByVal Folder As String, ByVal art As String)
+    Sub ImportLocalPicons(ByVal Folder As String, ByVal art As String)
         Try
             _processedCount = 0 : PiconCount = 0
             LanguageString = Language.GetString("TheFound")

@@ -3,7 +3,7 @@ Imports System.Text.RegularExpressions
 Partial Public Class FormProgress
     Inherits Form
 
-    Public Sub UpdatePicons(ByVal Data As String, ByVal Type As String)
+    Public Sub CheckPicons(ByVal Data As String, ByVal Type As String)
         Try
             Dim Log_Counter As Integer = 0
             Picon = 0

@@ -5,7 +5,7 @@ Partial Public Class FormProgress
     Inherits Form
 
 #Region " Export Funktion "
-    Public Sub SyncPicons2(ByVal ExportPath As String, ByVal actionstring As String)
+    Public Sub CreatePicons(ByVal ExportPath As String, ByVal actionstring As String)
         Try
             Dim counter As Integer = 0
             If My.Settings.showtype = ("") Then

@@ -36,22 +36,22 @@ Partial Public Class FormProgress
     Public Sub RunImportLocal()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked = True Then
-            CopyPictures("QŅ", "JŢɯͤ")
+            ImportLocalPicons("QŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_HDPiconsName.Checked = True Then
-            CopyPictures("JŅ", "JŢɯͤ")
+            ImportLocalPicons("JŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_3DPiconsName.Checked = True Then
-            CopyPictures("1Ņ", "JŢɯͤ")
+            ImportLocalPicons("1Ņ", "JŢɯͤ")
         End If
         If FormSelect.CB_SDPiconsReference.Checked = True Then
-            CopyPictures("QŅ", "")
+            ImportLocalPicons("QŅ", "")
         End If
         If FormSelect.CB_HDPiconsReference.Checked = True Then
-            CopyPictures("JŅ", "")
+            ImportLocalPicons("JŅ", "")
         End If
         If FormSelect.CB_3DPiconsReference.Checked = True Then
-            CopyPictures("1Ņ", "")
+            ImportLocalPicons("1Ņ", "")
         End If
         Me.Close()
         FormLog.ShowDialog()
@@ -61,22 +61,22 @@ Partial Public Class FormProgress
         FormLog.TB_Log.Clear()
         FormMain.LoadNetworkProfile(FormMain.Profile)
         If FormSelect.CB_SDPiconsName.Checked = True Then
-            SyncPicons("QŅ", "JŢɯͤ")
+            UploadPicons("QŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_HDPiconsName.Checked = True Then
-            SyncPicons("JŅ", "JŢɯͤ")
+            UploadPicons("JŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_3DPiconsName.Checked = True Then
-            SyncPicons("1Ņ", "JŢɯͤ")
+            UploadPicons("1Ņ", "JŢɯͤ")
         End If
         If FormSelect.CB_SDPiconsReference.Checked = True Then
-            SyncPicons("QŅ", "")
+            UploadPicons("QŅ", "")
         End If
         If FormSelect.CB_HDPiconsReference.Checked = True Then
-            SyncPicons("JŅ", "")
+            UploadPicons("JŅ", "")
         End If
         If FormSelect.CB_3DPiconsReference.Checked = True Then
-            SyncPicons("1Ņ", "")
+            UploadPicons("1Ņ", "")
         End If
         Me.Close()
         FormLog.ShowDialog()
@@ -85,22 +85,22 @@ Partial Public Class FormProgress
     Public Sub RunCreatePicons()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked = True Then
-            SyncPicons2("QŅ", "JŢɯͤ")
+            CreatePicons("QŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_HDPiconsName.Checked = True Then
-            SyncPicons2("JŅ", "JŢɯͤ")
+            CreatePicons("JŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_3DPiconsName.Checked = True Then
-            SyncPicons2("1Ņ", "JŢɯͤ")
+            CreatePicons("1Ņ", "JŢɯͤ")
         End If
         If FormSelect.CB_SDPiconsReference.Checked = True Then
-            SyncPicons2("QŅ", "")
+            CreatePicons("QŅ", "")
         End If
         If FormSelect.CB_HDPiconsReference.Checked = True Then
-            SyncPicons2("JŅ", "")
+            CreatePicons("JŅ", "")
         End If
         If FormSelect.CB_3DPiconsReference.Checked = True Then
-            SyncPicons2("1Ņ", "")
+            CreatePicons("1Ņ", "")
         End If
         Me.Close()
         FormLog.ShowDialog()
@@ -122,11 +122,11 @@ Partial Public Class FormProgress
                 FormMain.BoxType = "Gĳ"
             End If
             ExportServices(FormMain.F_Save.FileName)
-            ExportBouquet(FormMain.F_Save.FileName)
+            ExportBouquetIndex(FormMain.F_Save.FileName)
             ExportBouquets(FormMain.F_Save.FileName)
         Else
             ExportServices(My.Settings.lastsourcefile)
-            ExportBouquet(My.Settings.lastsourcefile)
+            ExportBouquetIndex(My.Settings.lastsourcefile)
             ExportBouquets(My.Settings.lastsourcefile)
         End If
         Me.Close()
@@ -138,11 +138,11 @@ Partial Public Class FormProgress
 
         If FormMain.BoxType = "Gİ" Then
             ExportServices(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & "\.001")
-            ExportBouquet(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & "\.001")
+            ExportBouquetIndex(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & "\.001")
             ExportBouquets(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & "\.001")
         ElseIf FormMain.BoxType = "Gĳ" Then
             ExportServices(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & "\.002")
-            ExportBouquet(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & "\.002")
+            ExportBouquetIndex(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & "\.002")
             ExportBouquets(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & "\.002")
         End If
 
@@ -204,7 +204,7 @@ Partial Public Class FormProgress
     End Sub
 
     ' Fetches the picons of a style and kind from the profile's picon folder on the receiver into piconpath\style\kind;
-    ' the files of the folder itself here, its subfolders through ScanDirectory (count) and DownloadDirectory.
+    ' the files of the folder itself here, its subfolders through CountDirectoryPicons (count) and DownloadDirectory.
     Public Sub DownloadPicons(ByVal Data As String, ByVal Type As String)
         Try
             _processedCount = 0 : Picon = 0 : Links = 0 : PiconCount = 0
@@ -225,7 +225,7 @@ Partial Public Class FormProgress
             Dim RootFolders As New List(Of Parsing.FtpFileEntry)
             For Each Item As Parsing.FtpFileEntry In ftpclient.GetSubContent(My.Settings.ftptimeout, FormMain.PiconPath)
                 If Item.ItemType = Parsing.FileKind.Folder Then
-                    RootFolders.Add(Item) : ScanDirectory(Item)
+                    RootFolders.Add(Item) : CountDirectoryPicons(Item)
                 ElseIf Item.Name.Contains("5ŜȲ͞") <> (PiconType = "JŢɯͤ") Then 'the same choice as DownloadDirectory
                     RootFiles.Add(Item) : PiconCount += 1
                 End If
@@ -255,7 +255,7 @@ Partial Public Class FormProgress
     End Sub
 
     ' Sends the picons of piconpath\style\kind (each .png) to the profile's picon folder on the receiver.
-    Public Sub SyncPicons(ByVal Data As String, ByVal Type As String)
+    Public Sub UploadPicons(ByVal Data As String, ByVal Type As String)
         Try
             Dim LocalPath As String = My.Settings.piconpath & "\" & Data & "\" & Type & "\"
             If Not Directory.Exists(LocalPath) Then Directory.CreateDirectory(LocalPath)
@@ -288,7 +288,7 @@ Partial Public Class FormProgress
     End Sub
 
     ' Checks the symlink list of a style and kind: each link whose target picon is missing goes into the log.
-    Public Sub ProcessSymlinks(ByVal Data As String, ByVal Type As String)
+    Public Sub CheckSymlinks(ByVal Data As String, ByVal Type As String)
         Try
             Dim Checked As Integer = 0
             Dim Missing As Integer = 0

@@ -5,7 +5,7 @@ Partial Public Class FormProgress
 #End Region
 #Region "Functions"
     Private _processedCount As Integer
-    Sub ImportPicons(ByVal Data_Type As String, ByVal Data_Provider As String)
+    Sub MoveUnusedPiconsAside(ByVal Data_Type As String, ByVal Data_Provider As String)
         Try
             Dim Doublecount As Integer = 0
             _processedCount = 0

@@ -3,7 +3,7 @@ Imports System.IO
 Partial Public Class FormProgress
     Inherits System.Windows.Forms.Form
 
-    Public Sub RelocatePictures(ByVal ticket As String, ByVal category As String)
+    Public Sub RestoreUnusedPicons(ByVal ticket As String, ByVal category As String)
         Try
             Dim dif As String = 0
             _processedCount = 0
@@ -105,7 +105,7 @@ Partial Public Class FormProgress
         End Try
     End Sub
 
-    Public Sub RemovePictures(ByVal ticket As String, ByVal category As String)
+    Public Sub DeleteUnusedPicons(ByVal ticket As String, ByVal category As String)
         Try
             Dim dif As String = 0
             _processedCount = 0

@@ -188,22 +188,22 @@ Partial Public Class FormProgress
     Public Sub RunCheckPicons()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked Then
-            UpdatePicons("QŅ", "JŢɯͤ")
+            CheckPicons("QŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_HDPiconsName.Checked Then
-            UpdatePicons("JŅ", "JŢɯͤ")
+            CheckPicons("JŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_3DPiconsName.Checked Then
-            UpdatePicons("1Ņ", "JŢɯͤ")
+            CheckPicons("1Ņ", "JŢɯͤ")
         End If
         If FormSelect.CB_SDPiconsReference.Checked Then
-            UpdatePicons("QŅ", "")
+            CheckPicons("QŅ", "")
         End If
         If FormSelect.CB_HDPiconsReference.Checked Then
-            UpdatePicons("JŅ", "")
+            CheckPicons("JŅ", "")
         End If
         If FormSelect.CB_3DPiconsReference.Checked Then
-            UpdatePicons("1Ņ", "")
+            CheckPicons("1Ņ", "")
         End If
         Me.Close()
         FormLog.ShowDialog()
@@ -212,22 +212,22 @@ Partial Public Class FormProgress
     Public Sub RunCheckUnusedPicons()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked Then
-            ImportPicons("QŅ", "LCN")
+            MoveUnusedPiconsAside("QŅ", "LCN")
         End If
         If FormSelect.CB_HDPiconsName.Checked Then
-            ImportPicons("JŅ", "LCN")
+            MoveUnusedPiconsAside("JŅ", "LCN")
         End If
         If FormSelect.CB_3DPiconsName.Checked Then
-            ImportPicons("1Ņ", "LCN")
+            MoveUnusedPiconsAside("1Ņ", "LCN")
         End If
         If FormSelect.CB_SDPiconsReference.Checked Then
-            ImportPicons("QŅ", "Comfirm")
+            MoveUnusedPiconsAside("QŅ", "Comfirm")
         End If
         If FormSelect.CB_HDPiconsReference.Checked Then
-            ImportPicons("JŅ", "Comfirm")
+            MoveUnusedPiconsAside("JŅ", "Comfirm")
         End If
         If FormSelect.CB_3DPiconsReference.Checked Then
-            ImportPicons("1Ņ", "Comfirm")
+            MoveUnusedPiconsAside("1Ņ", "Comfirm")
         End If
         Me.Close()
         FormLog.ShowDialog()
@@ -236,22 +236,22 @@ Partial Public Class FormProgress
     Public Sub RunRestoreUnusedPicons()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked Then
-            RelocatePictures("QŅ", "31GUI_TAG")
+            RestoreUnusedPicons("QŅ", "31GUI_TAG")
         End If
         If FormSelect.CB_HDPiconsName.Checked Then
-            RelocatePictures("JŅ", "31GUI_TAG")
+            RestoreUnusedPicons("JŅ", "31GUI_TAG")
         End If
         If FormSelect.CB_3DPiconsName.Checked Then
-            RelocatePictures("1Ņ", "31GUI_TAG")
+            RestoreUnusedPicons("1Ņ", "31GUI_TAG")
         End If
         If FormSelect.CB_SDPiconsReference.Checked Then
-            RelocatePictures("QŅ", "32CAT_TAG")
+            RestoreUnusedPicons("QŅ", "32CAT_TAG")
         End If
         If FormSelect.CB_HDPiconsReference.Checked Then
-            RelocatePictures("JŅ", "32CAT_TAG")
+            RestoreUnusedPicons("JŅ", "32CAT_TAG")
         End If
         If FormSelect.CB_3DPiconsReference.Checked Then
-            RelocatePictures("1Ņ", "32CAT_TAG")
+            RestoreUnusedPicons("1Ņ", "32CAT_TAG")
         End If
         Me.Close()
         FormLog.ShowDialog()
@@ -260,22 +260,22 @@ Partial Public Class FormProgress
     Public Sub RunDeleteUnusedPicons()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked Then
-            RemovePictures("QŅ", "31GUI_TAG")
+            DeleteUnusedPicons("QŅ", "31GUI_TAG")
         End If
         If FormSelect.CB_HDPiconsName.Checked Then
-            RemovePictures("JŅ", "31GUI_TAG")
+            DeleteUnusedPicons("JŅ", "31GUI_TAG")
         End If
         If FormSelect.CB_3DPiconsName.Checked Then
-            RemovePictures("1Ņ", "31GUI_TAG")
+            DeleteUnusedPicons("1Ņ", "31GUI_TAG")
         End If
         If FormSelect.CB_SDPiconsReference.Checked Then
-            RemovePictures("QŅ", "32CAT_TAG")
+            DeleteUnusedPicons("QŅ", "32CAT_TAG")
         End If
         If FormSelect.CB_HDPiconsReference.Checked Then
-            RemovePictures("JŅ", "32CAT_TAG")
+            DeleteUnusedPicons("JŅ", "32CAT_TAG")
         End If
         If FormSelect.CB_3DPiconsReference.Checked Then
-            RemovePictures("1Ņ", "32CAT_TAG")
+            DeleteUnusedPicons("1Ņ", "32CAT_TAG")
         End If
         Me.Close()
         FormLog.ShowDialog()
@@ -284,22 +284,22 @@ Partial Public Class FormProgress
     Public Sub RunCheckSymlinks()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked Then
-            ProcessSymlinks("QŅ", "JŢɯͤ")
+            CheckSymlinks("QŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_HDPiconsName.Checked Then
-            ProcessSymlinks("JŅ", "JŢɯͤ")
+            CheckSymlinks("JŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_3DPiconsName.Checked Then
-            ProcessSymlinks("1Ņ", "JŢɯͤ")
+            CheckSymlinks("1Ņ", "JŢɯͤ")
         End If
         If FormSelect.CB_SDPiconsReference.Checked Then
-            ProcessSymlinks("QŅ", "")
+            CheckSymlinks("QŅ", "")
         End If
         If FormSelect.CB_HDPiconsReference.Checked Then
-            ProcessSymlinks("JŅ", "")
+            CheckSymlinks("JŅ", "")
         End If
         If FormSelect.CB_3DPiconsReference.Checked Then
-            ProcessSymlinks("1Ņ", "")
+            CheckSymlinks("1Ņ", "")
         End If
         Me.Close()
         FormLog.ShowDialog()
