@@ -12,7 +12,7 @@ Partial Public Class FormProgress
                 Case StringDecoder.agl("")
                     For TablePointer As Integer = 0 To CheckData.Tables.Count - 1
                         If CheckData.Tables(TablePointer).TableName <> StringDecoder.agl("") Then
-                            GetCheckData.DataSource = CheckData.Tables(TablePointer)
+                            CheckBindData.DataSource = CheckData.Tables(TablePointer)
                         End If
                     Next
 
@@ -34,11 +34,11 @@ Partial Public Class FormProgress
                         Next
                         TypeFilter = TypeFilter & StringDecoder.agl("")
 
-                        GetCheckData.RemoveFilter()
-                        GetCheckData.Filter = TypeFilter
+                        CheckBindData.RemoveFilter()
+                        CheckBindData.Filter = TypeFilter
                     Else
-                        GetCheckData.RemoveFilter()
-                        GetCheckData.Filter = StringDecoder.agl("")
+                        CheckBindData.RemoveFilter()
+                        CheckBindData.Filter = StringDecoder.agl("")
                     End If
                     LanguageString = Language.GetString(StringDecoder.agl(""))
                     LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Data)
@@ -47,18 +47,18 @@ Partial Public Class FormProgress
                     FormLog.TB_Log.Text = FormLog.TB_Log.Text + StringDecoder.agl("")
 
                     P_Status.Value = 0
-                    P_Status.Maximum = GetCheckData.Count
+                    P_Status.Maximum = CheckBindData.Count
 
-                    For Service As Integer = 0 To GetCheckData.Count - 1
+                    For Service As Integer = 0 To CheckBindData.Count - 1
                         LanguageString = Language.GetString(StringDecoder.agl(""))
                         LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Data)
-                        Me.Text = LanguageString & StringDecoder.agl("""ĩ") & Type & StringDecoder.agl("-ģȯ̡") & Math.Round(((Service / GetCheckData.Count) * 100), 0) & StringDecoder.agl("$")
+                        Me.Text = LanguageString & StringDecoder.agl("""ĩ") & Type & StringDecoder.agl("-ģȯ̡") & Math.Round(((Service / CheckBindData.Count) * 100), 0) & StringDecoder.agl("$")
 
                         If Type = StringDecoder.agl("JŢɯͤ") Then
-                            Dim ServiceName As String = CStr(CallByName(GetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
+                            Dim ServiceName As String = CStr(CallByName(CheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
                             Dim PiconPath As String = My.Settings.piconpath & StringDecoder.agl("]") & Data & StringDecoder.agl("]") & Type & StringDecoder.agl("]") & Regex.Replace(ServiceName, StringDecoder.agl(""), My.Settings.replacechar) & StringDecoder.agl("*ųɬͦ")
 
-                            LB_Details.Text = CStr(Language.GetString(StringDecoder.agl("")) & StringDecoder.agl("!") & CallByName(GetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
+                            LB_Details.Text = CStr(Language.GetString(StringDecoder.agl("")) & StringDecoder.agl("!") & CallByName(CheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
                             LB_Status.Text = Service + 1 & StringDecoder.agl("#ĭȡ") & P_Status.Maximum
 
                             If IO.File.Exists(PiconPath) = True Then
@@ -82,13 +82,13 @@ Partial Public Class FormProgress
                                 Log_Counter = Log_Counter + 1
                             End If
                         ElseIf Type = StringDecoder.agl("") Then
-                            Dim ServiceName As String = CStr(CallByName(GetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
+                            Dim ServiceName As String = CStr(CallByName(CheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
                             Dim PiconName As String = FormMain.BuildReferenceKey(DirectCast(CallByName(
-                                CallByName(GetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 5) & StringDecoder.agl(";") &
-                                CallByName(GetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 1) & StringDecoder.agl(";") &
-                                CallByName(GetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 3) & StringDecoder.agl(";") &
-                                CallByName(GetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl(";") &
-                                ToHexString(CLng(CallByName(GetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 2))),
+                                CallByName(CheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 5) & StringDecoder.agl(";") &
+                                CallByName(CheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 1) & StringDecoder.agl(";") &
+                                CallByName(CheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 3) & StringDecoder.agl(";") &
+                                CallByName(CheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl(";") &
+                                ToHexString(CLng(CallByName(CheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 2))),
                                 StringDecoder.agl("VŴɯͫѵ"), CallType.Get, StringDecoder.agl(";")), String()))
                             Dim PiconPath As String = My.Settings.piconpath & StringDecoder.agl("]") & Data & StringDecoder.agl("]") & Type & StringDecoder.agl("]") & PiconName & StringDecoder.agl("*ųɬͦ")
                             LB_Details.Text = Language.GetString(StringDecoder.agl("")) & StringDecoder.agl("!") & PiconName
@@ -124,13 +124,13 @@ Partial Public Class FormProgress
 
                     For TablePointer As Integer = 0 To CheckData.Tables.Count - 1
                         If CheckData.Tables(TablePointer).TableName <> StringDecoder.agl("") Then
-                            GetCheckData.DataSource = CheckData.Tables(TablePointer)
+                            CheckBindData.DataSource = CheckData.Tables(TablePointer)
                         End If
                     Next
 
                     For TablePointer As Integer = 0 To CheckBouquetData.Tables.Count - 1
                         If CheckBouquetData.Tables(TablePointer).TableName <> StringDecoder.agl("") Then
-                            Me.GetBouquetCheckData.DataSource = CheckBouquetData.Tables(TablePointer)
+                            Me.BouquetCheckBindData.DataSource = CheckBouquetData.Tables(TablePointer)
                         End If
                     Next
                     If My.Settings.channelfilter = True Then
@@ -158,15 +158,15 @@ Partial Public Class FormProgress
                     End If
 
                     If My.Settings.channelfilter = True Then
-                        GetBouquetCheckData.RemoveFilter()
-                        GetBouquetCheckData.Filter = StringDecoder.agl(")") & HexTypeFilter & StringDecoder.agl("")
-                        GetCheckData.RemoveFilter()
-                        GetCheckData.Filter = TypeFilter
+                        BouquetCheckBindData.RemoveFilter()
+                        BouquetCheckBindData.Filter = StringDecoder.agl(")") & HexTypeFilter & StringDecoder.agl("")
+                        CheckBindData.RemoveFilter()
+                        CheckBindData.Filter = TypeFilter
                     Else
-                        GetBouquetCheckData.RemoveFilter()
-                        GetBouquetCheckData.Filter = StringDecoder.agl("")
-                        GetCheckData.RemoveFilter()
-                        GetCheckData.Filter = StringDecoder.agl("")
+                        BouquetCheckBindData.RemoveFilter()
+                        BouquetCheckBindData.Filter = StringDecoder.agl("")
+                        CheckBindData.RemoveFilter()
+                        CheckBindData.Filter = StringDecoder.agl("")
                     End If
 
                     LanguageString = Language.GetString(StringDecoder.agl(""))
@@ -176,29 +176,29 @@ Partial Public Class FormProgress
                     FormLog.TB_Log.Text = FormLog.TB_Log.Text + StringDecoder.agl("")
 
                     P_Status.Value = 0
-                    P_Status.Maximum = Me.GetBouquetCheckData.Count
-                    For Service As Integer = 0 To GetBouquetCheckData.Count - 1
-                        Me.ID = CStr(ParseHexString(CStr(CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 3))))
+                    P_Status.Maximum = Me.BouquetCheckBindData.Count
+                    For Service As Integer = 0 To BouquetCheckBindData.Count - 1
+                        Me.ID = CStr(ParseHexString(CStr(CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 3))))
                         LanguageString = Language.GetString(StringDecoder.agl(""))
                         LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Data)
-                        Me.Text = LanguageString & StringDecoder.agl("""ĩ") & Type & StringDecoder.agl("-ģȯ̡") & Math.Round(((Service / GetBouquetCheckData.Count) * 100), 0) & StringDecoder.agl("$")
+                        Me.Text = LanguageString & StringDecoder.agl("""ĩ") & Type & StringDecoder.agl("-ģȯ̡") & Math.Round(((Service / BouquetCheckBindData.Count) * 100), 0) & StringDecoder.agl("$")
                         If Type = StringDecoder.agl("JŢɯͤ") Then
                             Dim EventName As String = String.Empty
                             Dim PiconPath As String = String.Empty
-                            GetCheckData.RemoveFilter()
-                            GetCheckData.Filter = CStr(StringDecoder.agl("") & CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl("") & CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 5) & StringDecoder.agl("") & CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 6) & StringDecoder.agl("") & ID & StringDecoder.agl("&"))
-                            If GetCheckData.Count > 0 Then
-                                If CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8) <> StringDecoder.agl("") Then
-                                    EventName = CStr(CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8))
+                            CheckBindData.RemoveFilter()
+                            CheckBindData.Filter = CStr(StringDecoder.agl("") & CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl("") & CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 5) & StringDecoder.agl("") & CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 6) & StringDecoder.agl("") & ID & StringDecoder.agl("&"))
+                            If CheckBindData.Count > 0 Then
+                                If CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8) <> StringDecoder.agl("") Then
+                                    EventName = CStr(CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8))
                                 Else
-                                    EventName = CStr(CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
+                                    EventName = CStr(CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
                                 End If
                                 PiconPath = My.Settings.piconpath & StringDecoder.agl("]") & Data & StringDecoder.agl("]") & Type & StringDecoder.agl("]") & Regex.Replace(EventName, StringDecoder.agl(""), My.Settings.replacechar) & StringDecoder.agl("*ųɬͦ")
                             Else
-                                GetCheckData.RemoveFilter()
-                                GetCheckData.Filter = CStr(StringDecoder.agl("") & CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl("") & CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 5) & StringDecoder.agl("") & CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 6) & StringDecoder.agl("&"))
-                                If GetCheckData.Count > 0 Then
-                                    EventName = CStr(CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
+                                CheckBindData.RemoveFilter()
+                                CheckBindData.Filter = CStr(StringDecoder.agl("") & CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl("") & CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 5) & StringDecoder.agl("") & CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 6) & StringDecoder.agl("&"))
+                                If CheckBindData.Count > 0 Then
+                                    EventName = CStr(CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
                                     PiconPath = My.Settings.piconpath & StringDecoder.agl("]") & Data & StringDecoder.agl("]") & Type & StringDecoder.agl("]") & Regex.Replace(EventName, StringDecoder.agl(""), My.Settings.replacechar) & StringDecoder.agl("*ųɬͦ")
                                 End If
                             End If
@@ -230,37 +230,37 @@ Partial Public Class FormProgress
                             Dim PiconPath As String = String.Empty
                             Dim Picondata As String = String.Empty
 
-                            GetCheckData.RemoveFilter()
-                            GetCheckData.Filter = CStr(StringDecoder.agl("") & CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl("") & CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 5) & StringDecoder.agl("") & CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 6) & StringDecoder.agl("") & ID & StringDecoder.agl("&"))
-                            If GetCheckData.Count > 0 Then
-                                If CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8) <> StringDecoder.agl("") Then
-                                    EventName = CStr(CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8))
+                            CheckBindData.RemoveFilter()
+                            CheckBindData.Filter = CStr(StringDecoder.agl("") & CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl("") & CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 5) & StringDecoder.agl("") & CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 6) & StringDecoder.agl("") & ID & StringDecoder.agl("&"))
+                            If CheckBindData.Count > 0 Then
+                                If CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8) <> StringDecoder.agl("") Then
+                                    EventName = CStr(CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8))
                                 Else
-                                    EventName = CStr(CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
+                                    EventName = CStr(CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
                                 End If
                                 Picondata = FormMain.BuildReferenceKey(DirectCast(CallByName(
-                                    CStr(ParseHexString(CStr(CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 3)))) & StringDecoder.agl(";") &
-                                    CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 1) & StringDecoder.agl(";") &
-                                    CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 3) & StringDecoder.agl(";") &
-                                    CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl(";") &
-                                    ToHexString(CLng(CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 2))),
+                                    CStr(ParseHexString(CStr(CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 3)))) & StringDecoder.agl(";") &
+                                    CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 1) & StringDecoder.agl(";") &
+                                    CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 3) & StringDecoder.agl(";") &
+                                    CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl(";") &
+                                    ToHexString(CLng(CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 2))),
                                     StringDecoder.agl("VŴɯͫѵ"), CallType.Get, StringDecoder.agl(";")), String()))
                                 PiconPath = My.Settings.piconpath & StringDecoder.agl("]") & Data & StringDecoder.agl("]") & Type & StringDecoder.agl("]") & Picondata & StringDecoder.agl("*ųɬͦ")
                             Else
-                                GetCheckData.RemoveFilter()
-                                GetCheckData.Filter = CStr(StringDecoder.agl("") & CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl("") & CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 5) & StringDecoder.agl("") & CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 6) & StringDecoder.agl("&"))
-                                If GetCheckData.Count > 0 Then
-                                    If CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8) <> StringDecoder.agl("") Then
-                                        EventName = CStr(CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8))
+                                CheckBindData.RemoveFilter()
+                                CheckBindData.Filter = CStr(StringDecoder.agl("") & CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl("") & CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 5) & StringDecoder.agl("") & CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 6) & StringDecoder.agl("&"))
+                                If CheckBindData.Count > 0 Then
+                                    If CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8) <> StringDecoder.agl("") Then
+                                        EventName = CStr(CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8))
                                     Else
-                                        EventName = CStr(CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
+                                        EventName = CStr(CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
                                     End If
                                     Picondata = FormMain.BuildReferenceKey(DirectCast(CallByName(
-                                        CStr(ParseHexString(CStr(CallByName(GetBouquetCheckData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 3)))) & StringDecoder.agl(";") &
-                                        CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 1) & StringDecoder.agl(";") &
-                                        CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 3) & StringDecoder.agl(";") &
-                                        CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl(";") &
-                                        ToHexString(CLng(CallByName(GetCheckData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 2))),
+                                        CStr(ParseHexString(CStr(CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 3)))) & StringDecoder.agl(";") &
+                                        CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 1) & StringDecoder.agl(";") &
+                                        CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 3) & StringDecoder.agl(";") &
+                                        CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl(";") &
+                                        ToHexString(CLng(CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 2))),
                                         StringDecoder.agl("VŴɯͫѵ"), CallType.Get, StringDecoder.agl(";")), String()))
                                     PiconPath = My.Settings.piconpath & StringDecoder.agl("]") & Data & StringDecoder.agl("]") & Type & StringDecoder.agl("]") & Picondata & StringDecoder.agl("*ųɬͦ")
                                 End If

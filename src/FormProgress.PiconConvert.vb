@@ -58,12 +58,12 @@ Partial Public Class FormProgress
 
                     Dim tmpnewfile As String = newpath
 
-                    finfo = New FileInfo(newfile)
+                    SourceFileInfo = New FileInfo(newfile)
 
-                    If finfo.Length > 0 Then
+                    If SourceFileInfo.Length > 0 Then
                         If File.Exists(tmpnewfile) = True Then
-                            newfinfo = New FileInfo(tmpnewfile)
-                            If newfinfo.Length > 0 Then
+                            TargetFileInfo = New FileInfo(tmpnewfile)
+                            If TargetFileInfo.Length > 0 Then
                                 Dim tmppicon As Image = My.Forms.FormMain.LoadImageFromFile(newfile)
 
                                 If File.Exists(My.Settings.templatepath & "." & My.Forms.FormConvert.C_Template.SelectedItem & ".png") = True Then

@@ -11,7 +11,7 @@ Partial Public Class FormProgress
             If My.Settings.showtype = ("") Then
                 For i As Integer = 0 To CheckData.Tables.Count - 1 'Abfragen der Datensätze
                     If CheckData.Tables(i).TableName = ("") Then
-                        GetCheckData.DataSource = CheckData.Tables(i)
+                        CheckBindData.DataSource = CheckData.Tables(i)
                     End If
                 Next
                 If My.Settings.channelfilter = True Then
@@ -34,13 +34,13 @@ Partial Public Class FormProgress
 
                     TypeFilter = (")") & TypeFilter & ("")
 
-                    GetCheckData.RemoveFilter()
+                    CheckBindData.RemoveFilter()
 
-                    GetCheckData.Filter = TypeFilter
+                    CheckBindData.Filter = TypeFilter
 
                 Else 'wenn Haken bei Filter entfernt wurde
-                    GetCheckData.RemoveFilter()
-                    GetCheckData.Filter = ""
+                    CheckBindData.RemoveFilter()
+                    CheckBindData.Filter = ""
                 End If
 
                 LanguageString = Language.GetString("ExportStart")
@@ -51,17 +51,17 @@ Partial Public Class FormProgress
                 FormLog.TB_Log.Text = FormLog.TB_Log.Text & ("")
 
                 P_Status.Value = 0
-                P_Status.Maximum = GetCheckData.Count
+                P_Status.Maximum = CheckBindData.Count
 
-                For i As Integer = 0 To GetCheckData.Count - 1 'bearbeiten Datensaätze
+                For i As Integer = 0 To CheckBindData.Count - 1 'bearbeiten Datensaätze
 
                     LanguageString = Language.GetString("ExportStatus")
                     LanguageString = LanguageString.Replace("'ő", ExportPath)
 
                     Me.Text = LanguageString & ("""ĩ") & actionstring & ("-ģȯ̡") & _
-                        Math.Round((i / GetCheckData.Count) * 100, 0) & ("$") 'Formular-Beschriftung
-                    Me.Name = CStr(GetCheckData(i).qŭɶ(0)) 'Name aus dsCheck
-                    Reference = FormMain.BuildReferenceKey((GetCheckData(i).qŭɶ(5) & ";" & GetCheckData(i).qŭɶ(1) & ";" & GetCheckData(i).qŭɶ(3) & ";" & GetCheckData(i).qŭɶ(4) & ";" & ToHexString(CLng(GetCheckData(i).qŭɶ(2)))).VŴɯͫѵ(";")) 'Referenz berrechnen
+                        Math.Round((i / CheckBindData.Count) * 100, 0) & ("$") 'Formular-Beschriftung
+                    Me.Name = CStr(CheckBindData(i).qŭɶ(0)) 'Name aus dsCheck
+                    Reference = FormMain.BuildReferenceKey((CheckBindData(i).qŭɶ(5) & ";" & CheckBindData(i).qŭɶ(1) & ";" & CheckBindData(i).qŭɶ(3) & ";" & CheckBindData(i).qŭɶ(4) & ";" & ToHexString(CLng(CheckBindData(i).qŭɶ(2)))).VŴɯͫѵ(";")) 'Referenz berrechnen
 
                     Me.NamePath = My.Settings.piconpath & ("]") & ExportPath & "Zŋɥͮѧ՝" & Regex.Replace(Me.Name, "[\\/:*?e<e>|\s]", My.Settings.replacechar) & ("*ųɬͦ")  'Pfad Namensfile lokal
                     Me.ReferencePath = My.Settings.piconpath & ("]") & ExportPath & "" & Reference & ("*ųɬͦ") 'Pfad Referenzfile lokal
@@ -239,13 +239,13 @@ Partial Public Class FormProgress
 
                 For i As Integer = 0 To CheckData.Tables.Count - 1 'Abfragen der Datensätze
                     If CheckData.Tables(i).TableName = ("") Then
-                        GetCheckData.DataSource = CheckData.Tables(i)
+                        CheckBindData.DataSource = CheckData.Tables(i)
                     End If
                 Next
 
                 For i As Integer = 0 To CheckBouquetData.Tables.Count - 1 'Abfragen der Datensätze
                     If CheckBouquetData.Tables(i).TableName = ("") Then
-                        GetBouquetCheckData.DataSource = CheckBouquetData.Tables(i)
+                        BouquetCheckBindData.DataSource = CheckBouquetData.Tables(i)
                     End If
                 Next
 
@@ -272,17 +272,17 @@ Partial Public Class FormProgress
                         End If
                     Next
 
-                    GetBouquetCheckData.RemoveFilter()
-                    GetBouquetCheckData.Filter = (")") & HexTypeFilter & ("")
+                    BouquetCheckBindData.RemoveFilter()
+                    BouquetCheckBindData.Filter = (")") & HexTypeFilter & ("")
 
-                    GetCheckData.RemoveFilter()
-                    GetCheckData.Filter = TypeFilter
+                    CheckBindData.RemoveFilter()
+                    CheckBindData.Filter = TypeFilter
 
                 Else 'wenn Haken bei Filter entfernt wurde
-                    GetBouquetCheckData.RemoveFilter()
-                    GetBouquetCheckData.Filter = ""
-                    GetCheckData.RemoveFilter()
-                    GetCheckData.Filter = ""
+                    BouquetCheckBindData.RemoveFilter()
+                    BouquetCheckBindData.Filter = ""
+                    CheckBindData.RemoveFilter()
+                    CheckBindData.Filter = ""
                 End If
 
                 LanguageString = Language.GetString("ExportStart")
@@ -292,29 +292,29 @@ Partial Public Class FormProgress
                 FormLog.TB_Log.Text = FormLog.TB_Log.Text & ("")
 
                 P_Status.Value = 0
-                P_Status.Maximum = GetBouquetCheckData.Count
+                P_Status.Maximum = BouquetCheckBindData.Count
 
-                For i As Integer = 0 To GetBouquetCheckData.Count - 1 'bearbeiten Datensaätze
-                    Me.ID = ParseHexString(CStr(GetBouquetCheckData(i).qŭɶ(3))) 'aufrufen des ID
+                For i As Integer = 0 To BouquetCheckBindData.Count - 1 'bearbeiten Datensaätze
+                    Me.ID = ParseHexString(CStr(BouquetCheckBindData(i).qŭɶ(3))) 'aufrufen des ID
 
-                    GetCheckData.RemoveFilter()
+                    CheckBindData.RemoveFilter()
 
-                    GetCheckData.Filter = "" & GetBouquetCheckData(i).qŭɶ(4) & "" & GetBouquetCheckData(i).qŭɶ(5) & "" & GetBouquetCheckData(i).qŭɶ(6) & "" & Me.ID & "&"
+                    CheckBindData.Filter = "" & BouquetCheckBindData(i).qŭɶ(4) & "" & BouquetCheckBindData(i).qŭɶ(5) & "" & BouquetCheckBindData(i).qŭɶ(6) & "" & Me.ID & "&"
 
                     LanguageString = Language.GetString("ExportStatus")
                     LanguageString = LanguageString.Replace("'ő", ExportPath)
 
                     Me.Text = LanguageString & ("""ĩ") & actionstring & ("-ģȯ̡") & _
-                        Math.Round((i / GetBouquetCheckData.Count) * 100, 0) & ("$") 'Formular-Beschriftung
+                        Math.Round((i / BouquetCheckBindData.Count) * 100, 0) & ("$") 'Formular-Beschriftung
 
-                    If GetCheckData.Count > 0 Then
-                        If GetBouquetCheckData(i).qŭɶ(8) = ("") Then
-                            Me.Name = CStr(GetCheckData(0).qŭɶ(0)) 'Name aus Bouquet Satellites
+                    If CheckBindData.Count > 0 Then
+                        If BouquetCheckBindData(i).qŭɶ(8) = ("") Then
+                            Me.Name = CStr(CheckBindData(0).qŭɶ(0)) 'Name aus Bouquet Satellites
                         Else
-                            Me.Name = CStr(GetBouquetCheckData(i).qŭɶ(8)) 'Name aus Bouquet
+                            Me.Name = CStr(BouquetCheckBindData(i).qŭɶ(8)) 'Name aus Bouquet
                         End If
 
-                        Reference = FormMain.BuildReferenceKey((GetCheckData(0).qŭɶ(5) & ";" & GetCheckData(0).qŭɶ(1) & ";" & GetCheckData(0).qŭɶ(3) & ";" & GetCheckData(0).qŭɶ(4) & ";" & ToHexString(CLng(GetCheckData(0).qŭɶ(2)))).VŴɯͫѵ(";")) 'Referenz aus Bouquet Satellites berrechnen
+                        Reference = FormMain.BuildReferenceKey((CheckBindData(0).qŭɶ(5) & ";" & CheckBindData(0).qŭɶ(1) & ";" & CheckBindData(0).qŭɶ(3) & ";" & CheckBindData(0).qŭɶ(4) & ";" & ToHexString(CLng(CheckBindData(0).qŭɶ(2)))).VŴɯͫѵ(";")) 'Referenz aus Bouquet Satellites berrechnen
 
                         Me.NamePath = My.Settings.piconpath & ("]") & ExportPath & "Zŋɥͮѧ՝" & Regex.Replace(Me.Name, "[\\/:*?e<e>|\s]", My.Settings.replacechar) & ("*ųɬͦ") 'Pfad Namensfile lokal
                         Me.ReferencePath = My.Settings.piconpath & ("]") & ExportPath & "" & Reference & ("*ųɬͦ") 'Pfad Referenzfile lokal
@@ -323,18 +323,18 @@ Partial Public Class FormProgress
                         Me.ExportReferencePath = My.Settings.piconpath & ("]") & ExportPath & "" & Reference & ("*ųɬͦ") 'Pfad Referenzdatei Export
 
                     Else
-                        GetCheckData.RemoveFilter()
+                        CheckBindData.RemoveFilter()
 
-                        GetCheckData.Filter = "" & GetBouquetCheckData(i).qŭɶ(4) & "" & GetBouquetCheckData(i).qŭɶ(5) & "" & GetBouquetCheckData(i).qŭɶ(6) & "&"
-                        If GetCheckData.Count = 0 Then counter = counter + 1 : Continue For 'kein Eintrag in Bouquet Satellites: als nicht gefunden zählen
+                        CheckBindData.Filter = "" & BouquetCheckBindData(i).qŭɶ(4) & "" & BouquetCheckBindData(i).qŭɶ(5) & "" & BouquetCheckBindData(i).qŭɶ(6) & "&"
+                        If CheckBindData.Count = 0 Then counter = counter + 1 : Continue For 'kein Eintrag in Bouquet Satellites: als nicht gefunden zählen
 
-                        If GetBouquetCheckData(i).qŭɶ(8) = ("") Then
-                            Me.Name = CStr(GetCheckData(0).qŭɶ(0)) 'Name aus Bouquet Satellites
+                        If BouquetCheckBindData(i).qŭɶ(8) = ("") Then
+                            Me.Name = CStr(CheckBindData(0).qŭɶ(0)) 'Name aus Bouquet Satellites
                         Else
-                            Me.Name = CStr(GetBouquetCheckData(i).qŭɶ(8)) 'Name aus Bouquet
+                            Me.Name = CStr(BouquetCheckBindData(i).qŭɶ(8)) 'Name aus Bouquet
                         End If
 
-                        Reference = FormMain.BuildReferenceKey((GetBouquetCheckData(i).qŭɶ(3) & ";" & GetCheckData(0).qŭɶ(1) & ";" & GetCheckData(0).qŭɶ(3) & ";" & GetCheckData(0).qŭɶ(4) & ";" & ToHexString(CLng(GetCheckData(0).qŭɶ(2)))).VŴɯͫѵ(";")) 'Referenz berrechnen
+                        Reference = FormMain.BuildReferenceKey((BouquetCheckBindData(i).qŭɶ(3) & ";" & CheckBindData(0).qŭɶ(1) & ";" & CheckBindData(0).qŭɶ(3) & ";" & CheckBindData(0).qŭɶ(4) & ";" & ToHexString(CLng(CheckBindData(0).qŭɶ(2)))).VŴɯͫѵ(";")) 'Referenz berrechnen
 
                         Me.NamePath = My.Settings.piconpath & ("]") & ExportPath & "Zŋɥͮѧ՝" & Regex.Replace(Me.Name, "[\\/:*?e<e>|\s]", My.Settings.replacechar) & ("*ųɬͦ") 'Pfad Namensfile lokal
                         Me.ReferencePath = My.Settings.piconpath & ("]") & ExportPath & "" & Reference & ("*ųɬͦ") 'Pfad Referenzfile lokal
@@ -517,11 +517,11 @@ Partial Public Class FormProgress
 
                 LanguageString = Language.GetString("ExportFileNotFoundCount") 'Anzahl der nicht gefundenen Bilder setzen
                 If My.Settings.showtype = ("") Then
-                    LanguageString = LanguageString.Replace("&ŇɆ", GetBouquetCheckData.Count) 'Anzahl Dateien
-                    LanguageString = LanguageString.Replace("'ń", GetBouquetCheckData.Count - counter) 'Anzahl gefundener Dateien
+                    LanguageString = LanguageString.Replace("&ŇɆ", BouquetCheckBindData.Count) 'Anzahl Dateien
+                    LanguageString = LanguageString.Replace("'ń", BouquetCheckBindData.Count - counter) 'Anzahl gefundener Dateien
                 Else
-                    LanguageString = LanguageString.Replace("&ŇɆ", GetCheckData.Count) 'Anzahl Dateien
-                    LanguageString = LanguageString.Replace("'ń", GetCheckData.Count - counter) 'Anzahl gefundener Dateien
+                    LanguageString = LanguageString.Replace("&ŇɆ", CheckBindData.Count) 'Anzahl Dateien
+                    LanguageString = LanguageString.Replace("'ń", CheckBindData.Count - counter) 'Anzahl gefundener Dateien
                 End If
 
                 FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString & ("")

@@ -15,7 +15,7 @@ Partial Public Class FormProgress
                 For i As Integer = 0 To CheckData.Tables.Count - 1
 
                     If CheckData.Tables(i).TableName = "" Then
-                        GetCheckData.DataSource = CheckData.Tables(i)
+                        CheckBindData.DataSource = CheckData.Tables(i)
                     End If
 
                 Next i
@@ -35,11 +35,11 @@ Partial Public Class FormProgress
                     Next
                     TypeFilter += "'"
 
-                    GetCheckData.RemoveFilter()
-                    GetCheckData.Filter = TypeFilter
+                    CheckBindData.RemoveFilter()
+                    CheckBindData.Filter = TypeFilter
                 Else
-                    GetCheckData.RemoveFilter()
-                    GetCheckData.Filter = ""
+                    CheckBindData.RemoveFilter()
+                    CheckBindData.Filter = ""
                 End If
                 LanguageString = Language.GetString("U_TB_Log_ExportPicons")
                 LanguageString = LanguageString.Replace("$AnzahlSender", type)
@@ -47,7 +47,7 @@ Partial Public Class FormProgress
                 My.Forms.FormLog.TB_Log.Text &= LanguageString & " " + by & "- " & Language.GetString("Iūɠͣѭ") & ""
                 My.Forms.FormLog.TB_Log.Text &= Environment.NewLine
                 P_Status.Value = 0
-                P_Status.Maximum = GetCheckData.Count
+                P_Status.Maximum = CheckBindData.Count
                 Dim was() As String = My.Settings.lastservicefile.Split("\")
                 Dim folderse As String = was(was.Length - 2)
                 Dim ExportPath As String = My.Settings.exportpath & "]" & Date.Today & "]" & folderse & "]" & type & "]" & by & "]"
@@ -57,16 +57,16 @@ Partial Public Class FormProgress
                 Else
                     Directory.CreateDirectory(Path.GetDirectoryName(ExportPath))
                 End If
-                For i As Integer = 0 To GetCheckData.Count - 1
+                For i As Integer = 0 To CheckBindData.Count - 1
                     LanguageString = Language.GetString("U_TB_Log_ExportPicons")
                     LanguageString = LanguageString.Replace("$AnzahlSender", type)
-                    Me.Text = LanguageString & " " + by & "- " + CStr(Math.Round((i / GetCheckData.Count * 100), 0)) + "%"
+                    Me.Text = LanguageString & " " + by & "- " + CStr(Math.Round((i / CheckBindData.Count * 100), 0)) + "%"
                     PiconFiles += 1
                     Select Case by
                         Case "Servicename"
-                            Dim picon As String = GetCheckData.Item(i).Item(0)
+                            Dim picon As String = CheckBindData.Item(i).Item(0)
                             Dim piconrg As String = My.Settings.piconpath & "]" & type & "]" & by & "]" & picon & ".png"
-                            LB_Details.Text = Language.GetString("C_ExportCreatingPicon") & "! " & GetCheckData.Item(i).Item(0)
+                            LB_Details.Text = Language.GetString("C_ExportCreatingPicon") & "! " & CheckBindData.Item(i).Item(0)
                             LB_Status.Text = CStr(i + 1) + " von " + CStr(P_Status.Maximum)
                             If File.Exists(piconrg) Then
                                 Dim CopyPath As String = My.Settings.exportpath & "]" & Date.Today & "]" & folderse & "]" & type & "]" & by & "]" & picon & ".png"
@@ -86,8 +86,8 @@ Partial Public Class FormProgress
                                 fehler += 1
                             End If
                         Case "SNR_NS_ON_ES_TS"
-                            Dim piconname As String = GetCheckData.Item(i).Item(0)
-                            Dim serviceList() As String = (GetCheckData.Item(i).Item(5) & ";" & GetCheckData.Item(i).Item(1) & ";" & GetCheckData.Item(i).Item(3) & ";" & GetCheckData.Item(i).Item(4) & ";" & ToHexString(GetCheckData.Item(i).Item(2))).Split(";")
+                            Dim piconname As String = CheckBindData.Item(i).Item(0)
+                            Dim serviceList() As String = (CheckBindData.Item(i).Item(5) & ";" & CheckBindData.Item(i).Item(1) & ";" & CheckBindData.Item(i).Item(3) & ";" & CheckBindData.Item(i).Item(4) & ";" & ToHexString(CheckBindData.Item(i).Item(2))).Split(";")
                             Dim picon As String = My.Forms.FormMain.BuildReferenceKey(serviceList)
                             Dim piconrg As String = My.Settings.piconpath & "]" & type & "]" & by & "]" & picon & ".png"
 
@@ -119,12 +119,12 @@ Partial Public Class FormProgress
             Else
                 For i As Integer = 0 To CheckData.Tables.Count - 1
                     If CheckData.Tables(i).TableName = "" Then
-                        GetCheckData.DataSource = CheckData.Tables(i)
+                        CheckBindData.DataSource = CheckData.Tables(i)
                     End If
                 Next i
                 For i As Integer = 0 To CheckBouquetData.Tables.Count - 1
                     If CheckBouquetData.Tables(i).TableName = "" Then
-                        GetBouquetCheckData.DataSource = CheckBouquetData.Tables(i)
+                        BouquetCheckBindData.DataSource = CheckBouquetData.Tables(i)
                     End If
                 Next i
                 If My.Settings.channelfilter = True Then
@@ -146,15 +146,15 @@ Partial Public Class FormProgress
                         End If
                     Next
 
-                    GetBouquetCheckData.RemoveFilter()
-                    GetBouquetCheckData.Filter = "(" & HexTypeFilter & "'"
+                    BouquetCheckBindData.RemoveFilter()
+                    BouquetCheckBindData.Filter = "(" & HexTypeFilter & "'"
 
-                    GetCheckData.RemoveFilter()
-                    GetCheckData.Filter = TypeFilter
+                    CheckBindData.RemoveFilter()
+                    CheckBindData.Filter = TypeFilter
                 Else
-                    GetBouquetCheckData.RemoveFilter()
-                    GetCheckData.RemoveFilter()
-                    GetCheckData.Filter = ""
+                    BouquetCheckBindData.RemoveFilter()
+                    CheckBindData.RemoveFilter()
+                    CheckBindData.Filter = ""
                 End If
                 LanguageString = Language.GetString("U_TB_Log_ExportPicons")
                 LanguageString = LanguageString.Replace("$AnzahlSender", type)
@@ -162,38 +162,38 @@ Partial Public Class FormProgress
                 My.Forms.FormLog.TB_Log.Text &= LanguageString & " " + by & "- " & Language.GetString("Iūɠͣѭ") & ""
                 My.Forms.FormLog.TB_Log.Text &= Environment.NewLine
                 P_Status.Value = 0
-                P_Status.Maximum = GetBouquetCheckData.Count
+                P_Status.Maximum = BouquetCheckBindData.Count
                 Dim was() As String = My.Settings.lastservicefile.Split("\")
                 Dim folderse As String = was(was.Length - 2)
-                For counter As Integer = 0 To GetBouquetCheckData.Count - 1
-                    ID = ParseHexString(GetBouquetCheckData.Item(counter).Item(3))
+                For counter As Integer = 0 To BouquetCheckBindData.Count - 1
+                    ID = ParseHexString(BouquetCheckBindData.Item(counter).Item(3))
                     PiconFiles += 1
                     LanguageString = Language.GetString("U_TB_Log_ExportPicons")
                     LanguageString = LanguageString.Replace("$AnzahlSender", type)
-                    Me.Text = LanguageString & " " + by & "- " + CStr(Math.Round((counter / GetBouquetCheckData.Count * 100), 0)) + "%"
+                    Me.Text = LanguageString & " " + by & "- " + CStr(Math.Round((counter / BouquetCheckBindData.Count * 100), 0)) + "%"
                     Select Case by
                         Case "Servicename"
-                            GetCheckData.RemoveFilter()
-                            GetCheckData.Filter = "" & GetBouquetCheckData.Item(counter).Item(4) & "" & GetBouquetCheckData.Item(counter).Item(5) & "" & GetBouquetCheckData.Item(counter).Item(6) & "" & ID & "&"
+                            CheckBindData.RemoveFilter()
+                            CheckBindData.Filter = "" & BouquetCheckBindData.Item(counter).Item(4) & "" & BouquetCheckBindData.Item(counter).Item(5) & "" & BouquetCheckBindData.Item(counter).Item(6) & "" & ID & "&"
 
                             Dim piconname As String = String.Empty
                             Dim piconrg As String = String.Empty
-                            If GetCheckData.Count > 0 Then
-                                If GetBouquetCheckData.Item(counter).Item(8) = "" Then
-                                    piconname = GetCheckData.Item(0).Item(0)
+                            If CheckBindData.Count > 0 Then
+                                If BouquetCheckBindData.Item(counter).Item(8) = "" Then
+                                    piconname = CheckBindData.Item(0).Item(0)
                                 Else
-                                    piconname = GetBouquetCheckData.Item(counter).Item(8)
+                                    piconname = BouquetCheckBindData.Item(counter).Item(8)
                                 End If
                                 piconrg = My.Settings.piconpath & "]" & type & "]" & by & "]" & Regex.Replace(piconname, "[\\\:\*\?""<>\|]", My.Settings.replacechar) & ".png"
 
                             Else
-                                GetCheckData.RemoveFilter()
-                                GetCheckData.Filter = "" & GetBouquetCheckData.Item(counter).Item(4) & "" & GetBouquetCheckData.Item(counter).Item(5) & "" & GetBouquetCheckData.Item(counter).Item(6) & "&"
-                                If GetCheckData.Count > 0 Then
-                                    If GetBouquetCheckData.Item(counter).Item(8) = "" Then
-                                        piconname = GetCheckData.Item(0).Item(0)
+                                CheckBindData.RemoveFilter()
+                                CheckBindData.Filter = "" & BouquetCheckBindData.Item(counter).Item(4) & "" & BouquetCheckBindData.Item(counter).Item(5) & "" & BouquetCheckBindData.Item(counter).Item(6) & "&"
+                                If CheckBindData.Count > 0 Then
+                                    If BouquetCheckBindData.Item(counter).Item(8) = "" Then
+                                        piconname = CheckBindData.Item(0).Item(0)
                                     Else
-                                        piconname = GetBouquetCheckData.Item(counter).Item(8)
+                                        piconname = BouquetCheckBindData.Item(counter).Item(8)
                                     End If
                                     piconrg = My.Settings.piconpath & "]" & type & "]" & by & "]" & Regex.Replace(piconname, "[\\\:\*\?""<>\|]", My.Settings.replacechar) & ".png"
 
@@ -219,22 +219,22 @@ Partial Public Class FormProgress
                                 fehler += 1
                             End If
                         Case "SNR_NS_ON_ES_TS"
-                            GetCheckData.RemoveFilter()
-                            GetCheckData.Filter = "" & GetBouquetCheckData.Item(counter).Item(4) & "" & GetBouquetCheckData.Item(counter).Item(5) & "" & GetBouquetCheckData.Item(counter).Item(6) & "" & ID & "&"
+                            CheckBindData.RemoveFilter()
+                            CheckBindData.Filter = "" & BouquetCheckBindData.Item(counter).Item(4) & "" & BouquetCheckBindData.Item(counter).Item(5) & "" & BouquetCheckBindData.Item(counter).Item(6) & "" & ID & "&"
                             Dim piconname As String = String.Empty
                             Dim piconsrg As String = String.Empty
                             Dim piconrg As String = String.Empty
-                            If GetCheckData.Count > 0 Then
-                                piconname = GetCheckData.Item(0).Item(0)
-                                Dim serviceList() As String = (GetCheckData.Item(0).Item(5) & ";" & GetCheckData.Item(0).Item(1) & ";" & GetCheckData.Item(0).Item(3) & ";" & GetCheckData.Item(0).Item(4) & ";" & ToHexString(GetCheckData.Item(0).Item(2))).Split(";")
+                            If CheckBindData.Count > 0 Then
+                                piconname = CheckBindData.Item(0).Item(0)
+                                Dim serviceList() As String = (CheckBindData.Item(0).Item(5) & ";" & CheckBindData.Item(0).Item(1) & ";" & CheckBindData.Item(0).Item(3) & ";" & CheckBindData.Item(0).Item(4) & ";" & ToHexString(CheckBindData.Item(0).Item(2))).Split(";")
                                 piconsrg = My.Forms.FormMain.BuildReferenceKey(serviceList)
                                 piconrg = My.Settings.piconpath & "]" & type & "]" & by & "]" & piconsrg & ".png"
                             Else
-                                GetCheckData.RemoveFilter()
-                                GetCheckData.Filter = "" & GetBouquetCheckData.Item(counter).Item(4) & "" & GetBouquetCheckData.Item(counter).Item(5) & "" & GetBouquetCheckData.Item(counter).Item(6) & "&"
-                                If GetCheckData.Count > 0 Then
-                                    piconname = GetCheckData.Item(0).Item(0)
-                                    Dim serviceList() As String = (GetCheckData.Item(0).Item(5) & ";" & GetCheckData.Item(0).Item(1) & ";" & GetCheckData.Item(0).Item(3) & ";" & GetCheckData.Item(0).Item(4) & ";" & ToHexString(GetCheckData.Item(0).Item(2))).Split(";")
+                                CheckBindData.RemoveFilter()
+                                CheckBindData.Filter = "" & BouquetCheckBindData.Item(counter).Item(4) & "" & BouquetCheckBindData.Item(counter).Item(5) & "" & BouquetCheckBindData.Item(counter).Item(6) & "&"
+                                If CheckBindData.Count > 0 Then
+                                    piconname = CheckBindData.Item(0).Item(0)
+                                    Dim serviceList() As String = (CheckBindData.Item(0).Item(5) & ";" & CheckBindData.Item(0).Item(1) & ";" & CheckBindData.Item(0).Item(3) & ";" & CheckBindData.Item(0).Item(4) & ";" & ToHexString(CheckBindData.Item(0).Item(2))).Split(";")
                                     piconsrg = My.Forms.FormMain.BuildReferenceKey(serviceList)
                                     piconrg = My.Settings.piconpath & "]" & type & "]" & by & "]" & piconsrg & ".png"
                                 End If

@@ -13,7 +13,7 @@ Partial Public Class FormProgress
                 Dim count As Integer
                 For count = 0 To CheckData.Tables.Count - 1
                     If CheckData.Tables(count).TableName = "" Then
-                        GetCheckData.DataSource = CheckData.Tables(count)
+                        CheckBindData.DataSource = CheckData.Tables(count)
                     End If
                 Next
                 LanguageString = Language.GetString("Copy_Picon")
@@ -42,8 +42,8 @@ Partial Public Class FormProgress
                         task = task.Replace(reply2, "")
                         LB_Details.Text = Language.GetString("Copytask") & "!" & task
                         LB_Status.Text = _processedCount + 1 & "/" & P_Status.Maximum
-                        GetCheckData.Filter = "0 LIKE '%" & BackFilename & "%'"
-                        Select Case GetCheckData.Count
+                        CheckBindData.Filter = "0 LIKE '%" & BackFilename & "%'"
+                        Select Case CheckBindData.Count
                             Case 0
                                 If System.IO.Directory.Exists(System.IO.Path.GetDirectoryName(Comfirmpath & task)) Then
                                 Else
@@ -72,8 +72,8 @@ Partial Public Class FormProgress
                         LB_Status.Text = _processedCount + 1 & "/" & P_Status.Maximum
                         Select Case BackFilename2.Length
                             Case "10"
-                                GetCheckData.Filter = "" & ParseHexString(BackFilename2(3)) & "" & ParseHexString(BackFilename2(4)) & "" & ParseHexString(BackFilename2(5)) & "" & ParseHexString(BackFilename2(6)) & "" & ParseHexString(BackFilename2(2)) & "&"
-                                Select Case GetCheckData.Count
+                                CheckBindData.Filter = "" & ParseHexString(BackFilename2(3)) & "" & ParseHexString(BackFilename2(4)) & "" & ParseHexString(BackFilename2(5)) & "" & ParseHexString(BackFilename2(6)) & "" & ParseHexString(BackFilename2(2)) & "&"
+                                Select Case CheckBindData.Count
                                     Case 0
                                         If System.IO.Directory.Exists(System.IO.Path.GetDirectoryName(Comfirmpath & task)) Then
                                         Else
@@ -114,12 +114,12 @@ Partial Public Class FormProgress
                 Dim count As Integer
                 For count = 0 To CheckData.Tables.Count - 1
                     If CheckData.Tables(count).TableName = "" Then
-                        GetCheckData.DataSource = CheckData.Tables(count)
+                        CheckBindData.DataSource = CheckData.Tables(count)
                     End If
                 Next
                 For count = 0 To CheckBouquetData.Tables.Count - 1
                     If CheckBouquetData.Tables(count).TableName = "" Then
-                        GetBouquetCheckData.DataSource = CheckBouquetData.Tables(count)
+                        BouquetCheckBindData.DataSource = CheckBouquetData.Tables(count)
                     End If
                 Next
                 LanguageString = Language.GetString("Copy_Picon")
@@ -146,13 +146,13 @@ Partial Public Class FormProgress
                         task = task.Replace(reply, "")
                         LB_Details.Text = Language.GetString("Copytask") & "!" & task
                         LB_Status.Text = _processedCount + 1 & "/" & P_Status.Maximum
-                        GetBouquetCheckData.Filter = "" & BackFilename & "&"
-                        Select Case GetBouquetCheckData.Count
+                        BouquetCheckBindData.Filter = "" & BackFilename & "&"
+                        Select Case BouquetCheckBindData.Count
                             Case 0
-                                GetCheckData.Filter = "0 LIKE '%" & BackFilename & "%'"
-                                If GetCheckData.Count > 0 Then
-                                    GetBouquetCheckData.Filter = "" & GetCheckData.Item(0).item(1) & "" & GetCheckData.Item(0).item(3) & "" & GetCheckData.Item(0).item(4) & "&"
-                                    If GetBouquetCheckData.Count = 0 Then
+                                CheckBindData.Filter = "0 LIKE '%" & BackFilename & "%'"
+                                If CheckBindData.Count > 0 Then
+                                    BouquetCheckBindData.Filter = "" & CheckBindData.Item(0).item(1) & "" & CheckBindData.Item(0).item(3) & "" & CheckBindData.Item(0).item(4) & "&"
+                                    If BouquetCheckBindData.Count = 0 Then
                                         If System.IO.Directory.Exists(System.IO.Path.GetDirectoryName(reply2 & task)) Then
                                         Else
                                             System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(reply2 & task))
@@ -198,8 +198,8 @@ Partial Public Class FormProgress
                         LB_Status.Text = _processedCount + 1 & "/" & P_Status.Maximum
                         Select Case BackFilename2.Length
                             Case "10"
-                                GetBouquetCheckData.Filter = "" & ParseHexString(BackFilename2(3)) & "" & ParseHexString(BackFilename2(4)) & "" & ParseHexString(BackFilename2(5)) & "" & ParseHexString(BackFilename2(6)) & "" & BackFilename2(2) & "&"
-                                Select Case GetBouquetCheckData.Count
+                                BouquetCheckBindData.Filter = "" & ParseHexString(BackFilename2(3)) & "" & ParseHexString(BackFilename2(4)) & "" & ParseHexString(BackFilename2(5)) & "" & ParseHexString(BackFilename2(6)) & "" & BackFilename2(2) & "&"
+                                Select Case BouquetCheckBindData.Count
                                     Case 0
                                         If System.IO.Directory.Exists(System.IO.Path.GetDirectoryName(reply2 & task)) Then
                                         Else

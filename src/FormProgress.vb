@@ -83,9 +83,9 @@ Partial Public Class FormProgress
 #Region " - Check Stuff - "
     ' Declare Variable für Check Data
     Dim CheckData As New DataSet
-    Dim GetCheckData As New BindingSource
+    Dim CheckBindData As New BindingSource
     Dim CheckBouquetData As New DataSet
-    Dim GetBouquetCheckData As New BindingSource
+    Dim BouquetCheckBindData As New BindingSource
 #End Region
     '####################################################################################################################################################
 #Region " - Symlink Data - "
@@ -125,8 +125,8 @@ Partial Public Class FormProgress
 
     ' Backup Dummy Declare
     Dim i As Integer
-    Dim finfo As IO.FileInfo
-    Dim newfinfo As IO.FileInfo
+    Dim SourceFileInfo As IO.FileInfo
+    Dim TargetFileInfo As IO.FileInfo
 
     ' Tuxbox Declare
     Dim PiconFiles, ID As String
