@@ -4,21 +4,21 @@ Imports System.Text.RegularExpressions
 Partial Public Class FormProgress
     Inherits System.Windows.Forms.Form
 
-    Sub CopyPiconFile(ByVal BouquetFile As String, ByVal ServiceFile As String)
+    Sub CopyPiconFile(ByVal LinkFile As String, ByVal TargetFile As String)
         Try
-            Dim BouquetFileName As String = My.Settings.piconpath & Regex.Replace(BouquetFile, StringDecoder.agl("CVn?"), My.Settings.replacechar)
-            Dim ServiceFileName As String = My.Settings.piconpath & Regex.Replace(ServiceFile, StringDecoder.agl("CVn?"), My.Settings.replacechar)
-            If Not System.IO.Directory.Exists(System.IO.Path.GetDirectoryName(BouquetFileName)) Then
-                System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(BouquetFileName))
+            Dim LinkFileName As String = My.Settings.piconpath & Regex.Replace(LinkFile, StringDecoder.agl("CVn?"), My.Settings.replacechar)
+            Dim TargetFileName As String = My.Settings.piconpath & Regex.Replace(TargetFile, StringDecoder.agl("CVn?"), My.Settings.replacechar)
+            If Not System.IO.Directory.Exists(System.IO.Path.GetDirectoryName(LinkFileName)) Then
+                System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(LinkFileName))
             End If
-            If (System.IO.File.Exists(BouquetFileName)) Then
-                System.IO.File.Delete(BouquetFileName)
+            If (System.IO.File.Exists(LinkFileName)) Then
+                System.IO.File.Delete(LinkFileName)
             End If
-            If (System.IO.File.Exists(ServiceFileName)) Then
+            If (System.IO.File.Exists(TargetFileName)) Then
                 If My.Settings.winsymlinks = True Then
-                    CreateSymbolicLinkA(BouquetFileName, ServiceFileName, 0)
+                    CreateSymbolicLinkA(LinkFileName, TargetFileName, 0)
                 Else
-                    System.IO.File.Copy(ServiceFileName, BouquetFileName, True)
+                    System.IO.File.Copy(TargetFileName, LinkFileName, True)
 
                 End If
             End If

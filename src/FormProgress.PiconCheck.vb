@@ -3,11 +3,11 @@ Imports System.Text.RegularExpressions
 Partial Public Class FormProgress
     Inherits Form
 
-    Public Sub CheckPicons(ByVal Data As String, ByVal Type As String)
+    Public Sub CheckPicons(ByVal Style As String, ByVal Type As String)
         Try
-            Dim Log_Counter As Integer = 0
+            Dim MissingCount As Integer = 0
             Picon = 0
-            Dim actFile As Integer = 0
+            Dim LinkCount As Integer = 0
             Select Case My.Settings.showtype
                 Case StringDecoder.agl("")
                     For TablePointer As Integer = 0 To CheckData.Tables.Count - 1
@@ -41,7 +41,7 @@ Partial Public Class FormProgress
                         CheckBindData.Filter = StringDecoder.agl("")
                     End If
                     LanguageString = Language.GetString(StringDecoder.agl(""))
-                    LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Data)
+                    LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Style)
                     FormLog.TB_Log.Text = FormLog.TB_Log.Text + StringDecoder.agl("")
                     FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString & StringDecoder.agl("""ĩ") & Type & StringDecoder.agl("*ďȋ")
                     FormLog.TB_Log.Text = FormLog.TB_Log.Text + StringDecoder.agl("")
@@ -51,12 +51,12 @@ Partial Public Class FormProgress
 
                     For Service As Integer = 0 To CheckBindData.Count - 1
                         LanguageString = Language.GetString(StringDecoder.agl(""))
-                        LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Data)
+                        LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Style)
                         Me.Text = LanguageString & StringDecoder.agl("""ĩ") & Type & StringDecoder.agl("-ģȯ̡") & Math.Round(((Service / CheckBindData.Count) * 100), 0) & StringDecoder.agl("$")
 
                         If Type = StringDecoder.agl("JŢɯͤ") Then
                             Dim ServiceName As String = CStr(CallByName(CheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
-                            Dim PiconPath As String = My.Settings.piconpath & StringDecoder.agl("]") & Data & StringDecoder.agl("]") & Type & StringDecoder.agl("]") & Regex.Replace(ServiceName, StringDecoder.agl(""), My.Settings.replacechar) & StringDecoder.agl("*ųɬͦ")
+                            Dim PiconPath As String = My.Settings.piconpath & StringDecoder.agl("]") & Style & StringDecoder.agl("]") & Type & StringDecoder.agl("]") & Regex.Replace(ServiceName, StringDecoder.agl(""), My.Settings.replacechar) & StringDecoder.agl("*ųɬͦ")
 
                             LB_Details.Text = CStr(Language.GetString(StringDecoder.agl("")) & StringDecoder.agl("!") & CallByName(CheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
                             LB_Status.Text = Service + 1 & StringDecoder.agl("#ĭȡ") & P_Status.Maximum
@@ -65,21 +65,21 @@ Partial Public Class FormProgress
                                 Dim FileData As IO.FileInfo = New IO.FileInfo(PiconPath)
                                 If FileData.Length > 0 Then
                                     SymlinkBindData.RemoveFilter()
-                                    SymlinkBindData.Filter = StringDecoder.agl("rżɴͦпԦ") & Type & StringDecoder.agl("*ĬɊ̈́эԨٴݲࡼ२੦ିద") & Data & StringDecoder.agl("") & PiconPath.Replace(My.Settings.piconpath, StringDecoder.agl("")).Replace(StringDecoder.agl("&"), StringDecoder.agl("%Ħ")) & StringDecoder.agl("&")
+                                    SymlinkBindData.Filter = StringDecoder.agl("rżɴͦпԦ") & Type & StringDecoder.agl("*ĬɊ̈́эԨٴݲࡼ२੦ିద") & Style & StringDecoder.agl("") & PiconPath.Replace(My.Settings.piconpath, StringDecoder.agl("")).Replace(StringDecoder.agl("&"), StringDecoder.agl("%Ħ")) & StringDecoder.agl("&")
                                     If SymlinkBindData.Count = 1 Then
-                                        actFile += 1
+                                        LinkCount += 1
                                     Else
                                         Picon += 1
                                     End If
                                 Else
-                                    actFile += 1
+                                    LinkCount += 1
                                 End If
                             Else
                                 LanguageString = Language.GetString(StringDecoder.agl(""))
-                                LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Data)
+                                LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Style)
                                 LanguageString = LanguageString.Replace(StringDecoder.agl("'ŏ"), ServiceName)
                                 FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString + StringDecoder.agl("")
-                                Log_Counter = Log_Counter + 1
+                                MissingCount = MissingCount + 1
                             End If
                         ElseIf Type = StringDecoder.agl("") Then
                             Dim ServiceName As String = CStr(CallByName(CheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
@@ -90,7 +90,7 @@ Partial Public Class FormProgress
                                 CallByName(CheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl(";") &
                                 ToHexString(CLng(CallByName(CheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 2))),
                                 StringDecoder.agl("VŴɯͫѵ"), CallType.Get, StringDecoder.agl(";")), String()))
-                            Dim PiconPath As String = My.Settings.piconpath & StringDecoder.agl("]") & Data & StringDecoder.agl("]") & Type & StringDecoder.agl("]") & PiconName & StringDecoder.agl("*ųɬͦ")
+                            Dim PiconPath As String = My.Settings.piconpath & StringDecoder.agl("]") & Style & StringDecoder.agl("]") & Type & StringDecoder.agl("]") & PiconName & StringDecoder.agl("*ųɬͦ")
                             LB_Details.Text = Language.GetString(StringDecoder.agl("")) & StringDecoder.agl("!") & PiconName
                             LB_Status.Text = Service + 1 & StringDecoder.agl("#ĭȡ") & P_Status.Maximum
 
@@ -98,22 +98,22 @@ Partial Public Class FormProgress
                                 Dim FileData As IO.FileInfo = New IO.FileInfo(PiconPath)
                                 If FileData.Length > 0 Then
                                     SymlinkBindData.RemoveFilter()
-                                    SymlinkBindData.Filter = StringDecoder.agl("rżɴͦпԦ") & Type & StringDecoder.agl("*ĬɊ̈́эԨٴݲࡼ२੦ିద") & Data & StringDecoder.agl("") & PiconPath.Replace(My.Settings.piconpath, StringDecoder.agl("")) & StringDecoder.agl("&")
+                                    SymlinkBindData.Filter = StringDecoder.agl("rżɴͦпԦ") & Type & StringDecoder.agl("*ĬɊ̈́эԨٴݲࡼ२੦ିద") & Style & StringDecoder.agl("") & PiconPath.Replace(My.Settings.piconpath, StringDecoder.agl("")) & StringDecoder.agl("&")
                                     If SymlinkBindData.Count = 1 Then
-                                        actFile += 1
+                                        LinkCount += 1
                                     Else
                                         Picon += 1
                                     End If
                                 Else
-                                    actFile += 1
+                                    LinkCount += 1
                                 End If
                             Else
                                 LanguageString = Language.GetString(StringDecoder.agl(""))
-                                LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Data)
+                                LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Style)
                                 LanguageString = LanguageString.Replace(StringDecoder.agl("'œ"), PiconName)
                                 LanguageString = LanguageString.Replace(StringDecoder.agl("'ŏ"), ServiceName)
                                 FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString + StringDecoder.agl("")
-                                Log_Counter = Log_Counter + 1
+                                MissingCount = MissingCount + 1
                             End If
                         End If
                         P_Status.PerformStep()
@@ -170,7 +170,7 @@ Partial Public Class FormProgress
                     End If
 
                     LanguageString = Language.GetString(StringDecoder.agl(""))
-                    LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Data)
+                    LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Style)
                     FormLog.TB_Log.Text = FormLog.TB_Log.Text + StringDecoder.agl("")
                     FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString & StringDecoder.agl("""ĩ") & Type & StringDecoder.agl("*ďȋ")
                     FormLog.TB_Log.Text = FormLog.TB_Log.Text + StringDecoder.agl("")
@@ -180,131 +180,131 @@ Partial Public Class FormProgress
                     For Service As Integer = 0 To BouquetCheckBindData.Count - 1
                         Me.ID = CStr(ParseHexString(CStr(CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 3))))
                         LanguageString = Language.GetString(StringDecoder.agl(""))
-                        LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Data)
+                        LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Style)
                         Me.Text = LanguageString & StringDecoder.agl("""ĩ") & Type & StringDecoder.agl("-ģȯ̡") & Math.Round(((Service / BouquetCheckBindData.Count) * 100), 0) & StringDecoder.agl("$")
                         If Type = StringDecoder.agl("JŢɯͤ") Then
-                            Dim EventName As String = String.Empty
+                            Dim ServiceName As String = String.Empty
                             Dim PiconPath As String = String.Empty
                             CheckBindData.RemoveFilter()
                             CheckBindData.Filter = CStr(StringDecoder.agl("") & CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl("") & CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 5) & StringDecoder.agl("") & CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 6) & StringDecoder.agl("") & ID & StringDecoder.agl("&"))
                             If CheckBindData.Count > 0 Then
                                 If CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8) <> StringDecoder.agl("") Then
-                                    EventName = CStr(CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8))
+                                    ServiceName = CStr(CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8))
                                 Else
-                                    EventName = CStr(CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
+                                    ServiceName = CStr(CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
                                 End If
-                                PiconPath = My.Settings.piconpath & StringDecoder.agl("]") & Data & StringDecoder.agl("]") & Type & StringDecoder.agl("]") & Regex.Replace(EventName, StringDecoder.agl(""), My.Settings.replacechar) & StringDecoder.agl("*ųɬͦ")
+                                PiconPath = My.Settings.piconpath & StringDecoder.agl("]") & Style & StringDecoder.agl("]") & Type & StringDecoder.agl("]") & Regex.Replace(ServiceName, StringDecoder.agl(""), My.Settings.replacechar) & StringDecoder.agl("*ųɬͦ")
                             Else
                                 CheckBindData.RemoveFilter()
                                 CheckBindData.Filter = CStr(StringDecoder.agl("") & CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl("") & CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 5) & StringDecoder.agl("") & CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 6) & StringDecoder.agl("&"))
                                 If CheckBindData.Count > 0 Then
-                                    EventName = CStr(CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
-                                    PiconPath = My.Settings.piconpath & StringDecoder.agl("]") & Data & StringDecoder.agl("]") & Type & StringDecoder.agl("]") & Regex.Replace(EventName, StringDecoder.agl(""), My.Settings.replacechar) & StringDecoder.agl("*ųɬͦ")
+                                    ServiceName = CStr(CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
+                                    PiconPath = My.Settings.piconpath & StringDecoder.agl("]") & Style & StringDecoder.agl("]") & Type & StringDecoder.agl("]") & Regex.Replace(ServiceName, StringDecoder.agl(""), My.Settings.replacechar) & StringDecoder.agl("*ųɬͦ")
                                 End If
                             End If
-                            LB_Details.Text = Language.GetString(StringDecoder.agl("")) & StringDecoder.agl("!") & EventName
+                            LB_Details.Text = Language.GetString(StringDecoder.agl("")) & StringDecoder.agl("!") & ServiceName
                             LB_Status.Text = Service + 1 & StringDecoder.agl("#ĭȡ") & P_Status.Maximum
 
                             If IO.File.Exists(PiconPath) = True Then
                                 Dim FileData As IO.FileInfo = New IO.FileInfo(PiconPath)
                                 If FileData.Length > 0 Then
                                     SymlinkBindData.RemoveFilter()
-                                    SymlinkBindData.Filter = StringDecoder.agl("rżɴͦпԦ") & Type & StringDecoder.agl("*ĬɊ̈́эԨٴݲࡼ२੦ିద") & Data & StringDecoder.agl("") & PiconPath.Replace(My.Settings.piconpath, StringDecoder.agl("")).Replace(StringDecoder.agl("&"), StringDecoder.agl("%Ħ")) & StringDecoder.agl("&")
+                                    SymlinkBindData.Filter = StringDecoder.agl("rżɴͦпԦ") & Type & StringDecoder.agl("*ĬɊ̈́эԨٴݲࡼ२੦ିద") & Style & StringDecoder.agl("") & PiconPath.Replace(My.Settings.piconpath, StringDecoder.agl("")).Replace(StringDecoder.agl("&"), StringDecoder.agl("%Ħ")) & StringDecoder.agl("&")
                                     If SymlinkBindData.Count = 1 Then
-                                        actFile += 1
+                                        LinkCount += 1
                                     Else
                                         Picon += 1
                                     End If
                                 Else
-                                    actFile += 1
+                                    LinkCount += 1
                                 End If
                             Else
                                 LanguageString = Language.GetString(StringDecoder.agl(""))
-                                LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Data)
-                                LanguageString = LanguageString.Replace(StringDecoder.agl("'ŏ"), EventName)
+                                LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Style)
+                                LanguageString = LanguageString.Replace(StringDecoder.agl("'ŏ"), ServiceName)
                                 FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString + StringDecoder.agl("")
-                                Log_Counter = Log_Counter + 1
+                                MissingCount = MissingCount + 1
                             End If
                         ElseIf Type = StringDecoder.agl("") Then
-                            Dim EventName As String = String.Empty
+                            Dim ServiceName As String = String.Empty
                             Dim PiconPath As String = String.Empty
-                            Dim Picondata As String = String.Empty
+                            Dim PiconName As String = String.Empty
 
                             CheckBindData.RemoveFilter()
                             CheckBindData.Filter = CStr(StringDecoder.agl("") & CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl("") & CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 5) & StringDecoder.agl("") & CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 6) & StringDecoder.agl("") & ID & StringDecoder.agl("&"))
                             If CheckBindData.Count > 0 Then
                                 If CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8) <> StringDecoder.agl("") Then
-                                    EventName = CStr(CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8))
+                                    ServiceName = CStr(CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8))
                                 Else
-                                    EventName = CStr(CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
+                                    ServiceName = CStr(CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
                                 End If
-                                Picondata = FormMain.BuildReferenceKey(DirectCast(CallByName(
+                                PiconName = FormMain.BuildReferenceKey(DirectCast(CallByName(
                                     CStr(ParseHexString(CStr(CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 3)))) & StringDecoder.agl(";") &
                                     CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 1) & StringDecoder.agl(";") &
                                     CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 3) & StringDecoder.agl(";") &
                                     CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl(";") &
                                     ToHexString(CLng(CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 2))),
                                     StringDecoder.agl("VŴɯͫѵ"), CallType.Get, StringDecoder.agl(";")), String()))
-                                PiconPath = My.Settings.piconpath & StringDecoder.agl("]") & Data & StringDecoder.agl("]") & Type & StringDecoder.agl("]") & Picondata & StringDecoder.agl("*ųɬͦ")
+                                PiconPath = My.Settings.piconpath & StringDecoder.agl("]") & Style & StringDecoder.agl("]") & Type & StringDecoder.agl("]") & PiconName & StringDecoder.agl("*ųɬͦ")
                             Else
                                 CheckBindData.RemoveFilter()
                                 CheckBindData.Filter = CStr(StringDecoder.agl("") & CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl("") & CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 5) & StringDecoder.agl("") & CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 6) & StringDecoder.agl("&"))
                                 If CheckBindData.Count > 0 Then
                                     If CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8) <> StringDecoder.agl("") Then
-                                        EventName = CStr(CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8))
+                                        ServiceName = CStr(CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 8))
                                     Else
-                                        EventName = CStr(CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
+                                        ServiceName = CStr(CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
                                     End If
-                                    Picondata = FormMain.BuildReferenceKey(DirectCast(CallByName(
+                                    PiconName = FormMain.BuildReferenceKey(DirectCast(CallByName(
                                         CStr(ParseHexString(CStr(CallByName(BouquetCheckBindData(Service), StringDecoder.agl("qŭɶ"), CallType.Get, 3)))) & StringDecoder.agl(";") &
                                         CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 1) & StringDecoder.agl(";") &
                                         CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 3) & StringDecoder.agl(";") &
                                         CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 4) & StringDecoder.agl(";") &
                                         ToHexString(CLng(CallByName(CheckBindData(0), StringDecoder.agl("qŭɶ"), CallType.Get, 2))),
                                         StringDecoder.agl("VŴɯͫѵ"), CallType.Get, StringDecoder.agl(";")), String()))
-                                    PiconPath = My.Settings.piconpath & StringDecoder.agl("]") & Data & StringDecoder.agl("]") & Type & StringDecoder.agl("]") & Picondata & StringDecoder.agl("*ųɬͦ")
+                                    PiconPath = My.Settings.piconpath & StringDecoder.agl("]") & Style & StringDecoder.agl("]") & Type & StringDecoder.agl("]") & PiconName & StringDecoder.agl("*ųɬͦ")
                                 End If
                             End If
-                            LB_Details.Text = Language.GetString(StringDecoder.agl("")) & StringDecoder.agl("!") & Picondata
+                            LB_Details.Text = Language.GetString(StringDecoder.agl("")) & StringDecoder.agl("!") & PiconName
                             LB_Status.Text = Service + 1 & StringDecoder.agl("#ĭȡ") & P_Status.Maximum
 
                             If IO.File.Exists(PiconPath) = True Then
                                 Dim FileData As IO.FileInfo = New IO.FileInfo(PiconPath)
                                 If FileData.Length > 0 Then
                                     SymlinkBindData.RemoveFilter()
-                                    SymlinkBindData.Filter = StringDecoder.agl("rżɴͦпԦ") & Type & StringDecoder.agl("*ĬɊ̈́эԨٴݲࡼ२੦ିద") & Data & StringDecoder.agl("") & PiconPath.Replace(My.Settings.piconpath, StringDecoder.agl("")) & StringDecoder.agl("&")
+                                    SymlinkBindData.Filter = StringDecoder.agl("rżɴͦпԦ") & Type & StringDecoder.agl("*ĬɊ̈́эԨٴݲࡼ२੦ିద") & Style & StringDecoder.agl("") & PiconPath.Replace(My.Settings.piconpath, StringDecoder.agl("")) & StringDecoder.agl("&")
                                     If SymlinkBindData.Count = 1 Then
-                                        actFile += 1
+                                        LinkCount += 1
                                     Else
                                         Picon += 1
                                     End If
                                 Else
-                                    actFile += 1
+                                    LinkCount += 1
                                 End If
                             Else
                                 LanguageString = Language.GetString(StringDecoder.agl(""))
-                                LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Data)
-                                LanguageString = LanguageString.Replace(StringDecoder.agl("'œ"), Picondata)
-                                LanguageString = LanguageString.Replace(StringDecoder.agl("'ŏ"), EventName)
+                                LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), Style)
+                                LanguageString = LanguageString.Replace(StringDecoder.agl("'œ"), PiconName)
+                                LanguageString = LanguageString.Replace(StringDecoder.agl("'ŏ"), ServiceName)
                                 FormLog.TB_Log.Text = FormLog.TB_Log.Text + LanguageString + StringDecoder.agl("")
-                                Log_Counter = Log_Counter + 1
+                                MissingCount = MissingCount + 1
                             End If
                         End If
                         P_Status.PerformStep()
                         Application.DoEvents()
                     Next
             End Select
-            If Log_Counter > 0 Then
+            If MissingCount > 0 Then
                 FormLog.TB_Log.Text = FormLog.TB_Log.Text + StringDecoder.agl("")
                 LanguageString = Language.GetString(StringDecoder.agl(""))
-                LanguageString = LanguageString.Replace(StringDecoder.agl("'ń"), CStr(Log_Counter))
+                LanguageString = LanguageString.Replace(StringDecoder.agl("'ń"), CStr(MissingCount))
                 FormLog.TB_Log.Text = FormLog.TB_Log.Text + LanguageString + StringDecoder.agl("")
                 FormLog.TB_Log.Text = FormLog.TB_Log.Text + StringDecoder.agl("")
             Else
-                If actFile > 0 Then
+                If LinkCount > 0 Then
                     LanguageString = Language.GetString(StringDecoder.agl(""))
                     LanguageString = LanguageString.Replace(StringDecoder.agl("'ő"), CStr(Picon))
-                    LanguageString = LanguageString.Replace(StringDecoder.agl("'Œ"), CStr(actFile))
+                    LanguageString = LanguageString.Replace(StringDecoder.agl("'Œ"), CStr(LinkCount))
                     FormLog.TB_Log.Text = FormLog.TB_Log.Text + LanguageString + StringDecoder.agl("")
                     FormLog.TB_Log.Text = FormLog.TB_Log.Text + StringDecoder.agl("")
                 Else

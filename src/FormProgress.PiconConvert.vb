@@ -6,7 +6,7 @@ Partial Public Class FormProgress
 
     Public Sub GeneratePicons()
         Try
-            Dim count As Integer = 0
+            Dim FailedCount As Integer = 0
             PiconCount = 0
 
             LanguageString = Language.GetString("ApplyTitle")
@@ -19,52 +19,52 @@ Partial Public Class FormProgress
             P_Status.Maximum = My.Forms.FormConvert.FileList.Count
 
             For index As Integer = 0 To My.Forms.FormConvert.FileList.Count - 1
-                Dim newfile, filedir As String
-                filedir = IO.Path.GetDirectoryName(My.Forms.FormConvert.FileList.Item(index))
-                newfile = filedir & "\" & System.Text.RegularExpressions.Regex.Replace(IO.Path.GetFileName(My.Forms.FormConvert.FileList.Item(index)), "", My.Settings.replacechar)
+                Dim SourceFile, SourceFolder As String
+                SourceFolder = IO.Path.GetDirectoryName(My.Forms.FormConvert.FileList.Item(index))
+                SourceFile = SourceFolder & "\" & System.Text.RegularExpressions.Regex.Replace(IO.Path.GetFileName(My.Forms.FormConvert.FileList.Item(index)), "", My.Settings.replacechar)
 
 
                 LanguageString = Language.GetString("ApplyTitleStatus")
                 LanguageString = LanguageString.Replace("XXX", My.Forms.FormConvert.Style)
                 Me.Text = LanguageString & ": " & My.Forms.FormConvert.Type & "..." & Math.Round(index / My.Forms.FormConvert.FileList.Count * 100, 0) & "%"
 
-                LB_Details.Text = Language.GetString("File") & ": " & IO.Path.GetFileName(newfile)
+                LB_Details.Text = Language.GetString("File") & ": " & IO.Path.GetFileName(SourceFile)
                 LB_Status.Text = index + 1 & "/" & P_Status.Maximum
 
-                If File.Exists(newfile) = True Then
-                    Dim checkfile As String = newfile.Replace(My.Settings.piconpath & "\" & My.Forms.FormConvert.Style & "\" & My.Forms.FormConvert.Type & "\", "")
-                    Dim checkpath As String = My.Forms.FormConvert.C_Destination.SelectedItem
-                    Dim newpath As String = ""
+                If File.Exists(SourceFile) = True Then
+                    Dim RelativeFile As String = SourceFile.Replace(My.Settings.piconpath & "\" & My.Forms.FormConvert.Style & "\" & My.Forms.FormConvert.Type & "\", "")
+                    Dim DestinationStyle As String = My.Forms.FormConvert.C_Destination.SelectedItem
+                    Dim TargetFile As String = ""
 
-                    If checkpath.Contains("NONE") = True Then
-                        checkpath = "NONE"
-                    ElseIf checkpath.Contains("BACKDROP") = True Then
-                        checkpath = "BACKDROP"
-                    ElseIf checkpath.Contains("LOGOS") = True Then
-                        checkpath = "LOGOS"
+                    If DestinationStyle.Contains("NONE") = True Then
+                        DestinationStyle = "NONE"
+                    ElseIf DestinationStyle.Contains("BACKDROP") = True Then
+                        DestinationStyle = "BACKDROP"
+                    ElseIf DestinationStyle.Contains("LOGOS") = True Then
+                        DestinationStyle = "LOGOS"
                     End If
 
-                    If checkfile.Contains("\") = True Then
-                        Dim tmpdir() As String = checkfile.Split("\")
-                        Dim tmpzaehler As Integer
+                    If RelativeFile.Contains("\") = True Then
+                        Dim PathParts() As String = RelativeFile.Split("\")
+                        Dim PartIndex As Integer
 
-                        For tmpzaehler = 0 To tmpdir.Length - 2
-                            newpath &= tmpdir(tmpzaehler) & "\"
+                        For PartIndex = 0 To PathParts.Length - 2
+                            TargetFile &= PathParts(PartIndex) & "\"
                         Next
-                        newpath = My.Settings.piconpath & "\" & checkpath & "\" & My.Forms.FormConvert.Type & "\" & newpath & tmpdir(tmpdir.Length - 1)
+                        TargetFile = My.Settings.piconpath & "\" & DestinationStyle & "\" & My.Forms.FormConvert.Type & "\" & TargetFile & PathParts(PathParts.Length - 1)
                     Else
-                        newpath = My.Settings.piconpath & "\" & checkpath & "\" & My.Forms.FormConvert.Type & "\" & IO.Path.GetFileName(checkfile)
+                        TargetFile = My.Settings.piconpath & "\" & DestinationStyle & "\" & My.Forms.FormConvert.Type & "\" & IO.Path.GetFileName(RelativeFile)
                     End If
 
-                    Dim tmpnewfile As String = newpath
+                    Dim tmpnewfile As String = TargetFile
 
-                    SourceFileInfo = New FileInfo(newfile)
+                    SourceFileInfo = New FileInfo(SourceFile)
 
                     If SourceFileInfo.Length > 0 Then
                         If File.Exists(tmpnewfile) = True Then
                             TargetFileInfo = New FileInfo(tmpnewfile)
                             If TargetFileInfo.Length > 0 Then
-                                Dim tmppicon As Image = My.Forms.FormMain.LoadImageFromFile(newfile)
+                                Dim SourcePicon As Image = My.Forms.FormMain.LoadImageFromFile(SourceFile)
 
                                 If File.Exists(My.Settings.templatepath & "." & My.Forms.FormConvert.C_Template.SelectedItem & ".png") = True Then
                                     Template = My.Forms.FormMain.LoadImageFromFile(My.Settings.templatepath & "." & My.Forms.FormConvert.C_Template.SelectedItem & ".png")
@@ -75,15 +75,15 @@ Partial Public Class FormProgress
                                 Dim sizeparts() As String = My.Forms.FormConvert.TB_Size.Text.Split(";")
                                 Dim picturesize As New System.Drawing.Size(sizeparts(0), sizeparts(1))
                                 Dim Picture As New System.Drawing.Bitmap(picturesize.Width, picturesize.Height, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
-                                Dim canvas_Picture As Graphics = Graphics.FromImage(Picture)
+                                Dim Canvas As Graphics = Graphics.FromImage(Picture)
 
-                                Dim canvas_Brush As New SolidBrush(My.Forms.FormConvert.CD_Change.Color)
-                                canvas_Picture.FillRectangle(canvas_Brush, New RectangleF(0.0F, 0.0F, picturesize.Width, picturesize.Height))
-                                canvas_Picture.DrawImage(tmppicon, 0, 0, picturesize.Width, picturesize.Height)
-                                canvas_Picture.DrawImage(Template, 0, 0, picturesize.Width, picturesize.Height) 'ihn auf die Piconleinwand zeichnen
-                                canvas_Picture.Dispose()
+                                Dim BackgroundBrush As New SolidBrush(My.Forms.FormConvert.CD_Change.Color)
+                                Canvas.FillRectangle(BackgroundBrush, New RectangleF(0.0F, 0.0F, picturesize.Width, picturesize.Height))
+                                Canvas.DrawImage(SourcePicon, 0, 0, picturesize.Width, picturesize.Height)
+                                Canvas.DrawImage(Template, 0, 0, picturesize.Width, picturesize.Height) 'ihn auf die Piconleinwand zeichnen
+                                Canvas.Dispose()
                                 Picture.Save(My.Forms.FormConvert.tmpPath)
-                                Picture.Dispose() : canvas_Brush.Dispose() : tmppicon.Dispose() : Template.Dispose()
+                                Picture.Dispose() : BackgroundBrush.Dispose() : SourcePicon.Dispose() : Template.Dispose()
 
                                 Dim pngquant As New Process()
                                 pngquant.StartInfo.FileName = My.Forms.FormConvert.pngquant
@@ -118,10 +118,10 @@ Partial Public Class FormProgress
                                 pngquant.Dispose()
                             Else
                                 My.Forms.FormLog.TB_Log.Text &= Language.GetString("PiconSource").Replace("XXX", IO.Path.GetFileName(tmpnewfile)) & vbCrLf
-                                count += 1
+                                FailedCount += 1
                             End If
                         Else
-                            Dim tmppicon As Image = My.Forms.FormMain.LoadImageFromFile(newfile)
+                            Dim SourcePicon As Image = My.Forms.FormMain.LoadImageFromFile(SourceFile)
 
                             If File.Exists(My.Settings.templatepath & "." & My.Forms.FormConvert.C_Template.SelectedItem & ".png") = True Then
                                 Template = My.Forms.FormMain.LoadImageFromFile(My.Settings.templatepath & "." & My.Forms.FormConvert.C_Template.SelectedItem & ".png")
@@ -132,15 +132,15 @@ Partial Public Class FormProgress
                             Dim sizeparts() As String = My.Forms.FormConvert.TB_Size.Text.Split(";")
                             Dim picturesize As New System.Drawing.Size(sizeparts(0), sizeparts(1))
                             Dim Picture As New System.Drawing.Bitmap(picturesize.Width, picturesize.Height, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
-                            Dim canvas_Picture As Graphics = Graphics.FromImage(Picture)
+                            Dim Canvas As Graphics = Graphics.FromImage(Picture)
 
-                            Dim canvas_Brush As New SolidBrush(My.Forms.FormConvert.CD_Change.Color)
-                            canvas_Picture.FillRectangle(canvas_Brush, New RectangleF(0.0F, 0.0F, picturesize.Width, picturesize.Height))
-                            canvas_Picture.DrawImage(tmppicon, 0, 0, picturesize.Width, picturesize.Height)
-                            canvas_Picture.DrawImage(Template, 0, 0, picturesize.Width, picturesize.Height) 'ihn auf die Piconleinwand zeichnen
-                            canvas_Picture.Dispose()
+                            Dim BackgroundBrush As New SolidBrush(My.Forms.FormConvert.CD_Change.Color)
+                            Canvas.FillRectangle(BackgroundBrush, New RectangleF(0.0F, 0.0F, picturesize.Width, picturesize.Height))
+                            Canvas.DrawImage(SourcePicon, 0, 0, picturesize.Width, picturesize.Height)
+                            Canvas.DrawImage(Template, 0, 0, picturesize.Width, picturesize.Height) 'ihn auf die Piconleinwand zeichnen
+                            Canvas.Dispose()
                             Picture.Save(My.Forms.FormConvert.tmpPath)
-                            Picture.Dispose() : canvas_Brush.Dispose() : tmppicon.Dispose() : Template.Dispose()
+                            Picture.Dispose() : BackgroundBrush.Dispose() : SourcePicon.Dispose() : Template.Dispose()
 
                             Dim pngquant As New Process()
                             pngquant.StartInfo.FileName = My.Forms.FormConvert.pngquant
@@ -175,22 +175,22 @@ Partial Public Class FormProgress
                         End If
                     Else
                         My.Forms.FormLog.TB_Log.Text &= Language.GetString("PiconSource").Replace("XXX", IO.Path.GetFileName(tmpnewfile)) & vbCrLf
-                        count += 1
+                        FailedCount += 1
                     End If
                 Else
-                    My.Forms.FormLog.TB_Log.Text &= Language.GetString("ErrorExists").Replace("XXX", IO.Path.GetFileName(newfile)) & vbCrLf
-                    count += 1
+                    My.Forms.FormLog.TB_Log.Text &= Language.GetString("ErrorExists").Replace("XXX", IO.Path.GetFileName(SourceFile)) & vbCrLf
+                    FailedCount += 1
                 End If
 
                 P_Status.PerformStep()
                 System.Windows.Forms.Application.DoEvents()
             Next
 
-            If count > 0 Then
+            If FailedCount > 0 Then
                 My.Forms.FormLog.TB_Log.Text &= vbCrLf
                 LanguageString = Language.GetString("ConvertInfoComplete")
                 LanguageString = LanguageString.Replace("ZZZAAA", My.Forms.FormConvert.FileList.Count)
-                LanguageString = LanguageString.Replace("XXX", My.Forms.FormConvert.FileList.Count - count)
+                LanguageString = LanguageString.Replace("XXX", My.Forms.FormConvert.FileList.Count - FailedCount)
                 My.Forms.FormLog.TB_Log.Text &= LanguageString & vbCrLf
                 My.Forms.FormLog.TB_Log.Text &= vbCrLf
             Else

@@ -5,9 +5,9 @@ Partial Public Class FormProgress
     Inherits Form
 
 #Region " Export Funktion "
-    Public Sub CreatePicons(ByVal ExportPath As String, ByVal actionstring As String)
+    Public Sub CreatePicons(ByVal Style As String, ByVal Type As String)
         Try
-            Dim counter As Integer = 0
+            Dim MissingCount As Integer = 0
             If My.Settings.showtype = ("") Then
                 For i As Integer = 0 To CheckData.Tables.Count - 1 'Abfragen der Datensätze
                     If CheckData.Tables(i).TableName = ("") Then
@@ -44,10 +44,10 @@ Partial Public Class FormProgress
                 End If
 
                 LanguageString = Language.GetString("ExportStart")
-                LanguageString = LanguageString.Replace("'ő", ExportPath)
+                LanguageString = LanguageString.Replace("'ő", Style)
 
                 FormLog.TB_Log.Text = FormLog.TB_Log.Text & ("")
-                FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString & ("""ĩ") & actionstring & ("*ďȋ")
+                FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString & ("""ĩ") & Type & ("*ďȋ")
                 FormLog.TB_Log.Text = FormLog.TB_Log.Text & ("")
 
                 P_Status.Value = 0
@@ -56,20 +56,20 @@ Partial Public Class FormProgress
                 For i As Integer = 0 To CheckBindData.Count - 1 'bearbeiten Datensaätze
 
                     LanguageString = Language.GetString("ExportStatus")
-                    LanguageString = LanguageString.Replace("'ő", ExportPath)
+                    LanguageString = LanguageString.Replace("'ő", Style)
 
-                    Me.Text = LanguageString & ("""ĩ") & actionstring & ("-ģȯ̡") & _
+                    Me.Text = LanguageString & ("""ĩ") & Type & ("-ģȯ̡") & _
                         Math.Round((i / CheckBindData.Count) * 100, 0) & ("$") 'Formular-Beschriftung
                     Me.Name = CStr(CheckBindData(i).qŭɶ(0)) 'Name aus dsCheck
                     Reference = FormMain.BuildReferenceKey((CheckBindData(i).qŭɶ(5) & ";" & CheckBindData(i).qŭɶ(1) & ";" & CheckBindData(i).qŭɶ(3) & ";" & CheckBindData(i).qŭɶ(4) & ";" & ToHexString(CLng(CheckBindData(i).qŭɶ(2)))).VŴɯͫѵ(";")) 'Referenz berrechnen
 
-                    Me.NamePath = My.Settings.piconpath & ("]") & ExportPath & "Zŋɥͮѧ՝" & Regex.Replace(Me.Name, "[\\/:*?e<e>|\s]", My.Settings.replacechar) & ("*ųɬͦ")  'Pfad Namensfile lokal
-                    Me.ReferencePath = My.Settings.piconpath & ("]") & ExportPath & "" & Reference & ("*ųɬͦ") 'Pfad Referenzfile lokal
+                    Me.NamePath = My.Settings.piconpath & ("]") & Style & "Zŋɥͮѧ՝" & Regex.Replace(Me.Name, "[\\/:*?e<e>|\s]", My.Settings.replacechar) & ("*ųɬͦ")  'Pfad Namensfile lokal
+                    Me.ReferencePath = My.Settings.piconpath & ("]") & Style & "" & Reference & ("*ųɬͦ") 'Pfad Referenzfile lokal
 
-                    Me.ExportNamePath = My.Settings.piconpath & ("]") & ExportPath & "Zŋɥͮѧ՝" & Regex.Replace(Me.Name, "[\\/:*?e<e>|\s]", My.Settings.replacechar) & ("*ųɬͦ") 'Pfad Namensdatei Export
-                    Me.ExportReferencePath = My.Settings.piconpath & ("]") & ExportPath & "" & Reference & ("*ųɬͦ") 'Pfad Referenzdatei Export
+                    Me.ExportNamePath = My.Settings.piconpath & ("]") & Style & "Zŋɥͮѧ՝" & Regex.Replace(Me.Name, "[\\/:*?e<e>|\s]", My.Settings.replacechar) & ("*ųɬͦ") 'Pfad Namensdatei Export
+                    Me.ExportReferencePath = My.Settings.piconpath & ("]") & Style & "" & Reference & ("*ųɬͦ") 'Pfad Referenzdatei Export
 
-                    If actionstring = ("JŢɯͤ") Then 'Reference => NamePath
+                    If Type = ("JŢɯͤ") Then 'Reference => NamePath
 
                         If File.Exists(ReferencePath) Then 'Prüfen ob Referenzdatei vorhanden
 
@@ -88,23 +88,23 @@ Partial Public Class FormProgress
                             Select Case fiRefernce.Length
                                 Case 0 'Reference-Symlink
                                     SymlinkBindData.RemoveFilter()
-                                    SymlinkBindData.Filter = "rżɴͦпԦ" & actionstring & "*ĬɊ̈́эԨٴݲࡼ२੦ିద" & ExportPath & "" & ReferencePath.Replace(My.Settings.piconpath, "") & "&"
+                                    SymlinkBindData.Filter = "rżɴͦпԦ" & Type & "*ĬɊ̈́эԨٴݲࡼ२੦ିద" & Style & "" & ReferencePath.Replace(My.Settings.piconpath, "") & "&"
                                     If SymlinkBindData.Count = 1 Then
                                         Dim referencename As String = SymlinkBindData(0).qŭɶ(4)
                                         SymlinkBindData.RemoveFilter()
-                                        SymlinkBindData.Filter = "" & ExportPath & "" & NamePath.Replace(My.Settings.piconpath, "") & "&" 'erstellen des Filter für suche
+                                        SymlinkBindData.Filter = "" & Style & "" & NamePath.Replace(My.Settings.piconpath, "") & "&" 'erstellen des Filter für suche
 
                                         If SymlinkBindData.Count = 0 Then
                                             SymlinkBindData.AddNew()
                                             SymlinkBindData.Current("pźɲͤ") = "JŢɯͤ"
-                                            SymlinkBindData.Current("vŰɺͮѤ") = ExportPath
+                                            SymlinkBindData.Current("vŰɺͮѤ") = Style
                                             SymlinkBindData.Current("tŢɶͩ") = ""
                                             SymlinkBindData.Current("jŢɯͤ") = NamePath.Replace(My.Settings.piconpath, "")
                                             SymlinkBindData.Current("qŧɧ") = referencename
                                             SymlinkBindData.EndEdit() 'Eintrag wird in DB geschrieben
                                         ElseIf SymlinkBindData.Count = 1 Then
                                             SymlinkBindData.Current("pźɲͤ") = "JŢɯͤ"
-                                            SymlinkBindData.Current("vŰɺͮѤ") = ExportPath
+                                            SymlinkBindData.Current("vŰɺͮѤ") = Style
                                             SymlinkBindData.Current("tŢɶͩ") = ""
                                             SymlinkBindData.Current("jŢɯͤ") = NamePath.Replace(My.Settings.piconpath, "")
                                             SymlinkBindData.Current("qŧɧ") = referencename
@@ -123,7 +123,7 @@ Partial Public Class FormProgress
 
                                 Case Else 'Copyvorgang
                                     SymlinkBindData.RemoveFilter()
-                                    SymlinkBindData.Filter = "" & ExportPath & "" & NamePath.Replace(My.Settings.piconpath, "").Replace("&", "%Ħ") & "&"
+                                    SymlinkBindData.Filter = "" & Style & "" & NamePath.Replace(My.Settings.piconpath, "").Replace("&", "%Ħ") & "&"
 
                                     If SymlinkBindData.Count = 1 Then 'bei einem Eintrag in Symlink-Datei, wird Datensatz gelöscht
                                         SymlinkBindData.RemoveCurrent()
@@ -141,7 +141,7 @@ Partial Public Class FormProgress
 
                         Else 'wenn Referenzdatei nicht vorhanden
                             LanguageString = Language.GetString("ExportFileNotFound")
-                            LanguageString = LanguageString.Replace("'ő", ExportPath)
+                            LanguageString = LanguageString.Replace("'ő", Style)
                             LanguageString = LanguageString.Replace("'ŏ", Path.GetFileNameWithoutExtension(NamePath))
 
                             LB_Details.Text = Language.GetString("ExportCopy") & "!" & Path.GetFileName(NamePath)
@@ -150,10 +150,10 @@ Partial Public Class FormProgress
                             Application.DoEvents()
 
                             FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString & ("")
-                            counter = counter + 1 'Anzahl nicht gefundener Bilder
+                            MissingCount = MissingCount + 1 'Anzahl nicht gefundener Bilder
                         End If
 
-                    ElseIf actionstring = ("") Then 'NamePath => ReferencePath
+                    ElseIf Type = ("") Then 'NamePath => ReferencePath
 
                         If File.Exists(NamePath) Then 'Prüfen ob Name-Datei vorhanden
 
@@ -166,24 +166,24 @@ Partial Public Class FormProgress
                             Select Case fiName.Length
                                 Case 0 'Reference-Symlink
                                     SymlinkBindData.RemoveFilter()
-                                    SymlinkBindData.Filter = "rżɴͦпԦ" & actionstring & "*ĬɊ̈́эԨٴݲࡼ२੦ିద" & ExportPath & "" & NamePath.Replace(My.Settings.piconpath, "") & "&"
+                                    SymlinkBindData.Filter = "rżɴͦпԦ" & Type & "*ĬɊ̈́эԨٴݲࡼ२੦ିద" & Style & "" & NamePath.Replace(My.Settings.piconpath, "") & "&"
                                     If SymlinkBindData.Count = 1 Then
                                         Dim referencename As String = SymlinkBindData(0).qŭɶ(4)
 
                                         SymlinkBindData.RemoveFilter()
-                                        SymlinkBindData.Filter = "" & ExportPath & "" & ReferencePath.Replace(My.Settings.piconpath, "") & "&" 'erstellen des Filter für suche
+                                        SymlinkBindData.Filter = "" & Style & "" & ReferencePath.Replace(My.Settings.piconpath, "") & "&" 'erstellen des Filter für suche
 
                                         If SymlinkBindData.Count = 0 Then
                                             SymlinkBindData.AddNew()
                                             SymlinkBindData.Current("pźɲͤ") = ""
-                                            SymlinkBindData.Current("vŰɺͮѤ") = ExportPath
+                                            SymlinkBindData.Current("vŰɺͮѤ") = Style
                                             SymlinkBindData.Current("tŢɶͩ") = ""
                                             SymlinkBindData.Current("jŢɯͤ") = ReferencePath.Replace(My.Settings.piconpath, "")
                                             SymlinkBindData.Current("qŧɧ") = referencename
                                             SymlinkBindData.EndEdit() 'Eintrag wird in DB geschrieben
                                         ElseIf SymlinkBindData.Count = 1 Then
                                             SymlinkBindData.Current("pźɲͤ") = ""
-                                            SymlinkBindData.Current("vŰɺͮѤ") = ExportPath
+                                            SymlinkBindData.Current("vŰɺͮѤ") = Style
                                             SymlinkBindData.Current("tŢɶͩ") = ""
                                             SymlinkBindData.Current("jŢɯͤ") = ReferencePath.Replace(My.Settings.piconpath, "")
                                             SymlinkBindData.Current("qŧɧ") = referencename
@@ -202,7 +202,7 @@ Partial Public Class FormProgress
 
                                 Case Else 'Copyvorgang
                                     SymlinkBindData.RemoveFilter()
-                                    SymlinkBindData.Filter = "" & ExportPath & "" & ReferencePath.Replace(My.Settings.piconpath, "") & "&"
+                                    SymlinkBindData.Filter = "" & Style & "" & ReferencePath.Replace(My.Settings.piconpath, "") & "&"
 
                                     If SymlinkBindData.Count = 1 Then 'bei einem Eintrag in Symlink-Datei, wird Datensatz gelöscht
                                         SymlinkBindData.RemoveCurrent()
@@ -220,7 +220,7 @@ Partial Public Class FormProgress
 
                         Else 'wenn Name-Datei nicht vorhanden
                             LanguageString = Language.GetString("ExportFileNotFound")
-                            LanguageString = LanguageString.Replace("'ő", ExportPath)
+                            LanguageString = LanguageString.Replace("'ő", Style)
                             LanguageString = LanguageString.Replace("'œ", Path.GetFileNameWithoutExtension(ReferencePath))
 
                             LB_Details.Text = Language.GetString("ExportCopy") & "!" & Path.GetFileName(ReferencePath)
@@ -229,7 +229,7 @@ Partial Public Class FormProgress
                             Application.DoEvents()
 
                             FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString & ("")
-                            counter = counter + 1 'Anzahl nicht gefundener Bilder
+                            MissingCount = MissingCount + 1 'Anzahl nicht gefundener Bilder
                         End If
                     End If
 
@@ -286,9 +286,9 @@ Partial Public Class FormProgress
                 End If
 
                 LanguageString = Language.GetString("ExportStart")
-                LanguageString = LanguageString.Replace("'ő", ExportPath)
+                LanguageString = LanguageString.Replace("'ő", Style)
                 FormLog.TB_Log.Text = FormLog.TB_Log.Text & ("")
-                FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString & ("""ĩ") & actionstring & ("*ďȋ")
+                FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString & ("""ĩ") & Type & ("*ďȋ")
                 FormLog.TB_Log.Text = FormLog.TB_Log.Text & ("")
 
                 P_Status.Value = 0
@@ -302,9 +302,9 @@ Partial Public Class FormProgress
                     CheckBindData.Filter = "" & BouquetCheckBindData(i).qŭɶ(4) & "" & BouquetCheckBindData(i).qŭɶ(5) & "" & BouquetCheckBindData(i).qŭɶ(6) & "" & Me.ID & "&"
 
                     LanguageString = Language.GetString("ExportStatus")
-                    LanguageString = LanguageString.Replace("'ő", ExportPath)
+                    LanguageString = LanguageString.Replace("'ő", Style)
 
-                    Me.Text = LanguageString & ("""ĩ") & actionstring & ("-ģȯ̡") & _
+                    Me.Text = LanguageString & ("""ĩ") & Type & ("-ģȯ̡") & _
                         Math.Round((i / BouquetCheckBindData.Count) * 100, 0) & ("$") 'Formular-Beschriftung
 
                     If CheckBindData.Count > 0 Then
@@ -316,17 +316,17 @@ Partial Public Class FormProgress
 
                         Reference = FormMain.BuildReferenceKey((CheckBindData(0).qŭɶ(5) & ";" & CheckBindData(0).qŭɶ(1) & ";" & CheckBindData(0).qŭɶ(3) & ";" & CheckBindData(0).qŭɶ(4) & ";" & ToHexString(CLng(CheckBindData(0).qŭɶ(2)))).VŴɯͫѵ(";")) 'Referenz aus Bouquet Satellites berrechnen
 
-                        Me.NamePath = My.Settings.piconpath & ("]") & ExportPath & "Zŋɥͮѧ՝" & Regex.Replace(Me.Name, "[\\/:*?e<e>|\s]", My.Settings.replacechar) & ("*ųɬͦ") 'Pfad Namensfile lokal
-                        Me.ReferencePath = My.Settings.piconpath & ("]") & ExportPath & "" & Reference & ("*ųɬͦ") 'Pfad Referenzfile lokal
+                        Me.NamePath = My.Settings.piconpath & ("]") & Style & "Zŋɥͮѧ՝" & Regex.Replace(Me.Name, "[\\/:*?e<e>|\s]", My.Settings.replacechar) & ("*ųɬͦ") 'Pfad Namensfile lokal
+                        Me.ReferencePath = My.Settings.piconpath & ("]") & Style & "" & Reference & ("*ųɬͦ") 'Pfad Referenzfile lokal
 
-                        Me.ExportNamePath = My.Settings.piconpath & ("]") & ExportPath & "Zŋɥͮѧ՝" & Regex.Replace(Me.Name, "[\\/:*?e<e>|\s]", My.Settings.replacechar) & ("*ųɬͦ") 'Pfad Namensdatei Export
-                        Me.ExportReferencePath = My.Settings.piconpath & ("]") & ExportPath & "" & Reference & ("*ųɬͦ") 'Pfad Referenzdatei Export
+                        Me.ExportNamePath = My.Settings.piconpath & ("]") & Style & "Zŋɥͮѧ՝" & Regex.Replace(Me.Name, "[\\/:*?e<e>|\s]", My.Settings.replacechar) & ("*ųɬͦ") 'Pfad Namensdatei Export
+                        Me.ExportReferencePath = My.Settings.piconpath & ("]") & Style & "" & Reference & ("*ųɬͦ") 'Pfad Referenzdatei Export
 
                     Else
                         CheckBindData.RemoveFilter()
 
                         CheckBindData.Filter = "" & BouquetCheckBindData(i).qŭɶ(4) & "" & BouquetCheckBindData(i).qŭɶ(5) & "" & BouquetCheckBindData(i).qŭɶ(6) & "&"
-                        If CheckBindData.Count = 0 Then counter = counter + 1 : Continue For 'kein Eintrag in Bouquet Satellites: als nicht gefunden zählen
+                        If CheckBindData.Count = 0 Then MissingCount = MissingCount + 1 : Continue For 'kein Eintrag in Bouquet Satellites: als nicht gefunden zählen
 
                         If BouquetCheckBindData(i).qŭɶ(8) = ("") Then
                             Me.Name = CStr(CheckBindData(0).qŭɶ(0)) 'Name aus Bouquet Satellites
@@ -336,14 +336,14 @@ Partial Public Class FormProgress
 
                         Reference = FormMain.BuildReferenceKey((BouquetCheckBindData(i).qŭɶ(3) & ";" & CheckBindData(0).qŭɶ(1) & ";" & CheckBindData(0).qŭɶ(3) & ";" & CheckBindData(0).qŭɶ(4) & ";" & ToHexString(CLng(CheckBindData(0).qŭɶ(2)))).VŴɯͫѵ(";")) 'Referenz berrechnen
 
-                        Me.NamePath = My.Settings.piconpath & ("]") & ExportPath & "Zŋɥͮѧ՝" & Regex.Replace(Me.Name, "[\\/:*?e<e>|\s]", My.Settings.replacechar) & ("*ųɬͦ") 'Pfad Namensfile lokal
-                        Me.ReferencePath = My.Settings.piconpath & ("]") & ExportPath & "" & Reference & ("*ųɬͦ") 'Pfad Referenzfile lokal
+                        Me.NamePath = My.Settings.piconpath & ("]") & Style & "Zŋɥͮѧ՝" & Regex.Replace(Me.Name, "[\\/:*?e<e>|\s]", My.Settings.replacechar) & ("*ųɬͦ") 'Pfad Namensfile lokal
+                        Me.ReferencePath = My.Settings.piconpath & ("]") & Style & "" & Reference & ("*ųɬͦ") 'Pfad Referenzfile lokal
 
-                        Me.ExportNamePath = My.Settings.piconpath & ("]") & ExportPath & "Zŋɥͮѧ՝" & Regex.Replace(Me.Name, "[\\/:*?e<e>|\s]", My.Settings.replacechar) & ("*ųɬͦ") 'Pfad Namensdatei Export
-                        Me.ExportReferencePath = My.Settings.piconpath & ("]") & ExportPath & "" & Reference & ("*ųɬͦ") 'Pfad Referenzdatei Export
+                        Me.ExportNamePath = My.Settings.piconpath & ("]") & Style & "Zŋɥͮѧ՝" & Regex.Replace(Me.Name, "[\\/:*?e<e>|\s]", My.Settings.replacechar) & ("*ųɬͦ") 'Pfad Namensdatei Export
+                        Me.ExportReferencePath = My.Settings.piconpath & ("]") & Style & "" & Reference & ("*ųɬͦ") 'Pfad Referenzdatei Export
                     End If
 
-                    If actionstring = ("JŢɯͤ") Then 'Reference => NamePath
+                    If Type = ("JŢɯͤ") Then 'Reference => NamePath
 
                         If File.Exists(ReferencePath) Then 'Prüfen ob Referenzdatei vorhanden
 
@@ -362,23 +362,23 @@ Partial Public Class FormProgress
                             Select Case fiRefernce.Length
                                 Case 0 'Reference-Symlink
                                     SymlinkBindData.RemoveFilter()
-                                    SymlinkBindData.Filter = "rżɴͦпԦ" & actionstring & "*ĬɊ̈́эԨٴݲࡼ२੦ିద" & ExportPath & "" & ReferencePath.Replace(My.Settings.piconpath, "") & "&"
+                                    SymlinkBindData.Filter = "rżɴͦпԦ" & Type & "*ĬɊ̈́эԨٴݲࡼ२੦ିద" & Style & "" & ReferencePath.Replace(My.Settings.piconpath, "") & "&"
                                     If SymlinkBindData.Count = 1 Then
                                         Dim referencename As String = SymlinkBindData(0).qŭɶ(4)
                                         SymlinkBindData.RemoveFilter()
-                                        SymlinkBindData.Filter = "" & ExportPath & "" & NamePath.Replace(My.Settings.piconpath, "") & "&" 'erstellen des Filter für suche
+                                        SymlinkBindData.Filter = "" & Style & "" & NamePath.Replace(My.Settings.piconpath, "") & "&" 'erstellen des Filter für suche
 
                                         If SymlinkBindData.Count = 0 Then
                                             SymlinkBindData.AddNew()
                                             SymlinkBindData.Current("pźɲͤ") = "JŢɯͤ"
-                                            SymlinkBindData.Current("vŰɺͮѤ") = ExportPath
+                                            SymlinkBindData.Current("vŰɺͮѤ") = Style
                                             SymlinkBindData.Current("tŢɶͩ") = ""
                                             SymlinkBindData.Current("jŢɯͤ") = NamePath.Replace(My.Settings.piconpath, "")
                                             SymlinkBindData.Current("qŧɧ") = referencename
                                             SymlinkBindData.EndEdit() 'Eintrag wird in DB geschrieben
                                         ElseIf SymlinkBindData.Count = 1 Then
                                             SymlinkBindData.Current("pźɲͤ") = "JŢɯͤ"
-                                            SymlinkBindData.Current("vŰɺͮѤ") = ExportPath
+                                            SymlinkBindData.Current("vŰɺͮѤ") = Style
                                             SymlinkBindData.Current("tŢɶͩ") = ""
                                             SymlinkBindData.Current("jŢɯͤ") = NamePath.Replace(My.Settings.piconpath, "")
                                             SymlinkBindData.Current("qŧɧ") = referencename
@@ -397,7 +397,7 @@ Partial Public Class FormProgress
 
                                 Case Else 'Copyvorgang
                                     SymlinkBindData.RemoveFilter()
-                                    SymlinkBindData.Filter = "" & ExportPath & "" & NamePath.Replace(My.Settings.piconpath, "").Replace("&", "%Ħ") & "&"
+                                    SymlinkBindData.Filter = "" & Style & "" & NamePath.Replace(My.Settings.piconpath, "").Replace("&", "%Ħ") & "&"
 
                                     If SymlinkBindData.Count = 1 Then 'bei einem Eintrag in Symlink-Datei, wird Datensatz gelöscht
                                         SymlinkBindData.RemoveCurrent()
@@ -415,7 +415,7 @@ Partial Public Class FormProgress
 
                         Else 'wenn Referenzdatei nicht vorhanden
                             LanguageString = Language.GetString("ExportFileNotFound")
-                            LanguageString = LanguageString.Replace("'ő", ExportPath)
+                            LanguageString = LanguageString.Replace("'ő", Style)
                             LanguageString = LanguageString.Replace("'ŏ", Path.GetFileNameWithoutExtension(NamePath))
 
                             LB_Details.Text = Language.GetString("ExportCopy") & "!" & Path.GetFileName(NamePath)
@@ -424,10 +424,10 @@ Partial Public Class FormProgress
                             Application.DoEvents()
 
                             FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString & ("")
-                            counter = counter + 1 'Anzahl nicht gefundener Bilder
+                            MissingCount = MissingCount + 1 'Anzahl nicht gefundener Bilder
                         End If
 
-                    ElseIf actionstring = ("") Then 'NamePath => ReferencePath
+                    ElseIf Type = ("") Then 'NamePath => ReferencePath
 
                         If File.Exists(NamePath) Then 'Prüfen ob Name-Datei vorhanden
 
@@ -440,24 +440,24 @@ Partial Public Class FormProgress
                             Select Case fiName.Length
                                 Case 0 'Reference-Symlink
                                     SymlinkBindData.RemoveFilter()
-                                    SymlinkBindData.Filter = "rżɴͦпԦ" & actionstring & "*ĬɊ̈́эԨٴݲࡼ२੦ିద" & ExportPath & "" & NamePath.Replace(My.Settings.piconpath, "") & "&"
+                                    SymlinkBindData.Filter = "rżɴͦпԦ" & Type & "*ĬɊ̈́эԨٴݲࡼ२੦ିద" & Style & "" & NamePath.Replace(My.Settings.piconpath, "") & "&"
                                     If SymlinkBindData.Count = 1 Then
                                         Dim referencename As String = SymlinkBindData(0).qŭɶ(4)
 
                                         SymlinkBindData.RemoveFilter()
-                                        SymlinkBindData.Filter = "" & ExportPath & "" & ReferencePath.Replace(My.Settings.piconpath, "") & "&" 'erstellen des Filter für suche
+                                        SymlinkBindData.Filter = "" & Style & "" & ReferencePath.Replace(My.Settings.piconpath, "") & "&" 'erstellen des Filter für suche
 
                                         If SymlinkBindData.Count = 0 Then
                                             SymlinkBindData.AddNew()
                                             SymlinkBindData.Current("pźɲͤ") = ""
-                                            SymlinkBindData.Current("vŰɺͮѤ") = ExportPath
+                                            SymlinkBindData.Current("vŰɺͮѤ") = Style
                                             SymlinkBindData.Current("tŢɶͩ") = ""
                                             SymlinkBindData.Current("jŢɯͤ") = ReferencePath.Replace(My.Settings.piconpath, "")
                                             SymlinkBindData.Current("qŧɧ") = referencename
                                             SymlinkBindData.EndEdit() 'Eintrag wird in DB geschrieben
                                         ElseIf SymlinkBindData.Count = 1 Then
                                             SymlinkBindData.Current("pźɲͤ") = ""
-                                            SymlinkBindData.Current("vŰɺͮѤ") = ExportPath
+                                            SymlinkBindData.Current("vŰɺͮѤ") = Style
                                             SymlinkBindData.Current("tŢɶͩ") = ""
                                             SymlinkBindData.Current("jŢɯͤ") = ReferencePath.Replace(My.Settings.piconpath, "")
                                             SymlinkBindData.Current("qŧɧ") = referencename
@@ -476,7 +476,7 @@ Partial Public Class FormProgress
 
                                 Case Else 'Copyvorgang
                                     SymlinkBindData.RemoveFilter()
-                                    SymlinkBindData.Filter = "" & ExportPath & "" & ReferencePath.Replace(My.Settings.piconpath, "") & "&"
+                                    SymlinkBindData.Filter = "" & Style & "" & ReferencePath.Replace(My.Settings.piconpath, "") & "&"
 
                                     If SymlinkBindData.Count = 1 Then 'bei einem Eintrag in Symlink-Datei, wird Datensatz gelöscht
                                         SymlinkBindData.RemoveCurrent()
@@ -494,7 +494,7 @@ Partial Public Class FormProgress
 
                         Else 'wenn Name-Datei nicht vorhanden
                             LanguageString = Language.GetString("ExportFileNotFound")
-                            LanguageString = LanguageString.Replace("'ő", ExportPath)
+                            LanguageString = LanguageString.Replace("'ő", Style)
                             LanguageString = LanguageString.Replace("'œ", Path.GetFileNameWithoutExtension(ReferencePath))
 
                             LB_Details.Text = Language.GetString("ExportCopy") & "!" & Path.GetFileName(ReferencePath)
@@ -503,7 +503,7 @@ Partial Public Class FormProgress
                             Application.DoEvents()
 
                             FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString & ("")
-                            counter = counter + 1 'Anzahl nicht gefundener Bilder
+                            MissingCount = MissingCount + 1 'Anzahl nicht gefundener Bilder
                         End If
                     End If
                 Next
@@ -511,17 +511,17 @@ Partial Public Class FormProgress
 
             ' --- Meldungen ---
 
-            If counter > 0 Then
+            If MissingCount > 0 Then
                 'Anzahl nicht gefundener Bilder gefunden
                 FormLog.TB_Log.Text = FormLog.TB_Log.Text & ("")
 
                 LanguageString = Language.GetString("ExportFileNotFoundCount") 'Anzahl der nicht gefundenen Bilder setzen
                 If My.Settings.showtype = ("") Then
                     LanguageString = LanguageString.Replace("&ŇɆ", BouquetCheckBindData.Count) 'Anzahl Dateien
-                    LanguageString = LanguageString.Replace("'ń", BouquetCheckBindData.Count - counter) 'Anzahl gefundener Dateien
+                    LanguageString = LanguageString.Replace("'ń", BouquetCheckBindData.Count - MissingCount) 'Anzahl gefundener Dateien
                 Else
                     LanguageString = LanguageString.Replace("&ŇɆ", CheckBindData.Count) 'Anzahl Dateien
-                    LanguageString = LanguageString.Replace("'ń", CheckBindData.Count - counter) 'Anzahl gefundener Dateien
+                    LanguageString = LanguageString.Replace("'ń", CheckBindData.Count - MissingCount) 'Anzahl gefundener Dateien
                 End If
 
                 FormLog.TB_Log.Text = FormLog.TB_Log.Text & LanguageString & ("")

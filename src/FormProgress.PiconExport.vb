@@ -4,11 +4,11 @@ Imports System.IO
 Partial Public Class FormProgress
     Inherits Form
 
-    Public Sub ExportPicons(ByVal type As String, ByVal by As String)
+    Public Sub ExportPicons(ByVal Style As String, ByVal Type As String)
 
         Try
-            Dim fehler As Integer = 0
-            Dim copy As Integer = 0
+            Dim MissingCount As Integer = 0
+            Dim OverwrittenCount As Integer = 0
             PiconCount = 0
             PiconFiles = 0
             If My.Settings.showtype = "" Then
@@ -42,15 +42,15 @@ Partial Public Class FormProgress
                     CheckBindData.Filter = ""
                 End If
                 LanguageString = Language.GetString("U_TB_Log_ExportPicons")
-                LanguageString = LanguageString.Replace("$AnzahlSender", type)
+                LanguageString = LanguageString.Replace("$AnzahlSender", Style)
                 My.Forms.FormLog.TB_Log.Text &= Environment.NewLine
-                My.Forms.FormLog.TB_Log.Text &= LanguageString & " " + by & "- " & Language.GetString("Iūɠͣѭ") & ""
+                My.Forms.FormLog.TB_Log.Text &= LanguageString & " " + Type & "- " & Language.GetString("Iūɠͣѭ") & ""
                 My.Forms.FormLog.TB_Log.Text &= Environment.NewLine
                 P_Status.Value = 0
                 P_Status.Maximum = CheckBindData.Count
-                Dim was() As String = My.Settings.lastservicefile.Split("\")
-                Dim folderse As String = was(was.Length - 2)
-                Dim ExportPath As String = My.Settings.exportpath & "]" & Date.Today & "]" & folderse & "]" & type & "]" & by & "]"
+                Dim ServiceFileParts() As String = My.Settings.lastservicefile.Split("\")
+                Dim ServiceFolder As String = ServiceFileParts(ServiceFileParts.Length - 2)
+                Dim ExportPath As String = My.Settings.exportpath & "]" & Date.Today & "]" & ServiceFolder & "]" & Style & "]" & Type & "]"
                 If Directory.Exists(ExportPath) Then
                     Directory.Delete(ExportPath, True)
                     Directory.CreateDirectory(Path.GetDirectoryName(ExportPath))
@@ -59,58 +59,58 @@ Partial Public Class FormProgress
                 End If
                 For i As Integer = 0 To CheckBindData.Count - 1
                     LanguageString = Language.GetString("U_TB_Log_ExportPicons")
-                    LanguageString = LanguageString.Replace("$AnzahlSender", type)
-                    Me.Text = LanguageString & " " + by & "- " + CStr(Math.Round((i / CheckBindData.Count * 100), 0)) + "%"
+                    LanguageString = LanguageString.Replace("$AnzahlSender", Style)
+                    Me.Text = LanguageString & " " + Type & "- " + CStr(Math.Round((i / CheckBindData.Count * 100), 0)) + "%"
                     PiconFiles += 1
-                    Select Case by
+                    Select Case Type
                         Case "Servicename"
                             Dim picon As String = CheckBindData.Item(i).Item(0)
-                            Dim piconrg As String = My.Settings.piconpath & "]" & type & "]" & by & "]" & picon & ".png"
+                            Dim PiconFile As String = My.Settings.piconpath & "]" & Style & "]" & Type & "]" & picon & ".png"
                             LB_Details.Text = Language.GetString("C_ExportCreatingPicon") & "! " & CheckBindData.Item(i).Item(0)
                             LB_Status.Text = CStr(i + 1) + " von " + CStr(P_Status.Maximum)
-                            If File.Exists(piconrg) Then
-                                Dim CopyPath As String = My.Settings.exportpath & "]" & Date.Today & "]" & folderse & "]" & type & "]" & by & "]" & picon & ".png"
+                            If File.Exists(PiconFile) Then
+                                Dim CopyPath As String = My.Settings.exportpath & "]" & Date.Today & "]" & ServiceFolder & "]" & Style & "]" & Type & "]" & picon & ".png"
                                 If Not Directory.Exists(Path.GetDirectoryName(CopyPath)) Then
                                     Directory.CreateDirectory(Path.GetDirectoryName(CopyPath))
                                 End If
                                 If File.Exists(CopyPath) Then
-                                    copy += 1
+                                    OverwrittenCount += 1
                                 End If
-                                File.Copy(piconrg, CopyPath, True)
+                                File.Copy(PiconFile, CopyPath, True)
                                 PiconCount += 1
                             Else
                                 LanguageString = Language.GetString("C_PiconNotExisting")
-                                LanguageString = LanguageString.Replace("$ServiceString", type)
+                                LanguageString = LanguageString.Replace("$ServiceString", Style)
                                 LanguageString = LanguageString.Replace("$anylonganddatasting", picon)
                                 My.Forms.FormLog.TB_Log.Text &= LanguageString & Environment.NewLine
-                                fehler += 1
+                                MissingCount += 1
                             End If
                         Case "SNR_NS_ON_ES_TS"
                             Dim piconname As String = CheckBindData.Item(i).Item(0)
                             Dim serviceList() As String = (CheckBindData.Item(i).Item(5) & ";" & CheckBindData.Item(i).Item(1) & ";" & CheckBindData.Item(i).Item(3) & ";" & CheckBindData.Item(i).Item(4) & ";" & ToHexString(CheckBindData.Item(i).Item(2))).Split(";")
                             Dim picon As String = My.Forms.FormMain.BuildReferenceKey(serviceList)
-                            Dim piconrg As String = My.Settings.piconpath & "]" & type & "]" & by & "]" & picon & ".png"
+                            Dim PiconFile As String = My.Settings.piconpath & "]" & Style & "]" & Type & "]" & picon & ".png"
 
                             LB_Details.Text = Language.GetString("C_ExportCreatingPicon") & "! " & picon
                             LB_Status.Text = CStr(i + 1) + " von " + CStr(P_Status.Maximum)
 
-                            If File.Exists(piconrg) Then
-                                Dim CopyPath As String = My.Settings.exportpath & "]" & Date.Today & "]" & folderse & "]" & type & "]" & by & "]" & picon & ".png"
+                            If File.Exists(PiconFile) Then
+                                Dim CopyPath As String = My.Settings.exportpath & "]" & Date.Today & "]" & ServiceFolder & "]" & Style & "]" & Type & "]" & picon & ".png"
                                 If Not Directory.Exists(Path.GetDirectoryName(CopyPath)) Then
                                     Directory.CreateDirectory(Path.GetDirectoryName(CopyPath))
                                 End If
                                 If File.Exists(CopyPath) Then
-                                    copy += 1
+                                    OverwrittenCount += 1
                                 End If
-                                File.Copy(piconrg, CopyPath, True)
+                                File.Copy(PiconFile, CopyPath, True)
                                 PiconCount += 1
                             Else
                                 LanguageString = Language.GetString("C_PiconNotExisting")
-                                LanguageString = LanguageString.Replace("$ServiceString", type)
+                                LanguageString = LanguageString.Replace("$ServiceString", Style)
                                 LanguageString = LanguageString.Replace("$anylonganddatasting", piconname)
                                 LanguageString = LanguageString.Replace("($PiconrepoZugriff)", picon)
                                 My.Forms.FormLog.TB_Log.Text &= LanguageString & Environment.NewLine
-                                fehler += 1
+                                MissingCount += 1
                             End If
                     End Select
                     P_Status.PerformStep()
@@ -157,34 +157,34 @@ Partial Public Class FormProgress
                     CheckBindData.Filter = ""
                 End If
                 LanguageString = Language.GetString("U_TB_Log_ExportPicons")
-                LanguageString = LanguageString.Replace("$AnzahlSender", type)
+                LanguageString = LanguageString.Replace("$AnzahlSender", Style)
                 My.Forms.FormLog.TB_Log.Text &= Environment.NewLine
-                My.Forms.FormLog.TB_Log.Text &= LanguageString & " " + by & "- " & Language.GetString("Iūɠͣѭ") & ""
+                My.Forms.FormLog.TB_Log.Text &= LanguageString & " " + Type & "- " & Language.GetString("Iūɠͣѭ") & ""
                 My.Forms.FormLog.TB_Log.Text &= Environment.NewLine
                 P_Status.Value = 0
                 P_Status.Maximum = BouquetCheckBindData.Count
-                Dim was() As String = My.Settings.lastservicefile.Split("\")
-                Dim folderse As String = was(was.Length - 2)
+                Dim ServiceFileParts() As String = My.Settings.lastservicefile.Split("\")
+                Dim ServiceFolder As String = ServiceFileParts(ServiceFileParts.Length - 2)
                 For counter As Integer = 0 To BouquetCheckBindData.Count - 1
                     ID = ParseHexString(BouquetCheckBindData.Item(counter).Item(3))
                     PiconFiles += 1
                     LanguageString = Language.GetString("U_TB_Log_ExportPicons")
-                    LanguageString = LanguageString.Replace("$AnzahlSender", type)
-                    Me.Text = LanguageString & " " + by & "- " + CStr(Math.Round((counter / BouquetCheckBindData.Count * 100), 0)) + "%"
-                    Select Case by
+                    LanguageString = LanguageString.Replace("$AnzahlSender", Style)
+                    Me.Text = LanguageString & " " + Type & "- " + CStr(Math.Round((counter / BouquetCheckBindData.Count * 100), 0)) + "%"
+                    Select Case Type
                         Case "Servicename"
                             CheckBindData.RemoveFilter()
                             CheckBindData.Filter = "" & BouquetCheckBindData.Item(counter).Item(4) & "" & BouquetCheckBindData.Item(counter).Item(5) & "" & BouquetCheckBindData.Item(counter).Item(6) & "" & ID & "&"
 
                             Dim piconname As String = String.Empty
-                            Dim piconrg As String = String.Empty
+                            Dim PiconFile As String = String.Empty
                             If CheckBindData.Count > 0 Then
                                 If BouquetCheckBindData.Item(counter).Item(8) = "" Then
                                     piconname = CheckBindData.Item(0).Item(0)
                                 Else
                                     piconname = BouquetCheckBindData.Item(counter).Item(8)
                                 End If
-                                piconrg = My.Settings.piconpath & "]" & type & "]" & by & "]" & Regex.Replace(piconname, "[\\\:\*\?""<>\|]", My.Settings.replacechar) & ".png"
+                                PiconFile = My.Settings.piconpath & "]" & Style & "]" & Type & "]" & Regex.Replace(piconname, "[\\\:\*\?""<>\|]", My.Settings.replacechar) & ".png"
 
                             Else
                                 CheckBindData.RemoveFilter()
@@ -195,69 +195,69 @@ Partial Public Class FormProgress
                                     Else
                                         piconname = BouquetCheckBindData.Item(counter).Item(8)
                                     End If
-                                    piconrg = My.Settings.piconpath & "]" & type & "]" & by & "]" & Regex.Replace(piconname, "[\\\:\*\?""<>\|]", My.Settings.replacechar) & ".png"
+                                    PiconFile = My.Settings.piconpath & "]" & Style & "]" & Type & "]" & Regex.Replace(piconname, "[\\\:\*\?""<>\|]", My.Settings.replacechar) & ".png"
 
                                 End If
                             End If
                             LB_Details.Text = Language.GetString("C_ExportCreatingPicon") & "! " & piconname
                             LB_Status.Text = CStr(counter + 1) + " von " + CStr(P_Status.Maximum)
-                            If File.Exists(piconrg) Then
-                                Dim CopyPath As String = My.Settings.exportpath & "]" & Date.Today & "]" & folderse & "]" & type & "]" & by & "]" & Regex.Replace(piconname, "[\\\:\*\?""<>\|]", My.Settings.replacechar) & ".png"
+                            If File.Exists(PiconFile) Then
+                                Dim CopyPath As String = My.Settings.exportpath & "]" & Date.Today & "]" & ServiceFolder & "]" & Style & "]" & Type & "]" & Regex.Replace(piconname, "[\\\:\*\?""<>\|]", My.Settings.replacechar) & ".png"
                                 If Not Directory.Exists(Path.GetDirectoryName(CopyPath)) Then
                                     Directory.CreateDirectory(Path.GetDirectoryName(CopyPath))
                                 End If
                                 If File.Exists(CopyPath) Then
-                                    copy += 1
+                                    OverwrittenCount += 1
                                 End If
-                                File.Copy(piconrg, CopyPath, True)
+                                File.Copy(PiconFile, CopyPath, True)
                                 PiconCount += 1
                             Else
                                 LanguageString = Language.GetString("C_PiconNotExisting")
-                                LanguageString = LanguageString.Replace("$ServiceString", type)
+                                LanguageString = LanguageString.Replace("$ServiceString", Style)
                                 LanguageString = LanguageString.Replace("$anylonganddatasting", piconname)
                                 My.Forms.FormLog.TB_Log.Text &= LanguageString & Environment.NewLine
-                                fehler += 1
+                                MissingCount += 1
                             End If
                         Case "SNR_NS_ON_ES_TS"
                             CheckBindData.RemoveFilter()
                             CheckBindData.Filter = "" & BouquetCheckBindData.Item(counter).Item(4) & "" & BouquetCheckBindData.Item(counter).Item(5) & "" & BouquetCheckBindData.Item(counter).Item(6) & "" & ID & "&"
                             Dim piconname As String = String.Empty
-                            Dim piconsrg As String = String.Empty
-                            Dim piconrg As String = String.Empty
+                            Dim ReferenceKey As String = String.Empty
+                            Dim PiconFile As String = String.Empty
                             If CheckBindData.Count > 0 Then
                                 piconname = CheckBindData.Item(0).Item(0)
                                 Dim serviceList() As String = (CheckBindData.Item(0).Item(5) & ";" & CheckBindData.Item(0).Item(1) & ";" & CheckBindData.Item(0).Item(3) & ";" & CheckBindData.Item(0).Item(4) & ";" & ToHexString(CheckBindData.Item(0).Item(2))).Split(";")
-                                piconsrg = My.Forms.FormMain.BuildReferenceKey(serviceList)
-                                piconrg = My.Settings.piconpath & "]" & type & "]" & by & "]" & piconsrg & ".png"
+                                ReferenceKey = My.Forms.FormMain.BuildReferenceKey(serviceList)
+                                PiconFile = My.Settings.piconpath & "]" & Style & "]" & Type & "]" & ReferenceKey & ".png"
                             Else
                                 CheckBindData.RemoveFilter()
                                 CheckBindData.Filter = "" & BouquetCheckBindData.Item(counter).Item(4) & "" & BouquetCheckBindData.Item(counter).Item(5) & "" & BouquetCheckBindData.Item(counter).Item(6) & "&"
                                 If CheckBindData.Count > 0 Then
                                     piconname = CheckBindData.Item(0).Item(0)
                                     Dim serviceList() As String = (CheckBindData.Item(0).Item(5) & ";" & CheckBindData.Item(0).Item(1) & ";" & CheckBindData.Item(0).Item(3) & ";" & CheckBindData.Item(0).Item(4) & ";" & ToHexString(CheckBindData.Item(0).Item(2))).Split(";")
-                                    piconsrg = My.Forms.FormMain.BuildReferenceKey(serviceList)
-                                    piconrg = My.Settings.piconpath & "]" & type & "]" & by & "]" & piconsrg & ".png"
+                                    ReferenceKey = My.Forms.FormMain.BuildReferenceKey(serviceList)
+                                    PiconFile = My.Settings.piconpath & "]" & Style & "]" & Type & "]" & ReferenceKey & ".png"
                                 End If
                             End If
-                            LB_Details.Text = Language.GetString("C_ExportCreatingPicon") & "! " & piconsrg
+                            LB_Details.Text = Language.GetString("C_ExportCreatingPicon") & "! " & ReferenceKey
                             LB_Status.Text = CStr(counter + 1) + " von " + CStr(P_Status.Maximum)
-                            If File.Exists(piconrg) Then
-                                Dim CopyPath As String = My.Settings.exportpath & "]" & Date.Today & "]" & folderse & "]" & type & "]" & by & "]" & piconsrg & ".png"
+                            If File.Exists(PiconFile) Then
+                                Dim CopyPath As String = My.Settings.exportpath & "]" & Date.Today & "]" & ServiceFolder & "]" & Style & "]" & Type & "]" & ReferenceKey & ".png"
                                 If Not Directory.Exists(Path.GetDirectoryName(CopyPath)) Then
                                     Directory.CreateDirectory(Path.GetDirectoryName(CopyPath))
                                 End If
                                 If File.Exists(CopyPath) Then
-                                    copy += 1
+                                    OverwrittenCount += 1
                                 End If
-                                File.Copy(piconrg, CopyPath, True)
+                                File.Copy(PiconFile, CopyPath, True)
                                 PiconCount += 1
                             Else
                                 LanguageString = Language.GetString("C_PiconNotExisting")
-                                LanguageString = LanguageString.Replace("$ServiceString", type)
+                                LanguageString = LanguageString.Replace("$ServiceString", Style)
                                 LanguageString = LanguageString.Replace("$anylonganddatasting", piconname)
-                                LanguageString = LanguageString.Replace("($PiconrepoZugriff)", piconsrg)
+                                LanguageString = LanguageString.Replace("($PiconrepoZugriff)", ReferenceKey)
                                 My.Forms.FormLog.TB_Log.Text &= LanguageString & Environment.NewLine
-                                fehler += 1
+                                MissingCount += 1
                             End If
                     End Select
                     P_Status.PerformStep()
@@ -265,11 +265,11 @@ Partial Public Class FormProgress
                 Next
             End If
 
-            If fehler > 0 Then
+            If MissingCount > 0 Then
                 My.Forms.FormLog.TB_Log.Text &= Environment.NewLine
                 LanguageString = Language.GetString("U_TB_Log_ExportPiconsOK")
                 LanguageString = LanguageString.Replace("&ŇɆ", PiconFiles)
-                LanguageString = LanguageString.Replace("'ń", PiconFiles - copy - fehler)
+                LanguageString = LanguageString.Replace("'ń", PiconFiles - OverwrittenCount - MissingCount)
                 My.Forms.FormLog.TB_Log.Text += LanguageString & Environment.NewLine
                 My.Forms.FormLog.TB_Log.Text &= Environment.NewLine
             Else

@@ -175,18 +175,18 @@ Partial Public Class FormProgress
         Try
             Dim BytesRead As Integer
             Dim Buffer(1024) As Byte
-            Dim rResponse As Net.HttpWebRequest
-            Dim aResponse As Net.HttpWebResponse
-            Dim sTream As FileStream
+            Dim Request As Net.HttpWebRequest
+            Dim Response As Net.HttpWebResponse
+            Dim Target As FileStream
             Dim Reader As BinaryReader
             Dim Writer As BinaryWriter
 
-            rResponse = DirectCast(WebRequest.Create(strURL), Net.HttpWebRequest)
-            aResponse = DirectCast(rResponse.GetResponse, Net.HttpWebResponse)
+            Request = DirectCast(WebRequest.Create(strURL), Net.HttpWebRequest)
+            Response = DirectCast(Request.GetResponse, Net.HttpWebResponse)
 
-            sTream = New FileStream(strFile, FileMode.Create)
-            Reader = New BinaryReader(aResponse.GetResponseStream)
-            Writer = New BinaryWriter(sTream)
+            Target = New FileStream(strFile, FileMode.Create)
+            Reader = New BinaryReader(Response.GetResponseStream)
+            Writer = New BinaryWriter(Target)
 
             Do
                 BytesRead = Reader.Read(Buffer, 0, 1024)
@@ -195,7 +195,7 @@ Partial Public Class FormProgress
 
             Writer.Close()
             Reader.Close()
-            sTream.Close()
+            Target.Close()
         Catch ex As Exception
             FormMain.WriteErrorLog("Download", ex.ToString)
             MsgBox(Language.GetString("Downloaderror"), MsgBoxStyle.Critical, Language.GetString("DownloaderrorHead"))
@@ -205,16 +205,16 @@ Partial Public Class FormProgress
 
     ' Fetches the picons of a style and kind from the profile's picon folder on the receiver into piconpath\style\kind;
     ' the files of the folder itself here, its subfolders through CountDirectoryPicons (count) and DownloadDirectory.
-    Public Sub DownloadPicons(ByVal Data As String, ByVal Type As String)
+    Public Sub DownloadPicons(ByVal Style As String, ByVal Type As String)
         Try
             _processedCount = 0 : Picon = 0 : Links = 0 : PiconCount = 0
-            PiconStyle = Data : PiconType = Type
-            imagepath = My.Settings.piconpath & "\" & Data & "\" & Type & "\"
+            PiconStyle = Style : PiconType = Type
+            imagepath = My.Settings.piconpath & "\" & Style & "\" & Type & "\"
             subimagepath = imagepath : PiconSubPath = FormMain.PiconPath : CheckPath = FormMain.PiconPath
             If Not Directory.Exists(imagepath) Then Directory.CreateDirectory(imagepath)
 
             LanguageString = Language.GetString("TheFound")
-            FormLog.TB_Log.Text &= vbCrLf & LanguageString & ": " & Data & " " & Type & " <- " & FormMain.ProfilName & vbCrLf & vbCrLf
+            FormLog.TB_Log.Text &= vbCrLf & LanguageString & ": " & Style & " " & Type & " <- " & FormMain.ProfilName & vbCrLf & vbCrLf
 
             ftpclient = New Parsing.FtpClient
             ftpclient.PassiveMode = FormMain.Mode
@@ -234,7 +234,7 @@ Partial Public Class FormProgress
             P_Status.Maximum = PiconCount
 
             For Each Item As Parsing.FtpFileEntry In RootFiles
-                Me.Text = LanguageString & ": " & Data & " " & Type & " - " & Math.Round(_processedCount / P_Status.Maximum * 100, 0) & " %"
+                Me.Text = LanguageString & ": " & Style & " " & Type & " - " & Math.Round(_processedCount / P_Status.Maximum * 100, 0) & " %"
                 LB_Details.Text = Language.GetString("LoadingImageFile") & ": " & Item.Name
                 LB_Status.Text = _processedCount + 1 & "/" & P_Status.Maximum
                 Application.DoEvents()
@@ -255,14 +255,14 @@ Partial Public Class FormProgress
     End Sub
 
     ' Sends the picons of piconpath\style\kind (each .png) to the profile's picon folder on the receiver.
-    Public Sub UploadPicons(ByVal Data As String, ByVal Type As String)
+    Public Sub UploadPicons(ByVal Style As String, ByVal Type As String)
         Try
-            Dim LocalPath As String = My.Settings.piconpath & "\" & Data & "\" & Type & "\"
+            Dim LocalPath As String = My.Settings.piconpath & "\" & Style & "\" & Type & "\"
             If Not Directory.Exists(LocalPath) Then Directory.CreateDirectory(LocalPath)
             Dim UploadFiles As FileInfo() = New DirectoryInfo(LocalPath).GetFiles("*.png")
 
             LanguageString = Language.GetString("ExportStatus")
-            FormLog.TB_Log.Text &= vbCrLf & LanguageString & ": " & Data & " " & Type & " -> " & FormMain.ProfilName & vbCrLf & vbCrLf
+            FormLog.TB_Log.Text &= vbCrLf & LanguageString & ": " & Style & " " & Type & " -> " & FormMain.ProfilName & vbCrLf & vbCrLf
             P_Status.Value = 0
             P_Status.Maximum = UploadFiles.Length
 
@@ -271,7 +271,7 @@ Partial Public Class FormProgress
             Upload.Connect(My.Settings.ftptimeout, FormMain.HostAddress, FormMain.Port)
             Upload.Login(My.Settings.ftptimeout, FormMain.UserName, FormMain.Password)
             For Index As Integer = 0 To UploadFiles.Length - 1
-                Me.Text = LanguageString & ": " & Data & " " & Type & " - " & Math.Round(Index / UploadFiles.Length * 100, 0) & " %"
+                Me.Text = LanguageString & ": " & Style & " " & Type & " - " & Math.Round(Index / UploadFiles.Length * 100, 0) & " %"
                 LB_Details.Text = Language.GetString("UploadingFile") & ": " & UploadFiles(Index).Name
                 LB_Status.Text = Index + 1 & "/" & P_Status.Maximum
                 Application.DoEvents()
@@ -288,25 +288,25 @@ Partial Public Class FormProgress
     End Sub
 
     ' Checks the symlink list of a style and kind: each link whose target picon is missing goes into the log.
-    Public Sub CheckSymlinks(ByVal Data As String, ByVal Type As String)
+    Public Sub CheckSymlinks(ByVal Style As String, ByVal Type As String)
         Try
             Dim Checked As Integer = 0
             Dim Missing As Integer = 0
             Dim SymlinkRows As DataRow() = SymlinkData.Tables(0).Select()
 
             LanguageString = Language.GetString("MI_CheckSymlinks")
-            FormLog.TB_Log.Text &= vbCrLf & LanguageString & ": " & Data & " " & Type & vbCrLf & vbCrLf
+            FormLog.TB_Log.Text &= vbCrLf & LanguageString & ": " & Style & " " & Type & vbCrLf & vbCrLf
             P_Status.Value = 0
             P_Status.Maximum = SymlinkRows.Length
 
             For Each Link As DataRow In SymlinkRows
-                If Link("vŰɺͮѤ").ToString = Data AndAlso Link("pźɲͤ").ToString = Type Then
+                If Link("vŰɺͮѤ").ToString = Style AndAlso Link("pźɲͤ").ToString = Type Then
                     Checked += 1
-                    Me.Text = LanguageString & ": " & Data & " " & Type & " - " & Math.Round(P_Status.Value / P_Status.Maximum * 100, 0) & " %"
+                    Me.Text = LanguageString & ": " & Style & " " & Type & " - " & Math.Round(P_Status.Value / P_Status.Maximum * 100, 0) & " %"
                     LB_Details.Text = Path.GetFileName(Link("jŢɯͤ").ToString)
                     LB_Status.Text = P_Status.Value + 1 & "/" & P_Status.Maximum
                     If Not File.Exists(My.Settings.piconpath & Link("qŧɧ").ToString) Then
-                        FormLog.TB_Log.Text &= Language.GetString("C_PiconNotExisting").Replace("$ServiceString", Data).Replace("$anylonganddatasting", Link("jŢɯͤ").ToString & " -> " & Link("qŧɧ").ToString) & vbCrLf
+                        FormLog.TB_Log.Text &= Language.GetString("C_PiconNotExisting").Replace("$ServiceString", Style).Replace("$anylonganddatasting", Link("jŢɯͤ").ToString & " -> " & Link("qŧɧ").ToString) & vbCrLf
                         Missing += 1
                     End If
                 End If
