@@ -16,36 +16,36 @@ Partial Public Class FormProgress
                 End If
             Next
             FormMain.BouquetSort.RemoveFilter()
-            For x As Integer = 0 To FormMain.BouquetFileList.Count - 1
+            For FileIndex As Integer = 0 To FormMain.BouquetFileList.Count - 1
                 FormMain.BouquetSort.RemoveFilter()
-                FormMain.BouquetSort.Filter = "filename='" & FormMain.BouquetFileList(x).Replace("'", "''") & "'"
-                Dim sw As New System.IO.StreamWriter(System.IO.Path.GetDirectoryName(FileName) & "\" & FormMain.BouquetFileList(x))
+                FormMain.BouquetSort.Filter = "filename='" & FormMain.BouquetFileList(FileIndex).Replace("'", "''") & "'"
+                Dim Writer As New System.IO.StreamWriter(System.IO.Path.GetDirectoryName(FileName) & "\" & FormMain.BouquetFileList(FileIndex))
                 Me.Text = Language.GetString("UploadChannels")
-                LB_Details.Text = Language.GetString("UploadingFile") & ": " & FormMain.BouquetFileList(x)
-                LB_Status.Text = (x + TypeIndex).ToString & "/" & (FormMain.BouquetFileList.Count + (TypeIndex - 1)).ToString
+                LB_Details.Text = Language.GetString("UploadingFile") & ": " & FormMain.BouquetFileList(FileIndex)
+                LB_Status.Text = (FileIndex + TypeIndex).ToString & "/" & (FormMain.BouquetFileList.Count + (TypeIndex - 1)).ToString
                 System.Windows.Forms.Application.DoEvents()
                 If FormMain.BouquetSort.Count > 0 Then
-                    sw.WriteLine("#NAME " & FormMain.BouquetSort.Item(0).Item(0))
+                    Writer.WriteLine("#NAME " & FormMain.BouquetSort.Item(0).Item(0))
                 End If
                 For i As Integer = 0 To FormMain.BouquetSort.Count - 1
                     Dim TagType As String = FormMain.BouquetSort.Item(i).Item(8)
                     If FormMain.BoxType = "Gİ" Then
-                        sw.WriteLine("0;" & FormMain.BouquetSort.Item(i).Item(1) & ";" & FormMain.BouquetSort.Item(i).Item(2) & ";" & FormMain.BouquetSort.Item(i).Item(3) & ";" & ToHexString(FormMain.BouquetSort.Item(i).Item(4)) & ";" & ToHexString(FormMain.BouquetSort.Item(i).Item(5)) & ";" _
+                        Writer.WriteLine("0;" & FormMain.BouquetSort.Item(i).Item(1) & ";" & FormMain.BouquetSort.Item(i).Item(2) & ";" & FormMain.BouquetSort.Item(i).Item(3) & ";" & ToHexString(FormMain.BouquetSort.Item(i).Item(4)) & ";" & ToHexString(FormMain.BouquetSort.Item(i).Item(5)) & ";" _
                                      & ToHexString(FormMain.BouquetSort.Item(i).Item(6)) & ";" & ToHexString(FormMain.BouquetSort.Item(i).Item(7)) & "")
-                        If TagType <> "" Then : sw.WriteLine("" & TagType)
+                        If TagType <> "" Then : Writer.WriteLine("" & TagType)
                         End If
                     ElseIf FormMain.BoxType = "Gĳ" Then
-                        sw.WriteLine("0;" & FormMain.BouquetSort.Item(i).Item(1) & ";" & FormMain.BouquetSort.Item(i).Item(2) & ";" & FormMain.BouquetSort.Item(i).Item(3) & ";" & ToHexString(FormMain.BouquetSort.Item(i).Item(4)) & ";" & ToHexString(FormMain.BouquetSort.Item(i).Item(5)) & ";" _
+                        Writer.WriteLine("0;" & FormMain.BouquetSort.Item(i).Item(1) & ";" & FormMain.BouquetSort.Item(i).Item(2) & ";" & FormMain.BouquetSort.Item(i).Item(3) & ";" & ToHexString(FormMain.BouquetSort.Item(i).Item(4)) & ";" & ToHexString(FormMain.BouquetSort.Item(i).Item(5)) & ";" _
                                   & ToHexString(FormMain.BouquetSort.Item(i).Item(6)) & ";" & ToHexString(FormMain.BouquetSort.Item(i).Item(7)) & "")
-                        If TagType <> "" Then : sw.WriteLine("" & TagType.Replace(":", ";"))
+                        If TagType <> "" Then : Writer.WriteLine("" & TagType.Replace(":", ";"))
                         End If
                     End If
                     P_Status.PerformStep()
                     System.Windows.Forms.Application.DoEvents()
                 Next
-                sw.WriteLine("")
-                sw.Write("")
-                sw.Close()
+                Writer.WriteLine("")
+                Writer.Write("")
+                Writer.Close()
             Next
         Catch ex As Exception
             My.Forms.FormMain.WriteErrorLog("", ex.ToString)
@@ -53,9 +53,9 @@ Partial Public Class FormProgress
         End Try
     End Sub
 
-    Sub ConnectTelnet(ByVal FTPip As String, ByVal FTPport As Integer)
+    Sub ConnectTelnet(ByVal Host As String, ByVal Port As Integer)
         Try
-            Dim endPoint As New System.Net.IPEndPoint(System.Net.IPAddress.Parse(FTPip), FTPport)
+            Dim endPoint As New System.Net.IPEndPoint(System.Net.IPAddress.Parse(Host), Port)
             Telnet = New System.Net.Sockets.Socket(System.Net.Sockets.AddressFamily.InterNetwork, System.Net.Sockets.SocketType.Stream, System.Net.Sockets.ProtocolType.Tcp)
             Telnet.Connect(endPoint)
             System.Threading.Thread.Sleep(My.Settings.telnetconnect)
@@ -65,9 +65,9 @@ Partial Public Class FormProgress
         End Try
     End Sub
 
-    Sub SendTelnetCommand(ByVal befehl As String)
+    Sub SendTelnetCommand(ByVal Command As String)
         Try
-            Dim data As Byte() = System.Text.Encoding.Default.GetBytes(befehl & vbCrLf)
+            Dim data As Byte() = System.Text.Encoding.Default.GetBytes(Command & vbCrLf)
             If Telnet.Connected = False Then : Else
                 Telnet.Send(data, data.Length, System.Net.Sockets.SocketFlags.None)
                 System.Threading.Thread.Sleep(My.Settings.telnetcommand)

@@ -31,9 +31,9 @@ Partial Public Class FormProgress
                 'write each favourite
                 FormMain.BouquetSort.RemoveFilter()
                 FormMain.BouquetSort.Filter = StringDecoder.agl("")
-                For i1 As Integer = 0 To FormMain.BouquetSort.Count - 1
+                For BouquetIndex As Integer = 0 To FormMain.BouquetSort.Count - 1
                     FormMain.BouquetSort.RemoveFilter()
-                    FormMain.BouquetSort.Filter = StringDecoder.agl("") & CStr(i1) & StringDecoder.agl("&")
+                    FormMain.BouquetSort.Filter = StringDecoder.agl("") & CStr(BouquetIndex) & StringDecoder.agl("&")
 
                     Me.Text = Language.GetString(StringDecoder.agl("WŢɴͤ"))
                     LB_Details.Text = Language.GetString(StringDecoder.agl("")) & StringDecoder.agl("")
@@ -68,9 +68,9 @@ Partial Public Class FormProgress
                 'write each favourite
                 FormMain.BouquetSort.RemoveFilter()
                 FormMain.BouquetSort.Filter = StringDecoder.agl("")
-                For i2 As Integer = 0 To FormMain.BouquetSort.Count - 1
+                For BouquetIndex As Integer = 0 To FormMain.BouquetSort.Count - 1
                     FormMain.BouquetSort.RemoveFilter()
-                    FormMain.BouquetSort.Filter = StringDecoder.agl("") & CStr(i2) & StringDecoder.agl("&")
+                    FormMain.BouquetSort.Filter = StringDecoder.agl("") & CStr(BouquetIndex) & StringDecoder.agl("&")
 
                     Me.Text = Language.GetString(StringDecoder.agl("WŢɴͤ"))
                     LB_Details.Text = Language.GetString(StringDecoder.agl("")) & StringDecoder.agl("")
@@ -119,9 +119,9 @@ Partial Public Class FormProgress
                 FormMain.BouquetSort.RemoveFilter()
                 FormMain.BouquetSort.Filter = StringDecoder.agl("")
 
-                For i2 As Integer = 0 To FormMain.BouquetSort.Count - 1
+                For BouquetIndex As Integer = 0 To FormMain.BouquetSort.Count - 1
                     FormMain.BouquetSort.RemoveFilter()
-                    FormMain.BouquetSort.Filter = StringDecoder.agl("") & CStr(i2) & StringDecoder.agl("&")
+                    FormMain.BouquetSort.Filter = StringDecoder.agl("") & CStr(BouquetIndex) & StringDecoder.agl("&")
 
                     Me.Text = Language.GetString(StringDecoder.agl("WŢɴͤ"))
                     LB_Details.Text = Language.GetString(StringDecoder.agl("")) & StringDecoder.agl("")
@@ -169,10 +169,10 @@ Partial Public Class FormProgress
                 FormMain.BouquetSort.RemoveFilter()
                 FormMain.BouquetSort.Filter = StringDecoder.agl("")
 
-                For i3 As Integer = 0 To FormMain.BouquetSort.Count - 1
+                For BouquetIndex As Integer = 0 To FormMain.BouquetSort.Count - 1
 
                     FormMain.BouquetSort.RemoveFilter()
-                    FormMain.BouquetSort.Filter = StringDecoder.agl("") & CStr(i3) & StringDecoder.agl("&")
+                    FormMain.BouquetSort.Filter = StringDecoder.agl("") & CStr(BouquetIndex) & StringDecoder.agl("&")
 
                     Me.Text = Language.GetString(StringDecoder.agl("WŢɴͤ"))
                     LB_Details.Text = Language.GetString(StringDecoder.agl("")) & StringDecoder.agl("")
@@ -192,19 +192,19 @@ Partial Public Class FormProgress
 
                         End If
                         'write each favourite
-                        Dim ref1 As String = CStr(CallByName(FormMain.BouquetSort.Item(0), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
-                        Dim refParts As String() = ref1.Split("."c)
+                        Dim bouquetName As String = CStr(CallByName(FormMain.BouquetSort.Item(0), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
+                        Dim bouquetParts As String() = bouquetName.Split("."c)
                         If SelectType = StringDecoder.agl("") Then
                             FormMain.SortSource.RemoveFilter()
                             FormMain.SortSource.DataSource = FormMain.ServiceData.Tables(1)
                             Dim ref As String = CStr(CallByName(FormMain.SortSource.Item(0), StringDecoder.agl("qŭɶ"), CallType.Get, 0))
-                            writer.WriteLine(StringDecoder.agl("") & refParts(1) & StringDecoder.agl("") & E1Path & ref1)
+                            writer.WriteLine(StringDecoder.agl("") & bouquetParts(1) & StringDecoder.agl("") & E1Path & bouquetName)
                             writer.WriteLine(StringDecoder.agl(""))
-                            writer.WriteLine(E1Path & ref1)
+                            writer.WriteLine(E1Path & bouquetName)
                         Else
-                            writer.WriteLine(StringDecoder.agl("") & refParts(1) & StringDecoder.agl("") & FormMain.BouquetPath & ref1)
+                            writer.WriteLine(StringDecoder.agl("") & bouquetParts(1) & StringDecoder.agl("") & FormMain.BouquetPath & bouquetName)
                             writer.WriteLine(StringDecoder.agl(""))
-                            writer.WriteLine(FormMain.BouquetPath & ref1)
+                            writer.WriteLine(FormMain.BouquetPath & bouquetName)
                         End If
                     End If
                 Next
@@ -214,8 +214,8 @@ Partial Public Class FormProgress
 
             End If
 
-        Catch xe As Exception
-            FormMain.WriteErrorLog(StringDecoder.agl(""), xe.ToString)
+        Catch ex As Exception
+            FormMain.WriteErrorLog(StringDecoder.agl(""), ex.ToString)
             MsgBox(Language.GetString(StringDecoder.agl("")), MsgBoxStyle.Critical, Language.GetString(StringDecoder.agl("@Ŷɱͭѳ")))
         End Try
     End Sub
