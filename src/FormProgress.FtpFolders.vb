@@ -27,7 +27,7 @@ Partial Public Class FormProgress
             PiconSubPath &= ItemInfo.Name & "."
             subimagepath &= ItemInfo.Name & "."
 
-            For Each KeyItem As FtpFileEntry In ftpclient.GetSubContent(CInt(My.Settings.ftptimeout), PiconSubPath)
+            For Each KeyItem As FtpFileEntry In ftpclient.GetSubContent(My.Settings.ftptimeout, PiconSubPath)
                 Me.Text = LanguageString & """ĩ" & PiconType & "-ģȯ̡" & Math.Round((_processedCount / P_Status.Maximum) * 100, 0) & "$"
 
                 Select Case KeyItem.ItemType
@@ -56,7 +56,7 @@ Partial Public Class FormProgress
                                         End If
                                     End If
 
-                                    ftpclient.DownloadImageFile(CInt(My.Settings.ftptimeout), subimagepath & imageName, PiconSubPath & KeyItem.Name)
+                                    ftpclient.DownloadImageFile(My.Settings.ftptimeout, subimagepath & imageName, PiconSubPath & KeyItem.Name)
 
                                     LB_Details.Text = Language.GetString("LoadingFinished") & "!" & IO.Path.GetFileName(imageName)
                                     Application.DoEvents()
@@ -74,7 +74,7 @@ Partial Public Class FormProgress
                                     LB_Details.Text = Language.GetString("LoadingImageFile") & "!" & IO.Path.GetFileName(imageName)
                                     Application.DoEvents()
 
-                                    ftpclient.DownloadImageFile(CInt(My.Settings.ftptimeout), subimagepath & imageName, PiconSubPath & KeyItem.Name)
+                                    ftpclient.DownloadImageFile(My.Settings.ftptimeout, subimagepath & imageName, PiconSubPath & KeyItem.Name)
 
                                     LB_Details.Text = Language.GetString("LoadingFinished") & "!" & IO.Path.GetFileName(imageName)
                                     Application.DoEvents()
@@ -182,7 +182,7 @@ Partial Public Class FormProgress
 
             Next
 
-            For Each SubItem As FtpFileEntry In ftpclient.GetSubContent(CInt(My.Settings.ftptimeout), PiconSubPath)
+            For Each SubItem As FtpFileEntry In ftpclient.GetSubContent(My.Settings.ftptimeout, PiconSubPath)
                 If SubItem.ItemType = FileKind.Folder Then
                     DownloadDirectory(SubItem)
                 End If
@@ -206,7 +206,7 @@ Partial Public Class FormProgress
 
             CheckPath &= ItemInfo.Name & "."
 
-            For Each KeyItem As FtpFileEntry In ftpclient.GetSubContent(CInt(My.Settings.ftptimeout), CheckPath)
+            For Each KeyItem As FtpFileEntry In ftpclient.GetSubContent(My.Settings.ftptimeout, CheckPath)
 
                 Select Case KeyItem.ItemType
                     Case FileKind.File

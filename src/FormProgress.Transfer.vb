@@ -150,7 +150,7 @@ Partial Public Class FormProgress
         FormMain.UploadProfile(FormMain.Profile)
 
         Try
-            If FormMain.BoxType = "Gİ" And CBool(My.Settings.autoreload) Then
+            If FormMain.BoxType = "Gİ" And My.Settings.autoreload Then
                 LB_Status.Text = ""
                 Text = Language.GetString("Reload")
                 LB_Details.Text = Language.GetString("Reload_details")
@@ -160,7 +160,7 @@ Partial Public Class FormProgress
                 ConnectTelnet(FormMain.HostAddress, My.Settings.telnetport) 'Connect
                 If My.Settings.telnetlogin = True Then SendTelnetCommand(My.Settings.telnetuser) 'TelnetUser
                 If My.Settings.telnetlogin2 = True Then SendTelnetCommand(My.Settings.telnetpassword) 'TelnetPassword
-                SendTelnetCommand(Chr(13))
+                SendTelnetCommand(vbCr)
                 System.Threading.Thread.Sleep(My.Settings.telnetconnect)
                 Telnet.Disconnect(False) ' Close
                 Telnet.Close()
