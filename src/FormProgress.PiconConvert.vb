@@ -56,13 +56,11 @@ Partial Public Class FormProgress
                         TargetFile = My.Settings.piconpath & "\" & DestinationStyle & "\" & My.Forms.FormConvert.Type & "\" & IO.Path.GetFileName(RelativeFile)
                     End If
 
-                    Dim tmpnewfile As String = TargetFile
-
                     SourceFileInfo = New FileInfo(SourceFile)
 
                     If SourceFileInfo.Length > 0 Then
-                        If File.Exists(tmpnewfile) = True Then
-                            TargetFileInfo = New FileInfo(tmpnewfile)
+                        If File.Exists(TargetFile) = True Then
+                            TargetFileInfo = New FileInfo(TargetFile)
                             If TargetFileInfo.Length > 0 Then
                                 Dim SourcePicon As Image = My.Forms.FormMain.LoadImageFromFile(SourceFile)
 
@@ -109,15 +107,15 @@ Partial Public Class FormProgress
 
                                 pngquant.WaitForExit()
                                 If pngquant.HasExited = True Then
-                                    If Directory.Exists(IO.Path.GetDirectoryName(tmpnewfile)) = False Then 'Pfad erstellen, wenn nicht vorhanden
-                                        Directory.CreateDirectory(IO.Path.GetDirectoryName(tmpnewfile))
+                                    If Directory.Exists(IO.Path.GetDirectoryName(TargetFile)) = False Then 'Pfad erstellen, wenn nicht vorhanden
+                                        Directory.CreateDirectory(IO.Path.GetDirectoryName(TargetFile))
                                     End If
-                                    File.Copy(My.Forms.FormConvert.tmpPath & "", tmpnewfile, True)
+                                    File.Copy(My.Forms.FormConvert.tmpPath & "", TargetFile, True)
                                     PiconCount += 1
                                 End If
                                 pngquant.Dispose()
                             Else
-                                My.Forms.FormLog.TB_Log.Text &= Language.GetString("PiconSource").Replace("XXX", IO.Path.GetFileName(tmpnewfile)) & vbCrLf
+                                My.Forms.FormLog.TB_Log.Text &= Language.GetString("PiconSource").Replace("XXX", IO.Path.GetFileName(TargetFile)) & vbCrLf
                                 FailedCount += 1
                             End If
                         Else
@@ -165,16 +163,16 @@ Partial Public Class FormProgress
 
                             pngquant.WaitForExit()
                             If pngquant.HasExited = True Then
-                                If Directory.Exists(IO.Path.GetDirectoryName(tmpnewfile)) = False Then 'Pfad erstellen, wenn nicht vorhanden
-                                    Directory.CreateDirectory(IO.Path.GetDirectoryName(tmpnewfile))
+                                If Directory.Exists(IO.Path.GetDirectoryName(TargetFile)) = False Then 'Pfad erstellen, wenn nicht vorhanden
+                                    Directory.CreateDirectory(IO.Path.GetDirectoryName(TargetFile))
                                 End If
-                                File.Copy(My.Forms.FormConvert.tmpPath & "", tmpnewfile, True)
+                                File.Copy(My.Forms.FormConvert.tmpPath & "", TargetFile, True)
                                 PiconCount += 1
                             End If
                             pngquant.Dispose()
                         End If
                     Else
-                        My.Forms.FormLog.TB_Log.Text &= Language.GetString("PiconSource").Replace("XXX", IO.Path.GetFileName(tmpnewfile)) & vbCrLf
+                        My.Forms.FormLog.TB_Log.Text &= Language.GetString("PiconSource").Replace("XXX", IO.Path.GetFileName(TargetFile)) & vbCrLf
                         FailedCount += 1
                     End If
                 Else

@@ -64,7 +64,6 @@ Partial Public Class FormProgress
 
                         End Select
                     ElseIf Type = "Comfirm" Then
-                        Dim SearchName As String = PiconFile
                         Dim NameParts() As String = System.IO.Path.GetFileName(PiconFile).Split("_")
                         Dim RelativeName As String = PiconFile
                         RelativeName = RelativeName.Replace(SourceFolder, "")
@@ -190,7 +189,6 @@ Partial Public Class FormProgress
 
                         End Select
                     ElseIf Type = "Comfirm" Then
-                        Dim SearchName As String = PiconFile
                         Dim NameParts() As String = System.IO.Path.GetFileName(PiconFile).Split("_")
                         Dim RelativeName As String = PiconFile
                         RelativeName = RelativeName.Replace(SourceFolder, "")

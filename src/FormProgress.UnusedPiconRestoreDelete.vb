@@ -55,10 +55,6 @@ Partial Public Class FormProgress
                         My.Forms.FormLog.TB_Log.Text += LanguageString + "" + vbCrLf
                         RestoredCount = RestoredCount + 1
                     Case "32CAT_TAG"
-                        Dim tmp As String = sourceFile
-                        Dim config = sourceFile
-                        Dim split As String() = config.Split("_")
-
                         Dim RelativeName As String = sourceFile
                         RelativeName = RelativeName.Replace(AsideFolder, "")
 
