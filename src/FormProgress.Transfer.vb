@@ -8,7 +8,7 @@ Partial Public Class FormProgress
 
     'Telnet
 
-    Public Sub RunAllPiconDownloads()
+    Public Sub RunImportFromProfile()
         FormLog.TB_Log.Clear()
         FormMain.LoadNetworkProfile(FormMain.Profile)
         If FormSelect.CB_SDPiconsName.Checked = True Then
@@ -33,87 +33,87 @@ Partial Public Class FormProgress
         FormLog.ShowDialog()
     End Sub
 
-    Public Sub RunSelectedPiconDownloads()
+    Public Sub RunImportLocal()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked = True Then
-            CopyPictures("QŅ", "JŢɯͤ")
+            ImportLocalPicons("QŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_HDPiconsName.Checked = True Then
-            CopyPictures("JŅ", "JŢɯͤ")
+            ImportLocalPicons("JŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_3DPiconsName.Checked = True Then
-            CopyPictures("1Ņ", "JŢɯͤ")
+            ImportLocalPicons("1Ņ", "JŢɯͤ")
         End If
         If FormSelect.CB_SDPiconsReference.Checked = True Then
-            CopyPictures("QŅ", "")
+            ImportLocalPicons("QŅ", "")
         End If
         If FormSelect.CB_HDPiconsReference.Checked = True Then
-            CopyPictures("JŅ", "")
+            ImportLocalPicons("JŅ", "")
         End If
         If FormSelect.CB_3DPiconsReference.Checked = True Then
-            CopyPictures("1Ņ", "")
+            ImportLocalPicons("1Ņ", "")
         End If
         Me.Close()
         FormLog.ShowDialog()
     End Sub
 
-    Public Sub RunPiconDownloadsWithReset()
+    Public Sub RunExportToProfile()
         FormLog.TB_Log.Clear()
         FormMain.LoadNetworkProfile(FormMain.Profile)
         If FormSelect.CB_SDPiconsName.Checked = True Then
-            SyncPicons("QŅ", "JŢɯͤ")
+            UploadPicons("QŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_HDPiconsName.Checked = True Then
-            SyncPicons("JŅ", "JŢɯͤ")
+            UploadPicons("JŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_3DPiconsName.Checked = True Then
-            SyncPicons("1Ņ", "JŢɯͤ")
+            UploadPicons("1Ņ", "JŢɯͤ")
         End If
         If FormSelect.CB_SDPiconsReference.Checked = True Then
-            SyncPicons("QŅ", "")
+            UploadPicons("QŅ", "")
         End If
         If FormSelect.CB_HDPiconsReference.Checked = True Then
-            SyncPicons("JŅ", "")
+            UploadPicons("JŅ", "")
         End If
         If FormSelect.CB_3DPiconsReference.Checked = True Then
-            SyncPicons("1Ņ", "")
+            UploadPicons("1Ņ", "")
         End If
         Me.Close()
         FormLog.ShowDialog()
     End Sub
 
-    Public Sub RunPiconDownloadsWithoutReset()
+    Public Sub RunCreatePicons()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked = True Then
-            SyncPicons2("QŅ", "JŢɯͤ")
+            CreatePicons("QŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_HDPiconsName.Checked = True Then
-            SyncPicons2("JŅ", "JŢɯͤ")
+            CreatePicons("JŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_3DPiconsName.Checked = True Then
-            SyncPicons2("1Ņ", "JŢɯͤ")
+            CreatePicons("1Ņ", "JŢɯͤ")
         End If
         If FormSelect.CB_SDPiconsReference.Checked = True Then
-            SyncPicons2("QŅ", "")
+            CreatePicons("QŅ", "")
         End If
         If FormSelect.CB_HDPiconsReference.Checked = True Then
-            SyncPicons2("JŅ", "")
+            CreatePicons("JŅ", "")
         End If
         If FormSelect.CB_3DPiconsReference.Checked = True Then
-            SyncPicons2("1Ņ", "")
+            CreatePicons("1Ņ", "")
         End If
         Me.Close()
         FormLog.ShowDialog()
     End Sub
 
-    Public Sub CloseAndShowLog()
+    Public Sub RunConvertPicons()
         FormLog.TB_Log.Clear()
         GeneratePicons()
         Me.Close()
         FormLog.ShowDialog()
     End Sub
 
-    Public Sub SaveSelectedFile()
+    Public Sub SaveChannelListToFile()
         LoadBouquetFiles()
         If FormMain.F_Save.FileName <> "" Then
             If FormMain.F_Save.FilterIndex = 1 Then
@@ -122,27 +122,27 @@ Partial Public Class FormProgress
                 FormMain.BoxType = "Gĳ"
             End If
             ExportServices(FormMain.F_Save.FileName)
-            ExportBouquet(FormMain.F_Save.FileName)
+            ExportBouquetIndex(FormMain.F_Save.FileName)
             ExportBouquets(FormMain.F_Save.FileName)
         Else
             ExportServices(My.Settings.lastsourcefile)
-            ExportBouquet(My.Settings.lastsourcefile)
+            ExportBouquetIndex(My.Settings.lastsourcefile)
             ExportBouquets(My.Settings.lastsourcefile)
         End If
         Me.Close()
     End Sub
 
-    Public Sub ConnectAndLoadFiles()
+    Public Sub SaveChannelListToProfile()
         FormMain.LoadNetworkProfile(FormMain.Profile)
         LoadBouquetFiles()
 
         If FormMain.BoxType = "Gİ" Then
             ExportServices(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & "\.001")
-            ExportBouquet(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & "\.001")
+            ExportBouquetIndex(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & "\.001")
             ExportBouquets(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & "\.001")
         ElseIf FormMain.BoxType = "Gĳ" Then
             ExportServices(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & "\.002")
-            ExportBouquet(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & "\.002")
+            ExportBouquetIndex(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & "\.002")
             ExportBouquets(System.IO.Path.GetDirectoryName(My.Settings.lastsourcefile) & "\.002")
         End If
 
@@ -150,7 +150,7 @@ Partial Public Class FormProgress
         FormMain.UploadProfile(FormMain.Profile)
 
         Try
-            If FormMain.BoxType = "Gİ" And CBool(My.Settings.autoreload) Then
+            If FormMain.BoxType = "Gİ" And My.Settings.autoreload Then
                 LB_Status.Text = ""
                 Text = Language.GetString("Reload")
                 LB_Details.Text = Language.GetString("Reload_details")
@@ -160,7 +160,7 @@ Partial Public Class FormProgress
                 ConnectTelnet(FormMain.HostAddress, My.Settings.telnetport) 'Connect
                 If My.Settings.telnetlogin = True Then SendTelnetCommand(My.Settings.telnetuser) 'TelnetUser
                 If My.Settings.telnetlogin2 = True Then SendTelnetCommand(My.Settings.telnetpassword) 'TelnetPassword
-                SendTelnetCommand(Chr(13))
+                SendTelnetCommand(vbCr)
                 System.Threading.Thread.Sleep(My.Settings.telnetconnect)
                 Telnet.Disconnect(False) ' Close
                 Telnet.Close()
@@ -175,18 +175,18 @@ Partial Public Class FormProgress
         Try
             Dim BytesRead As Integer
             Dim Buffer(1024) As Byte
-            Dim rResponse As Net.HttpWebRequest
-            Dim aResponse As Net.HttpWebResponse
-            Dim sTream As FileStream
+            Dim Request As Net.HttpWebRequest
+            Dim Response As Net.HttpWebResponse
+            Dim Target As FileStream
             Dim Reader As BinaryReader
             Dim Writer As BinaryWriter
 
-            rResponse = DirectCast(WebRequest.Create(strURL), Net.HttpWebRequest)
-            aResponse = DirectCast(rResponse.GetResponse, Net.HttpWebResponse)
+            Request = DirectCast(WebRequest.Create(strURL), Net.HttpWebRequest)
+            Response = DirectCast(Request.GetResponse, Net.HttpWebResponse)
 
-            sTream = New FileStream(strFile, FileMode.Create)
-            Reader = New BinaryReader(aResponse.GetResponseStream)
-            Writer = New BinaryWriter(sTream)
+            Target = New FileStream(strFile, FileMode.Create)
+            Reader = New BinaryReader(Response.GetResponseStream)
+            Writer = New BinaryWriter(Target)
 
             Do
                 BytesRead = Reader.Read(Buffer, 0, 1024)
@@ -195,7 +195,7 @@ Partial Public Class FormProgress
 
             Writer.Close()
             Reader.Close()
-            sTream.Close()
+            Target.Close()
         Catch ex As Exception
             FormMain.WriteErrorLog("Download", ex.ToString)
             MsgBox(Language.GetString("Downloaderror"), MsgBoxStyle.Critical, Language.GetString("DownloaderrorHead"))
@@ -204,17 +204,17 @@ Partial Public Class FormProgress
     End Sub
 
     ' Fetches the picons of a style and kind from the profile's picon folder on the receiver into piconpath\style\kind;
-    ' the files of the folder itself here, its subfolders through ScanDirectory (count) and DownloadDirectory.
-    Public Sub DownloadPicons(ByVal Data As String, ByVal Type As String)
+    ' the files of the folder itself here, its subfolders through CountDirectoryPicons (count) and DownloadDirectory.
+    Public Sub DownloadPicons(ByVal Style As String, ByVal Type As String)
         Try
             _processedCount = 0 : Picon = 0 : Links = 0 : PiconCount = 0
-            PiconStyle = Data : PiconType = Type
-            imagepath = My.Settings.piconpath & "\" & Data & "\" & Type & "\"
+            PiconStyle = Style : PiconType = Type
+            imagepath = My.Settings.piconpath & "\" & Style & "\" & Type & "\"
             subimagepath = imagepath : PiconSubPath = FormMain.PiconPath : CheckPath = FormMain.PiconPath
             If Not Directory.Exists(imagepath) Then Directory.CreateDirectory(imagepath)
 
             LanguageString = Language.GetString("TheFound")
-            FormLog.TB_Log.Text &= vbCrLf & LanguageString & ": " & Data & " " & Type & " <- " & FormMain.ProfilName & vbCrLf & vbCrLf
+            FormLog.TB_Log.Text &= vbCrLf & LanguageString & ": " & Style & " " & Type & " <- " & FormMain.ProfilName & vbCrLf & vbCrLf
 
             ftpclient = New Parsing.FtpClient
             ftpclient.PassiveMode = FormMain.Mode
@@ -225,7 +225,7 @@ Partial Public Class FormProgress
             Dim RootFolders As New List(Of Parsing.FtpFileEntry)
             For Each Item As Parsing.FtpFileEntry In ftpclient.GetSubContent(My.Settings.ftptimeout, FormMain.PiconPath)
                 If Item.ItemType = Parsing.FileKind.Folder Then
-                    RootFolders.Add(Item) : ScanDirectory(Item)
+                    RootFolders.Add(Item) : CountDirectoryPicons(Item)
                 ElseIf Item.Name.Contains("5ŜȲ͞") <> (PiconType = "JŢɯͤ") Then 'the same choice as DownloadDirectory
                     RootFiles.Add(Item) : PiconCount += 1
                 End If
@@ -234,7 +234,7 @@ Partial Public Class FormProgress
             P_Status.Maximum = PiconCount
 
             For Each Item As Parsing.FtpFileEntry In RootFiles
-                Me.Text = LanguageString & ": " & Data & " " & Type & " - " & Math.Round(_processedCount / P_Status.Maximum * 100, 0) & " %"
+                Me.Text = LanguageString & ": " & Style & " " & Type & " - " & Math.Round(_processedCount / P_Status.Maximum * 100, 0) & " %"
                 LB_Details.Text = Language.GetString("LoadingImageFile") & ": " & Item.Name
                 LB_Status.Text = _processedCount + 1 & "/" & P_Status.Maximum
                 Application.DoEvents()
@@ -255,14 +255,14 @@ Partial Public Class FormProgress
     End Sub
 
     ' Sends the picons of piconpath\style\kind (each .png) to the profile's picon folder on the receiver.
-    Public Sub SyncPicons(ByVal Data As String, ByVal Type As String)
+    Public Sub UploadPicons(ByVal Style As String, ByVal Type As String)
         Try
-            Dim LocalPath As String = My.Settings.piconpath & "\" & Data & "\" & Type & "\"
+            Dim LocalPath As String = My.Settings.piconpath & "\" & Style & "\" & Type & "\"
             If Not Directory.Exists(LocalPath) Then Directory.CreateDirectory(LocalPath)
             Dim UploadFiles As FileInfo() = New DirectoryInfo(LocalPath).GetFiles("*.png")
 
             LanguageString = Language.GetString("ExportStatus")
-            FormLog.TB_Log.Text &= vbCrLf & LanguageString & ": " & Data & " " & Type & " -> " & FormMain.ProfilName & vbCrLf & vbCrLf
+            FormLog.TB_Log.Text &= vbCrLf & LanguageString & ": " & Style & " " & Type & " -> " & FormMain.ProfilName & vbCrLf & vbCrLf
             P_Status.Value = 0
             P_Status.Maximum = UploadFiles.Length
 
@@ -271,7 +271,7 @@ Partial Public Class FormProgress
             Upload.Connect(My.Settings.ftptimeout, FormMain.HostAddress, FormMain.Port)
             Upload.Login(My.Settings.ftptimeout, FormMain.UserName, FormMain.Password)
             For Index As Integer = 0 To UploadFiles.Length - 1
-                Me.Text = LanguageString & ": " & Data & " " & Type & " - " & Math.Round(Index / UploadFiles.Length * 100, 0) & " %"
+                Me.Text = LanguageString & ": " & Style & " " & Type & " - " & Math.Round(Index / UploadFiles.Length * 100, 0) & " %"
                 LB_Details.Text = Language.GetString("UploadingFile") & ": " & UploadFiles(Index).Name
                 LB_Status.Text = Index + 1 & "/" & P_Status.Maximum
                 Application.DoEvents()
@@ -288,25 +288,25 @@ Partial Public Class FormProgress
     End Sub
 
     ' Checks the symlink list of a style and kind: each link whose target picon is missing goes into the log.
-    Public Sub ProcessSymlinks(ByVal Data As String, ByVal Type As String)
+    Public Sub CheckSymlinks(ByVal Style As String, ByVal Type As String)
         Try
             Dim Checked As Integer = 0
             Dim Missing As Integer = 0
             Dim SymlinkRows As DataRow() = SymlinkData.Tables(0).Select()
 
             LanguageString = Language.GetString("MI_CheckSymlinks")
-            FormLog.TB_Log.Text &= vbCrLf & LanguageString & ": " & Data & " " & Type & vbCrLf & vbCrLf
+            FormLog.TB_Log.Text &= vbCrLf & LanguageString & ": " & Style & " " & Type & vbCrLf & vbCrLf
             P_Status.Value = 0
             P_Status.Maximum = SymlinkRows.Length
 
             For Each Link As DataRow In SymlinkRows
-                If Link("vŰɺͮѤ").ToString = Data AndAlso Link("pźɲͤ").ToString = Type Then
+                If Link("vŰɺͮѤ").ToString = Style AndAlso Link("pźɲͤ").ToString = Type Then
                     Checked += 1
-                    Me.Text = LanguageString & ": " & Data & " " & Type & " - " & Math.Round(P_Status.Value / P_Status.Maximum * 100, 0) & " %"
+                    Me.Text = LanguageString & ": " & Style & " " & Type & " - " & Math.Round(P_Status.Value / P_Status.Maximum * 100, 0) & " %"
                     LB_Details.Text = Path.GetFileName(Link("jŢɯͤ").ToString)
                     LB_Status.Text = P_Status.Value + 1 & "/" & P_Status.Maximum
                     If Not File.Exists(My.Settings.piconpath & Link("qŧɧ").ToString) Then
-                        FormLog.TB_Log.Text &= Language.GetString("C_PiconNotExisting").Replace("$ServiceString", Data).Replace("$anylonganddatasting", Link("jŢɯͤ").ToString & " -> " & Link("qŧɧ").ToString) & vbCrLf
+                        FormLog.TB_Log.Text &= Language.GetString("C_PiconNotExisting").Replace("$ServiceString", Style).Replace("$anylonganddatasting", Link("jŢɯͤ").ToString & " -> " & Link("qŧɧ").ToString) & vbCrLf
                         Missing += 1
                     End If
                 End If

@@ -83,9 +83,9 @@ Partial Public Class FormProgress
 #Region " - Check Stuff - "
     ' Declare Variable für Check Data
     Dim CheckData As New DataSet
-    Dim GetCheckData As New BindingSource
+    Dim CheckBindData As New BindingSource
     Dim CheckBouquetData As New DataSet
-    Dim GetBouquetCheckData As New BindingSource
+    Dim BouquetCheckBindData As New BindingSource
 #End Region
     '####################################################################################################################################################
 #Region " - Symlink Data - "
@@ -125,8 +125,8 @@ Partial Public Class FormProgress
 
     ' Backup Dummy Declare
     Dim i As Integer
-    Dim finfo As IO.FileInfo
-    Dim newfinfo As IO.FileInfo
+    Dim SourceFileInfo As IO.FileInfo
+    Dim TargetFileInfo As IO.FileInfo
 
     ' Tuxbox Declare
     Dim PiconFiles, ID As String
@@ -141,7 +141,7 @@ Partial Public Class FormProgress
         LoadLanguage()
     End Sub
 
-    Private Sub HandleFormShown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
+    Private Sub RunSelectTypeOnShow(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
         If Not Visible Then Exit Sub 'Mono raises Shown only once for a form closed inside its Shown handler
         ' Stellt die Check Daten Form zur verfügung
         CheckData = FormMain.ChannelData
@@ -150,19 +150,19 @@ Partial Public Class FormProgress
         SymlinkData = FormMain.SymlinkData
         SymlinkBindData.DataSource = SymlinkData.Tables(0)
         Select Case SelectType
-            Case "Check" : ExportPiconsVariantA()
-            Case "ImportE1" : ExportPiconsVariantB()
-            Case "ImportFTP" : ExportPiconsVariantC()
-            Case "ImportClean" : ExportPiconsVariantD()
-            Case "ImportTCL" : ExportPiconsVariantE()
-            Case "TCLBackup" : ExportPiconsVariantF()
-            Case "TCLLogos" : RunAllPiconDownloads()
-            Case "TCLIcons" : RunSelectedPiconDownloads()
-            Case "TCLBilder" : RunPiconDownloadsWithReset()
-            Case "ImportTuxbox" : RunPiconDownloadsWithoutReset()
-            Case "TSBackup" : CloseAndShowLog()
-            Case "TSRestore" : SaveSelectedFile()
-            Case "SymLink" : ConnectAndLoadFiles()
+            Case "Check" : RunCheckPicons()
+            Case "ImportE1" : RunCheckUnusedPicons()
+            Case "ImportFTP" : RunRestoreUnusedPicons()
+            Case "ImportClean" : RunDeleteUnusedPicons()
+            Case "ImportTCL" : RunCheckSymlinks()
+            Case "TCLBackup" : RunExportLocal()
+            Case "TCLLogos" : RunImportFromProfile()
+            Case "TCLIcons" : RunImportLocal()
+            Case "TCLBilder" : RunExportToProfile()
+            Case "ImportTuxbox" : RunCreatePicons()
+            Case "TSBackup" : RunConvertPicons()
+            Case "TSRestore" : SaveChannelListToFile()
+            Case "SymLink" : SaveChannelListToProfile()
         End Select
     End Sub
 
@@ -185,127 +185,127 @@ Partial Public Class FormProgress
         Language = FormMain.Language
     End Sub
 
-    Public Sub ExportPiconsVariantA()
+    Public Sub RunCheckPicons()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked Then
-            UpdatePicons("QŅ", "JŢɯͤ")
+            CheckPicons("QŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_HDPiconsName.Checked Then
-            UpdatePicons("JŅ", "JŢɯͤ")
+            CheckPicons("JŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_3DPiconsName.Checked Then
-            UpdatePicons("1Ņ", "JŢɯͤ")
+            CheckPicons("1Ņ", "JŢɯͤ")
         End If
         If FormSelect.CB_SDPiconsReference.Checked Then
-            UpdatePicons("QŅ", "")
+            CheckPicons("QŅ", "")
         End If
         If FormSelect.CB_HDPiconsReference.Checked Then
-            UpdatePicons("JŅ", "")
+            CheckPicons("JŅ", "")
         End If
         If FormSelect.CB_3DPiconsReference.Checked Then
-            UpdatePicons("1Ņ", "")
+            CheckPicons("1Ņ", "")
         End If
         Me.Close()
         FormLog.ShowDialog()
     End Sub
 
-    Public Sub ExportPiconsVariantB()
+    Public Sub RunCheckUnusedPicons()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked Then
-            ImportPicons("QŅ", "LCN")
+            MoveUnusedPiconsAside("QŅ", "LCN")
         End If
         If FormSelect.CB_HDPiconsName.Checked Then
-            ImportPicons("JŅ", "LCN")
+            MoveUnusedPiconsAside("JŅ", "LCN")
         End If
         If FormSelect.CB_3DPiconsName.Checked Then
-            ImportPicons("1Ņ", "LCN")
+            MoveUnusedPiconsAside("1Ņ", "LCN")
         End If
         If FormSelect.CB_SDPiconsReference.Checked Then
-            ImportPicons("QŅ", "Comfirm")
+            MoveUnusedPiconsAside("QŅ", "Comfirm")
         End If
         If FormSelect.CB_HDPiconsReference.Checked Then
-            ImportPicons("JŅ", "Comfirm")
+            MoveUnusedPiconsAside("JŅ", "Comfirm")
         End If
         If FormSelect.CB_3DPiconsReference.Checked Then
-            ImportPicons("1Ņ", "Comfirm")
+            MoveUnusedPiconsAside("1Ņ", "Comfirm")
         End If
         Me.Close()
         FormLog.ShowDialog()
     End Sub
 
-    Public Sub ExportPiconsVariantC()
+    Public Sub RunRestoreUnusedPicons()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked Then
-            RelocatePictures("QŅ", "31GUI_TAG")
+            RestoreUnusedPicons("QŅ", "31GUI_TAG")
         End If
         If FormSelect.CB_HDPiconsName.Checked Then
-            RelocatePictures("JŅ", "31GUI_TAG")
+            RestoreUnusedPicons("JŅ", "31GUI_TAG")
         End If
         If FormSelect.CB_3DPiconsName.Checked Then
-            RelocatePictures("1Ņ", "31GUI_TAG")
+            RestoreUnusedPicons("1Ņ", "31GUI_TAG")
         End If
         If FormSelect.CB_SDPiconsReference.Checked Then
-            RelocatePictures("QŅ", "32CAT_TAG")
+            RestoreUnusedPicons("QŅ", "32CAT_TAG")
         End If
         If FormSelect.CB_HDPiconsReference.Checked Then
-            RelocatePictures("JŅ", "32CAT_TAG")
+            RestoreUnusedPicons("JŅ", "32CAT_TAG")
         End If
         If FormSelect.CB_3DPiconsReference.Checked Then
-            RelocatePictures("1Ņ", "32CAT_TAG")
+            RestoreUnusedPicons("1Ņ", "32CAT_TAG")
         End If
         Me.Close()
         FormLog.ShowDialog()
     End Sub
 
-    Public Sub ExportPiconsVariantD()
+    Public Sub RunDeleteUnusedPicons()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked Then
-            RemovePictures("QŅ", "31GUI_TAG")
+            DeleteUnusedPicons("QŅ", "31GUI_TAG")
         End If
         If FormSelect.CB_HDPiconsName.Checked Then
-            RemovePictures("JŅ", "31GUI_TAG")
+            DeleteUnusedPicons("JŅ", "31GUI_TAG")
         End If
         If FormSelect.CB_3DPiconsName.Checked Then
-            RemovePictures("1Ņ", "31GUI_TAG")
+            DeleteUnusedPicons("1Ņ", "31GUI_TAG")
         End If
         If FormSelect.CB_SDPiconsReference.Checked Then
-            RemovePictures("QŅ", "32CAT_TAG")
+            DeleteUnusedPicons("QŅ", "32CAT_TAG")
         End If
         If FormSelect.CB_HDPiconsReference.Checked Then
-            RemovePictures("JŅ", "32CAT_TAG")
+            DeleteUnusedPicons("JŅ", "32CAT_TAG")
         End If
         If FormSelect.CB_3DPiconsReference.Checked Then
-            RemovePictures("1Ņ", "32CAT_TAG")
+            DeleteUnusedPicons("1Ņ", "32CAT_TAG")
         End If
         Me.Close()
         FormLog.ShowDialog()
     End Sub
 
-    Public Sub ExportPiconsVariantE()
+    Public Sub RunCheckSymlinks()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked Then
-            ProcessSymlinks("QŅ", "JŢɯͤ")
+            CheckSymlinks("QŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_HDPiconsName.Checked Then
-            ProcessSymlinks("JŅ", "JŢɯͤ")
+            CheckSymlinks("JŅ", "JŢɯͤ")
         End If
         If FormSelect.CB_3DPiconsName.Checked Then
-            ProcessSymlinks("1Ņ", "JŢɯͤ")
+            CheckSymlinks("1Ņ", "JŢɯͤ")
         End If
         If FormSelect.CB_SDPiconsReference.Checked Then
-            ProcessSymlinks("QŅ", "")
+            CheckSymlinks("QŅ", "")
         End If
         If FormSelect.CB_HDPiconsReference.Checked Then
-            ProcessSymlinks("JŅ", "")
+            CheckSymlinks("JŅ", "")
         End If
         If FormSelect.CB_3DPiconsReference.Checked Then
-            ProcessSymlinks("1Ņ", "")
+            CheckSymlinks("1Ņ", "")
         End If
         Me.Close()
         FormLog.ShowDialog()
     End Sub
 
-    Public Sub ExportPiconsVariantF()
+    Public Sub RunExportLocal()
         FormLog.TB_Log.Clear()
         If FormSelect.CB_SDPiconsName.Checked Then
             ExportPicons("QŅ", "Servicename")
