@@ -270,12 +270,12 @@ Partial Public Class FormMain
                     Case g.x(1129) : Servicefile = g.x(1112)
                     Case g.x(1130) : Servicefile = g.x(1112)
                 End Select
-                FTP.DownloadImageFile(My.Settings.ftptimeout, TempFile, ServicePath & Servicefile)
+                FTP.Download(My.Settings.ftptimeout, TempFile, ServicePath & Servicefile)
                 Dim TargetData As String = My.Settings.servicepath & g.x(1107) & ComputeFileMd5(TempFile) & g.x(1107)
                 If IO.Directory.Exists(TargetData) = False Then
                     IO.Directory.CreateDirectory(TargetData) : IO.File.Move(TempFile, TargetData & Servicefile) : IO.File.Delete(TempFile)
                     For Each entry As FtpFileEntry In FTP.GetSubContent(My.Settings.ftptimeout, BouquetPath)
-                        If (entry.Name.Contains(g.x(1132)) Or entry.Name.Contains(g.x(1131))) AndAlso IsInsideFolder(TargetData, TargetData & entry.Name) Then FTP.DownloadImageFile(My.Settings.ftptimeout, TargetData & entry.Name, BouquetPath & entry.Name)
+                        If (entry.Name.Contains(g.x(1132)) Or entry.Name.Contains(g.x(1131))) AndAlso IsInsideFolder(TargetData, TargetData & entry.Name) Then FTP.Download(My.Settings.ftptimeout, TargetData & entry.Name, BouquetPath & entry.Name)
                     Next
                 Else
                     IO.File.Delete(TempFile)

@@ -48,14 +48,14 @@ Partial Public Class FormMain
                         FormProgress.LB_Status.Text = Counter & "]" & BouquetFileList.Count + MaxIndex
 
                         Application.DoEvents()
-                        FTP.Download(My.Settings.ftptimeout, BouquetPath & BouquetFile, Path.GetDirectoryName(Source) & "]" & BouquetFile)
+                        FTP.Upload(My.Settings.ftptimeout, BouquetPath & BouquetFile, Path.GetDirectoryName(Source) & "]" & BouquetFile)
                         Counter += 1
 
                         FormProgress.LB_Details.Text = Language.GetString("frmProgressLB") & "!" & Servicefile
                         FormProgress.LB_Status.Text = Counter & "]" & BouquetFileList.Count + MaxIndex
 
                         Application.DoEvents()
-                        FTP.Download(My.Settings.ftptimeout, ServicePath & Servicefile, Path.GetDirectoryName(Source) & "]" & Servicefile)
+                        FTP.Upload(My.Settings.ftptimeout, ServicePath & Servicefile, Path.GetDirectoryName(Source) & "]" & Servicefile)
                         Counter += 1
 
                     Case ("Gĳ")
@@ -66,7 +66,7 @@ Partial Public Class FormMain
                         FormProgress.LB_Status.Text = Counter & "]" & BouquetFileList.Count + MaxIndex
 
                         Application.DoEvents()
-                        FTP.Download(My.Settings.ftptimeout, ServicePath & Servicefile, Path.GetDirectoryName(Source) & "]" & Servicefile)
+                        FTP.Upload(My.Settings.ftptimeout, ServicePath & Servicefile, Path.GetDirectoryName(Source) & "]" & Servicefile)
                         Counter += 1
                 End Select
 
@@ -85,7 +85,7 @@ Partial Public Class FormMain
 
                                     Application.DoEvents()
 
-                                    FTP.Download(My.Settings.ftptimeout, BouquetPath & Path.GetFileName(Element), Savedirectory & Path.GetFileName(Element))
+                                    FTP.Upload(My.Settings.ftptimeout, BouquetPath & Path.GetFileName(Element), Savedirectory & Path.GetFileName(Element))
 
                                     Counter += 1
                                 End If
@@ -100,7 +100,7 @@ Partial Public Class FormMain
 
                                     Application.DoEvents()
 
-                                    FTP.Download(My.Settings.ftptimeout, BouquetPath & Path.GetFileName(Element), Savedirectory & Path.GetFileName(Element))
+                                    FTP.Upload(My.Settings.ftptimeout, BouquetPath & Path.GetFileName(Element), Savedirectory & Path.GetFileName(Element))
 
                                     Counter += 1
                                 End If

@@ -56,7 +56,7 @@ Partial Public Class FormProgress
                                         End If
                                     End If
 
-                                    ftpclient.DownloadImageFile(My.Settings.ftptimeout, subimagepath & imageName, PiconSubPath & KeyItem.Name)
+                                    ftpclient.Download(My.Settings.ftptimeout, subimagepath & imageName, PiconSubPath & KeyItem.Name)
 
                                     LB_Details.Text = Language.GetString("LoadingFinished") & "!" & IO.Path.GetFileName(imageName)
                                     Application.DoEvents()
@@ -74,7 +74,7 @@ Partial Public Class FormProgress
                                     LB_Details.Text = Language.GetString("LoadingImageFile") & "!" & IO.Path.GetFileName(imageName)
                                     Application.DoEvents()
 
-                                    ftpclient.DownloadImageFile(My.Settings.ftptimeout, subimagepath & imageName, PiconSubPath & KeyItem.Name)
+                                    ftpclient.Download(My.Settings.ftptimeout, subimagepath & imageName, PiconSubPath & KeyItem.Name)
 
                                     LB_Details.Text = Language.GetString("LoadingFinished") & "!" & IO.Path.GetFileName(imageName)
                                     Application.DoEvents()

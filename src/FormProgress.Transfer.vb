@@ -238,7 +238,7 @@ Partial Public Class FormProgress
                 LB_Details.Text = Language.GetString("LoadingImageFile") & ": " & Item.Name
                 LB_Status.Text = _processedCount + 1 & "/" & P_Status.Maximum
                 Application.DoEvents()
-                ftpclient.DownloadImageFile(My.Settings.ftptimeout, imagepath & Item.Name, FormMain.PiconPath & Item.Name)
+                ftpclient.Download(My.Settings.ftptimeout, imagepath & Item.Name, FormMain.PiconPath & Item.Name)
                 P_Status.PerformStep()
                 _processedCount += 1 : Picon += 1
             Next
@@ -275,7 +275,7 @@ Partial Public Class FormProgress
                 LB_Details.Text = Language.GetString("UploadingFile") & ": " & UploadFiles(Index).Name
                 LB_Status.Text = Index + 1 & "/" & P_Status.Maximum
                 Application.DoEvents()
-                Upload.Download(My.Settings.ftptimeout, FormMain.PiconPath & UploadFiles(Index).Name, UploadFiles(Index).FullName)
+                Upload.Upload(My.Settings.ftptimeout, FormMain.PiconPath & UploadFiles(Index).Name, UploadFiles(Index).FullName)
                 P_Status.PerformStep()
             Next
             Upload.Close(My.Settings.ftptimeout)

@@ -57,7 +57,7 @@ Public Class FtpClient
     ''' <summary>
     ''' Sends the local file to the remote path.
     ''' </summary>
-    Public Sub Download(ByVal timeout As Integer, ByVal remote As String, ByVal local As String)
+    Public Sub Upload(ByVal timeout As Integer, ByVal remote As String, ByVal local As String)
         Transfer(timeout, TextMode.Binary, "STOR " & remote, Sub(data As Stream)
                                                                  Using source As FileStream = File.OpenRead(local)
                                                                      source.CopyTo(data)
@@ -68,7 +68,7 @@ Public Class FtpClient
     ''' <summary>
     ''' Fetches the remote file into the local path.
     ''' </summary>
-    Public Sub DownloadImageFile(ByVal timeout As Integer, ByVal local As String, ByVal remote As String)
+    Public Sub Download(ByVal timeout As Integer, ByVal local As String, ByVal remote As String)
         Transfer(timeout, TextMode.Binary, "RETR " & remote, Sub(data As Stream)
                                                                  Using target As FileStream = File.Create(local)
                                                                      data.CopyTo(target)

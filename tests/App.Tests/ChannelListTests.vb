@@ -156,7 +156,7 @@ Public Class ChannelListTests
         Dim Client As New Parsing.FtpClient With {.PassiveMode = True}
         Client.Connect(10, "127.0.0.1", CInt(Port))
         Client.Login(10, "receiver", "receiver")
-        Client.DownloadImageFile(10, Path.Combine(Work, "sent.tv"), "/etc/enigma2/bouquets.tv")
+        Client.Download(10, Path.Combine(Work, "sent.tv"), "/etc/enigma2/bouquets.tv")
         Client.Close(10)
         Assert.Equal("#NAME Sent (TV)" & vbLf, File.ReadAllText(Path.Combine(Work, "sent.tv")))
     End Sub

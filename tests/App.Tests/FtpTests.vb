@@ -66,8 +66,8 @@ Public Class FtpTests
         Dim target As String = Path.GetTempFileName()
         File.WriteAllBytes(source, sent)
         Dim client As FtpClient = LoggedIn(passive)
-        client.Download(Timeout, "/etc/enigma2/sent-" & passive & ".bin", source)
-        client.DownloadImageFile(Timeout, target, "/etc/enigma2/sent-" & passive & ".bin")
+        client.Upload(Timeout, "/etc/enigma2/sent-" & passive & ".bin", source)
+        client.Download(Timeout, target, "/etc/enigma2/sent-" & passive & ".bin")
         client.Close(Timeout)
         Assert.Equal(sent, File.ReadAllBytes(target))
     End Sub
